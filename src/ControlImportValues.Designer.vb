@@ -1,0 +1,52 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class ControlImportValues
+    Inherits ControlBase
+
+    'UserControl overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.txtStatus = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'txtStatus
+        '
+        Me.txtStatus.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.txtStatus.Location = New System.Drawing.Point(5, 5)
+        Me.txtStatus.Multiline = True
+        Me.txtStatus.Name = "txtStatus"
+        Me.txtStatus.ScrollBars = System.Windows.Forms.ScrollBars.Both
+        Me.txtStatus.Size = New System.Drawing.Size(663, 338)
+        Me.txtStatus.TabIndex = 0
+        '
+        'ControlImportValues
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.Controls.Add(Me.txtStatus)
+        Me.Name = "ControlImportValues"
+        Me.Padding = New System.Windows.Forms.Padding(5)
+        Me.Size = New System.Drawing.Size(673, 348)
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents txtStatus As System.Windows.Forms.TextBox
+
+End Class

@@ -1,0 +1,148 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormSelectPredefinedRiskRanking
+	Inherits System.Windows.Forms.Form
+
+	'Form overrides dispose to clean up the component list.
+	<System.Diagnostics.DebuggerNonUserCode()> _
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		Try
+			If disposing AndAlso components IsNot Nothing Then
+				components.Dispose()
+			End If
+		Finally
+			MyBase.Dispose(disposing)
+		End Try
+	End Sub
+
+	'Required by the Windows Form Designer
+	Private components As System.ComponentModel.IContainer
+
+	'NOTE: The following procedure is required by the Windows Form Designer
+	'It can be modified using the Windows Form Designer.  
+	'Do not modify it using the code editor.
+	<System.Diagnostics.DebuggerStepThrough()> _
+	Private Sub InitializeComponent()
+		Me.btnOK = New System.Windows.Forms.Button()
+		Me.btnCancel = New System.Windows.Forms.Button()
+		Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
+		Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
+		Me.Panel1 = New System.Windows.Forms.Panel()
+		Me.rdbCostRanking = New System.Windows.Forms.RadioButton()
+		Me.rdbSafetyRanking = New System.Windows.Forms.RadioButton()
+		Me.TableLayoutPanel2.SuspendLayout()
+		Me.TableLayoutPanel1.SuspendLayout()
+		Me.Panel1.SuspendLayout()
+		Me.SuspendLayout()
+		'
+		'btnOK
+		'
+		Me.btnOK.Location = New System.Drawing.Point(3, 3)
+		Me.btnOK.Name = "btnOK"
+		Me.btnOK.Size = New System.Drawing.Size(75, 23)
+		Me.btnOK.TabIndex = 0
+		Me.btnOK.Text = "OK"
+		Me.btnOK.UseVisualStyleBackColor = True
+		'
+		'btnCancel
+		'
+		Me.btnCancel.Location = New System.Drawing.Point(84, 3)
+		Me.btnCancel.Name = "btnCancel"
+		Me.btnCancel.Size = New System.Drawing.Size(75, 23)
+		Me.btnCancel.TabIndex = 1
+		Me.btnCancel.Text = "Cancel"
+		Me.btnCancel.UseVisualStyleBackColor = True
+		'
+		'TableLayoutPanel2
+		'
+		Me.TableLayoutPanel2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+		Me.TableLayoutPanel2.AutoSize = True
+		Me.TableLayoutPanel2.ColumnCount = 2
+		Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+		Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+		Me.TableLayoutPanel2.Controls.Add(Me.btnOK, 0, 0)
+		Me.TableLayoutPanel2.Controls.Add(Me.btnCancel, 1, 0)
+		Me.TableLayoutPanel2.Location = New System.Drawing.Point(248, 135)
+		Me.TableLayoutPanel2.Name = "TableLayoutPanel2"
+		Me.TableLayoutPanel2.RowCount = 1
+		Me.TableLayoutPanel2.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+		Me.TableLayoutPanel2.Size = New System.Drawing.Size(162, 29)
+		Me.TableLayoutPanel2.TabIndex = 1
+		'
+		'TableLayoutPanel1
+		'
+		Me.TableLayoutPanel1.ColumnCount = 1
+		Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+		Me.TableLayoutPanel1.Controls.Add(Me.TableLayoutPanel2, 0, 1)
+		Me.TableLayoutPanel1.Controls.Add(Me.Panel1, 0, 0)
+		Me.TableLayoutPanel1.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.TableLayoutPanel1.Location = New System.Drawing.Point(0, 0)
+		Me.TableLayoutPanel1.Name = "TableLayoutPanel1"
+		Me.TableLayoutPanel1.RowCount = 2
+		Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+		Me.TableLayoutPanel1.RowStyles.Add(New System.Windows.Forms.RowStyle())
+		Me.TableLayoutPanel1.Size = New System.Drawing.Size(413, 167)
+		Me.TableLayoutPanel1.TabIndex = 1
+		'
+		'Panel1
+		'
+		Me.Panel1.Controls.Add(Me.rdbCostRanking)
+		Me.Panel1.Controls.Add(Me.rdbSafetyRanking)
+		Me.Panel1.Dock = System.Windows.Forms.DockStyle.Fill
+		Me.Panel1.Location = New System.Drawing.Point(3, 3)
+		Me.Panel1.Name = "Panel1"
+		Me.Panel1.Size = New System.Drawing.Size(407, 126)
+		Me.Panel1.TabIndex = 0
+		'
+		'rdbCostRanking
+		'
+		Me.rdbCostRanking.AutoSize = True
+		Me.rdbCostRanking.Location = New System.Drawing.Point(58, 73)
+		Me.rdbCostRanking.Name = "rdbCostRanking"
+		Me.rdbCostRanking.Size = New System.Drawing.Size(84, 17)
+		Me.rdbCostRanking.TabIndex = 1
+		Me.rdbCostRanking.TabStop = True
+		Me.rdbCostRanking.Text = "Cost ranking"
+		Me.rdbCostRanking.UseVisualStyleBackColor = True
+		'
+		'rdbSafetyRanking
+		'
+		Me.rdbSafetyRanking.AutoSize = True
+		Me.rdbSafetyRanking.Checked = True
+		Me.rdbSafetyRanking.Location = New System.Drawing.Point(58, 33)
+		Me.rdbSafetyRanking.Name = "rdbSafetyRanking"
+		Me.rdbSafetyRanking.Size = New System.Drawing.Size(93, 17)
+		Me.rdbSafetyRanking.TabIndex = 0
+		Me.rdbSafetyRanking.TabStop = True
+		Me.rdbSafetyRanking.Text = "Safety ranking"
+		Me.rdbSafetyRanking.UseVisualStyleBackColor = True
+		'
+		'FormSelectPredefinedRiskRanking
+		'
+		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+		Me.ClientSize = New System.Drawing.Size(413, 167)
+		Me.Controls.Add(Me.TableLayoutPanel1)
+		Me.HelpButton = True
+		Me.MaximizeBox = False
+		Me.MinimizeBox = False
+		Me.Name = "FormSelectPredefinedRiskRanking"
+		Me.ShowIcon = False
+		Me.ShowInTaskbar = False
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+		Me.Text = "Select Pre-defined Risk Ranking Matrix"
+		Me.TableLayoutPanel2.ResumeLayout(False)
+		Me.TableLayoutPanel1.ResumeLayout(False)
+		Me.TableLayoutPanel1.PerformLayout()
+		Me.Panel1.ResumeLayout(False)
+		Me.Panel1.PerformLayout()
+		Me.ResumeLayout(False)
+
+	End Sub
+	Friend WithEvents btnOK As System.Windows.Forms.Button
+	Friend WithEvents btnCancel As System.Windows.Forms.Button
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents rdbCostRanking As System.Windows.Forms.RadioButton
+    Friend WithEvents rdbSafetyRanking As System.Windows.Forms.RadioButton
+End Class

@@ -1,0 +1,165 @@
+Imports System.Net
+Imports System.Net.Mail
+Imports System.Net.Security
+Imports System.Security.Cryptography.X509Certificates
+
+Namespace Messaging
+    ''' <summary>
+    ''' The certificate callback and its state are Shared and apply to the whole process. The last
+    ''' Send decides whether certificate errors are ignored for every connection.
+    ''' </summary>
+    Public Class SMTProvider
+        Implements IEMailProvider
+
+        Private Shared _certificateErrors As String
+        Private _smtpProviderSettings As SMTPProviderSettings
+        Private _credentialSettings As CredentialSettings
+        Private Shared _initialisedServicePointManager As Boolean = False
+        Private Shared _IgnoreCertificateErrors As Boolean = False
+
+        Public Sub New(ByVal providerSettings As IProviderSettings, ByVal credentials As CredentialSettings)
+
+            ' CType throws InvalidCastException if the settings are not SMTPProviderSettings.
+            Me._smtpProviderSettings = CType(providerSettings, SMTPProviderSettings)
+            Me._credentialSettings = credentials
+            If _initialisedServicePointManager = False Then
+                ' ServerCertificateValidationCallback is process-wide. It replaces any callback
+                ' already set by other code in the application.
+                ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(AddressOf CheckValidationResult)
+            End If
+        End Sub
+
+
+        Private Shared Function CheckValidationResult(ByVal sender As Object, ByVal certificate As X509Certificate, _
+                                                       ByVal chain As X509Chain, ByVal sslPolicyErrors As SslPolicyErrors) As Boolean
+
+
+            ' Reads the Shared flag set by Send, because the callback cannot see the instance
+            ' settings.
+            If _IgnoreCertificateErrors = True Then Return True
+
+            ' If sslPolicyErrors is 0, There is no error.
+            ' Our certificate is accepted, so return True
+            If sslPolicyErrors = SslPolicyErrors.None Then
+                Return True
+            End If
+
+            ' There is atleast one error from here 
+            ' Record the details of the error
+            If sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateChainErrors Then
+                For Each myChainStatus As X509ChainStatus In chain.ChainStatus
+                    _certificateErrors &= myChainStatus.StatusInformation
+                Next
+            ElseIf sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateNameMismatch Then
+                _certificateErrors &= Translation.TranslateText("Remote certificate name mismatch.") & vbCrLf
+            ElseIf sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateNotAvailable Then
+                _certificateErrors &= Translation.TranslateText("Remote certificate not available.") & vbCrLf
+            End If
+
+            ' Any error rejects the certificate.
+            Return False
+        End Function
+
+        Public Sub Send(ByVal emailMessage As EMailMessage, ByVal save As Boolean) Implements IEMailProvider.Send
+            Dim i As Integer
+
+            ' These must be set before client.Send, because the handshake calls
+            ' CheckValidationResult during the send. The error text is reset so that it describes
+            ' only this send.
+            _IgnoreCertificateErrors = Me._smtpProviderSettings.IgnoreCertificateErrors
+            _certificateErrors = ""
+
+            Dim client As SmtpClient
+
+            ' With the default port the client picks its own port, and the Port setting is
+            ' ignored.
+            If Me._smtpProviderSettings.UseDefaultPort = True Then
+                client = New SmtpClient(Me._smtpProviderSettings.Server)
+            Else
+                client = New SmtpClient(Me._smtpProviderSettings.Server, Me._smtpProviderSettings.Port)
+            End If
+
+            client.EnableSsl = Me._smtpProviderSettings.UseSSL
+
+            client.UseDefaultCredentials = Me._credentialSettings.UseDefaultCredentials
+            ' With UseDefaultDomain the credential carries no domain. Otherwise the Domain setting
+            ' is passed as well.
+            If client.UseDefaultCredentials = False Then
+                If Me._credentialSettings.UseDefaultDomain = True Then
+                    client.Credentials = New NetworkCredential(Me._credentialSettings.UserName, Me._credentialSettings.Password)
+                Else
+                    client.Credentials = New NetworkCredential(Me._credentialSettings.UserName, Me._credentialSettings.Password, Me._credentialSettings.Domain)
+                End If
+            End If
+
+            ' SmtpClient.Timeout is in milliseconds, the same unit as the setting.
+            client.Timeout = Me._smtpProviderSettings.Timeout
+
+
+            '
+            ' Do the email send
+            '
+            Dim message As New MailMessage
+
+            ' From
+            message.From = New MailAddress(emailMessage.From.Address)
+
+            ' To
+            For Each recipient In emailMessage.ToRecipients
+                message.To.Add(New MailAddress(recipient.Address))
+            Next
+
+            ' Cc
+            For Each recipient In emailMessage.CcRecipients
+                message.CC.Add(New MailAddress(recipient.Address))
+            Next
+
+            ' Bcc
+            For Each recipient In emailMessage.BccRecipients
+                message.Bcc.Add(New MailAddress(recipient.Address))
+            Next
+
+            message.Subject = emailMessage.Subject
+            message.Body = emailMessage.Body
+            If emailMessage.Format = EMailMessage.FormatOptions.HTML Then
+                message.IsBodyHtml = True
+            Else
+                message.IsBodyHtml = False
+            End If
+            If emailMessage.IsDeliveryReceiptRequested = True Then
+                message.DeliveryNotificationOptions = DeliveryNotificationOptions.OnSuccess Or DeliveryNotificationOptions.OnFailure Or DeliveryNotificationOptions.Delay
+            Else
+                message.DeliveryNotificationOptions = DeliveryNotificationOptions.Never
+            End If
+
+
+            Dim memoryStreams As IO.MemoryStream() = Nothing
+
+            ' With no attachments this gives an empty array (upper bound -1), so both loops run
+            ' zero times.
+            ReDim memoryStreams(emailMessage.Attachments.Count - 1)
+
+            ' The streams must stay open until client.Send has read them. Disposal waits for
+            ' Finally, which also runs if the send throws.
+            Try
+                For i = 0 To emailMessage.Attachments.Count - 1
+                    Dim MessageAttachment As Attachment = emailMessage.Attachments.Item(i)
+                    memoryStreams(i) = New IO.MemoryStream(MessageAttachment.Content)
+                    Dim emailAttachment As New System.Net.Mail.Attachment(memoryStreams(i), MessageAttachment.Name)
+                    message.Attachments.Add(emailAttachment)
+                Next
+
+                client.Send(message)
+            Finally
+                For i = 0 To memoryStreams.GetUpperBound(0)
+                    ' An entry is still Nothing if an exception stopped the loop before that
+                    ' attachment was created.
+                    If memoryStreams(i) IsNot Nothing Then
+                        memoryStreams(i).Dispose()
+                    End If
+                Next
+            End Try
+        End Sub
+
+    End Class
+End Namespace
