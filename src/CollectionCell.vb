@@ -47,7 +47,7 @@ Public Class CollectionCell
       Editor.Initialise(GetCollectionType(ColumnIndex), CType(Me.DataGridView, ControlStudyGrid).GetStudyRecord(Me.RowIndex), Width, DataGridView.Columns(ColumnIndex).DefaultCellStyle, DataGridView.Columns(ColumnIndex).HeaderCell.Style, CType(Me.DataGridView, ControlStudyGrid))
     Catch exception As Exception
       ' Errors are reported and swallowed, which can leave the editor only partly initialised.
-      ErrorReporter.ErrorHandler(exception)
+      AppUtilities.ShowExceptionDialog(exception)
     End Try
   End Sub
 
@@ -64,7 +64,7 @@ Public Class CollectionCell
       Editor.Terminate()
       MyBase.DetachEditingControl()
     Catch exception As Exception
-      ErrorReporter.ErrorHandler(exception)
+      AppUtilities.ShowExceptionDialog(exception)
     End Try
   End Sub
 
@@ -168,7 +168,7 @@ Public Class CollectionCell
       End If
 
     Catch exception As Exception
-      ErrorReporter.ErrorHandler(exception)
+      AppUtilities.ShowExceptionDialog(exception)
     End Try
   End Sub
 
@@ -188,7 +188,7 @@ Public Class CollectionCell
         Return New Size(constraintSize.Width, Column.GetPreferredHeight(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(Me.RowIndex), CType(DataGridView.Rows(rowIndex).Cells(ColumnIndex).Value, Data.GuidExs), cellStyle, constraintSize.Width - 1))
       End If
     Catch exception As Exception
-      ErrorReporter.ErrorHandler(exception)
+      AppUtilities.ShowExceptionDialog(exception)
     End Try
   End Function
 
@@ -204,7 +204,7 @@ Public Class CollectionCell
         Me.DataGridView.EndEdit()
       End If
     Catch exception As Exception
-      ErrorReporter.ErrorHandler(exception)
+      AppUtilities.ShowExceptionDialog(exception)
     End Try
   End Sub
 

@@ -85,7 +85,7 @@ Public Class CollectionColumn
                     For j As Integer = 0 To mColumns.Count - 1
                         If w(j) > -1 Then
                             Dim r As New Rectangle(0, 0, w(j), 21)
-                            Dim h = ErrorReporter.MeasureStringHeight(Graphics, r, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle)
+                            Dim h = AppUtilities.MeasureStringHeight(Graphics, r, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle)
                             If h > height2 Then height2 = h
                         End If
                     Next
@@ -107,7 +107,7 @@ Public Class CollectionColumn
                             cellBorder.Mode = cellBorder.Mode Or Reporting.Border.BorderMode.Right
                         End If
                         Dim r As New Rectangle(left, bottom, w(j), height2)
-                        ErrorReporter.DrawToGraphicsStringRect(Graphics, r, cellBorder, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle, Selected)
+                        AppUtilities.DrawToGraphicsStringRect(Graphics, r, cellBorder, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle, Selected)
                         left += w(j)
                     End If
                 Next
@@ -139,7 +139,7 @@ Public Class CollectionColumn
                 For j As Integer = 0 To mColumns.Count - 1
                     If w(j) > -1 Then
                         Dim r As New Rectangle(0, 0, w(j), 21)
-                        Dim h = ErrorReporter.MeasureStringHeight(graphics, r, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle)
+                        Dim h = AppUtilities.MeasureStringHeight(graphics, r, GetColumnValue(mColumns(j), i, StudyRecord, Guids), CellStyle)
                         If h > this_row_height Then this_row_height = h
                     End If
                 Next
@@ -209,7 +209,7 @@ Public Class CollectionColumn
             Next
             Return w
         Catch ex As Exception
-            ErrorReporter.ShowExceptionMessage(ex)
+            AppUtilities.ShowExceptionMessage(ex)
         End Try
     End Function
 
@@ -275,7 +275,7 @@ Public Class CollectionColumn
         Dim h As Integer = 0
         ' Text may hold several lines split at carriage returns; only the widest line counts.
         For Each t As String In text.Split(vbCr)
-            Dim i = ErrorReporter.MeasureStringWidth(graphics, t, CellStyle)
+            Dim i = AppUtilities.MeasureStringWidth(graphics, t, CellStyle)
             If i > h Then h = i
         Next
         Return h
@@ -351,7 +351,7 @@ Public Class CollectionColumn
                 End If
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionMessage(ex)
+            AppUtilities.ShowExceptionMessage(ex)
         End Try
     End Function
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -22,8 +22,8 @@ Partial Public Class ControlAction
         actionBindings.Add(New DataBinding(New Control() {PriorityComboBox}, "Priority", DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.PriorityMode)))
 
         With ServiceLocator.GetForms().GetMainForm().AutoComplete
-            AutoCompleteBindings.Add(New AutoCompleteBinding(NameTextBox, .ActionNames))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(CommentsTextBox, .ActionComments))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .ActionNames))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(CommentsTextBox, .ActionComments))
         End With
 
         Service.SetControlsLanguage(Me.Controls, True)

@@ -33,7 +33,7 @@ Public Class ControlCollection
 				SetupCustomFields = HazopData.Setup.SetupCustomSafeguard
 				autoCompleteCollection = .SafeguardNames
 			End If
-			AutoCompleteBindings.Add(New AutoCompleteBinding(Me.NameTextBox, autoCompleteCollection))
+			AutoCompleteBindings.Add(New AutoCompleteEntry(Me.NameTextBox, autoCompleteCollection))
 			Me.CreateCustomControls(HazopData, SetupCustomFields, Me.controlBindings, NameTextBox, NameLabel)
 
 			Me.controlBindings.Clear(True)

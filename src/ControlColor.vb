@@ -28,7 +28,7 @@ Public Class ControlColor
             End If
 
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -28,16 +28,16 @@ Public Class ControlCompany
 
         ' Suggestion lists are held by MainForm and shared with other controls.
         With My.Forms.MainForm.AutoComplete
-            AutoCompleteBindings.Add(New AutoCompleteBinding(NameTextBox, .CompanyNames))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(Address1TextBox, .Address1))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(Address2TextBox, .Address2))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(Address3TextBox, .Address3))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(Address4TextBox, .Address4))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(Address5TextBox, .Address5))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(PostCodeTextBox, .PostCodes))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(TelephoneTextBox, .PhoneNumbers))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(FAXTextBox, .FAXNumbers))
-            AutoCompleteBindings.Add(New AutoCompleteBinding(CommentsTextBox, .CompanyComments))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .CompanyNames))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(Address1TextBox, .Address1))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(Address2TextBox, .Address2))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(Address3TextBox, .Address3))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(Address4TextBox, .Address4))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(Address5TextBox, .Address5))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(PostCodeTextBox, .PostCodes))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(TelephoneTextBox, .PhoneNumbers))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(FAXTextBox, .FAXNumbers))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(CommentsTextBox, .CompanyComments))
         End With
 
         ' This runs once here, before LoadData adds any custom controls.

@@ -42,7 +42,7 @@ Partial Public Class ControlDataViewGridEx
 			End If
 			MyBase.OnRowPostPaint(e)
 		Catch ex As Exception
-			ErrorReporter.ShowExceptionDialog(ex)
+			AppUtilities.ShowExceptionDialog(ex)
 		End Try
 	End Sub
     Protected Overrides Sub OnMouseMove(ByVal mouseEventArgs As System.Windows.Forms.MouseEventArgs)
@@ -84,7 +84,7 @@ Partial Public Class ControlDataViewGridEx
             End If
             MyBase.OnMouseMove(mouseEventArgs)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -101,7 +101,7 @@ Partial Public Class ControlDataViewGridEx
             End If
             MyBase.OnCellEnter(e)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -125,7 +125,7 @@ Partial Public Class ControlDataViewGridEx
             If Not EditOnCellEntry Then
                 ' When cells are not edited on entry, a navigation key starts editing the current
                 ' cell before the base class handles the key.
-                If ErrorReporter.IsNavigationKey(e) Then
+                If AppUtilities.IsNavigationKey(e) Then
                     If CurrentRow IsNot Nothing Then
                         BeginEdit(False)
                     End If
@@ -133,7 +133,7 @@ Partial Public Class ControlDataViewGridEx
             End If
             MyBase.OnKeyDown(e)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -153,7 +153,7 @@ Partial Public Class ControlDataViewGridEx
             End If
             MyBase.OnMouseDown(mouseEventArgs)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

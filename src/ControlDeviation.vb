@@ -20,7 +20,7 @@ Partial Public Class ControlDeviation
 
         'set autocompletes
         With ApplicationContext.GetForms().GetMainForm().AutoComplete
-            AutoCompleteBindings.Add(New AutoCompleteBinding(NameTextBox, .DeviationNames))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .DeviationNames))
         End With
 
         'set localised text

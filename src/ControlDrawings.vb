@@ -30,8 +30,8 @@ Public Class ControlDrawings
 
         BindAutocompleteMode(Me.ctlAutocompleteMode, Me.splSplit.Panel2)
 
-        Me.splSplit.SplitterWidth = CInt(ErrorReporter.DefaultIndex)
-        Me.splMain.SplitterWidth = CInt(ErrorReporter.DefaultIndex)
+        Me.splSplit.SplitterWidth = CInt(AppUtilities.DefaultIndex)
+        Me.splMain.SplitterWidth = CInt(AppUtilities.DefaultIndex)
     End Sub
 #End Region
 
@@ -39,8 +39,8 @@ Public Class ControlDrawings
     Public Overrides Sub LoadData(HazopData As Hazop.Data.Hazop)
 
         ' The splitter states read here are the ones SaveData writes back after a successful save.
-        ErrorReporter.ApplySplitterState(Me.splMain, AppUserSettings.InstanceSettings.DrawingsLibraryState)
-        ErrorReporter.ApplySplitterState(Me.splSplit, AppUserSettings.InstanceSettings.DrawingsState)
+        AppUtilities.ApplySplitterState(Me.splMain, AppUserSettings.InstanceSettings.DrawingsLibraryState)
+        AppUtilities.ApplySplitterState(Me.splSplit, AppUserSettings.InstanceSettings.DrawingsState)
 
         If Mode = Project.OperationModeOptions.Project Then
 
@@ -51,7 +51,7 @@ Public Class ControlDrawings
         Initialise(HazopData, Me.tvwTree)
 
         ' Clears any editor left from a previous load.
-        ErrorReporter.ClearSplitPanel2(Me.splSplit)
+        AppUtilities.ClearSplitPanel2(Me.splSplit)
 
         ' Clearing first stops a reload from duplicating nodes.
         Me.tvwTree.Nodes.Clear()
@@ -104,9 +104,9 @@ Public Class ControlDrawings
         Try
             Me.Add(NodeItem.NodeType.Node)
         Catch ex As ApplicationException
-            ErrorReporter.ShowOwnedMessage(Me, ex.Message)
+            AppUtilities.ShowOwnedMessage(Me, ex.Message)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -115,7 +115,7 @@ Public Class ControlDrawings
             ' Both links share this handler. True means up.
             Me.RecordUpDownClick((sender Is lnkRecordUp))
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -123,7 +123,7 @@ Public Class ControlDrawings
         Try
             Me.DeleteClick()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -131,7 +131,7 @@ Public Class ControlDrawings
         Try
             Me.SpellCheckClick()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -150,7 +150,7 @@ Public Class ControlDrawings
             Me.tvwTree_AfterSelect(e.Node)
             UpdateEditMenus()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -164,7 +164,7 @@ Public Class ControlDrawings
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -191,7 +191,7 @@ Public Class ControlDrawings
             Select Case NodeItem.NodeKind
                 Case Hazop.NodeItem.NodeType.Drawing
                 Dim ctlDrawing As ControlDrawing = _
-                    CType(ErrorReporter.ShowHostedControl(Me.splSplit.Panel2.Controls, _
+                    CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, _
                                              "Hazop.ControlDrawing", _
                                              Project.OperationModeOptions.None, _
                                              MustSaveRecord, _
@@ -208,7 +208,7 @@ Public Class ControlDrawings
                 Case Hazop.NodeItem.NodeType.StudyRecord
 
                     Dim ctlStudyRecords As ControlStudyRecords = _
-                        CType(ErrorReporter.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlStudyRecords", Project.OperationModeOptions.Project, MustSaveRecord, False), Hazop.ControlStudyRecords)
+                        CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlStudyRecords", Project.OperationModeOptions.Project, MustSaveRecord, False), Hazop.ControlStudyRecords)
 
                     ' ShowHostedControl sets MustSaveRecord. The Maximise handler is attached only
                     ' when it comes back True.
@@ -231,10 +231,10 @@ Public Class ControlDrawings
                                          Data.StudyRecords.SubsetMode.Normal, _
                                          Nothing)
                 Case Else
-                    ErrorReporter.ClearSplitPanel2(Me.splSplit)
+                    AppUtilities.ClearSplitPanel2(Me.splSplit)
             End Select
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -280,7 +280,7 @@ Public Class ControlDrawings
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -380,7 +380,7 @@ Public Class ControlDrawings
 
             Me.ctlLibrary.UpdateLibraryItems()
         Catch ex As ApplicationException
-            ErrorReporter.ShowOwnedMessage(Me, ex.Message)
+            AppUtilities.ShowOwnedMessage(Me, ex.Message)
         End Try
     End Sub
 
@@ -566,7 +566,7 @@ Public Class ControlDrawings
 
             Me.HazopData._formMain.ResumeLayout(True)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -578,7 +578,7 @@ Public Class ControlDrawings
         Try
             RaiseHelpRequested()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -594,7 +594,7 @@ Public Class ControlDrawings
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -80,7 +80,7 @@ Public Class ControlGridTextbox
 
             RaiseEvent KeyboardPreview(Me, e)
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -97,7 +97,7 @@ Public Class ControlGridTextbox
 
             RaiseEvent ValueChanged(Me, Me.txtText.Text)
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

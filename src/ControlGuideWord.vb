@@ -17,7 +17,7 @@ Public Class ControlGuideWord
 
         'Load auto complete bindings
         With ServiceLocator.GetForms().GetMainForm().AutoComplete
-            AutoCompleteBindings.Add(New AutoCompleteBinding(NameTextBox, .GuideWordNames))
+            AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .GuideWordNames))
         End With
 
         'Set language for controls on this panel

@@ -88,7 +88,7 @@ Public Class ControlImportTables
             End If
             ImportControl = Nothing
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -122,7 +122,7 @@ Public Class ControlImportTables
             End If
             ImportControl = Nothing
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -154,7 +154,7 @@ Public Class ControlImportTables
                 End If
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

@@ -167,7 +167,7 @@ Public Class ControlImportValues
             End If
         Catch ex As Exception
             ' Caught here, so one failing row does not end the read of the table.
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

@@ -91,7 +91,7 @@ Public Class ControlLabel
             Me.Refresh()
             MyBase.OnSizeChanged(e)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -44,8 +44,8 @@ Public Class ControlLibraryTree
             ' add standard libs
             Dim nStdRoot As TreeNode = CreateNode(tvwTree, Nothing, Nothing, Translation.TranslateText("Libraries"), NodeItem.NodeType.LibraryRoot, -1, True)
             ' Only top-level files with this extension are listed as standard libraries.
-            For Each sLib As String In mod_fileSystem.GetFiles(ErrorReporter.GetLibrariesPath(), FileIO.SearchOption.SearchTopLevelOnly, New String("*.haz-libx"))
-                CreateNode(tvwTree, nStdRoot, New Data.Library(True, ErrorReporter.GetFileNameWithoutExtension(sLib), sLib), ErrorReporter.GetFileNameWithoutExtension(sLib), NodeItem.NodeType.LibraryStandard, -1, True)
+            For Each sLib As String In mod_fileSystem.GetFiles(AppUtilities.GetLibrariesPath(), FileIO.SearchOption.SearchTopLevelOnly, New String("*.haz-libx"))
+                CreateNode(tvwTree, nStdRoot, New Data.Library(True, AppUtilities.GetFileNameWithoutExtension(sLib), sLib), AppUtilities.GetFileNameWithoutExtension(sLib), NodeItem.NodeType.LibraryStandard, -1, True)
             Next
 
             ' add browse addition
@@ -58,7 +58,7 @@ Public Class ControlLibraryTree
                 ' Standard entries are only matched against files currently in the libraries
                 ' folder. A saved standard library that is no longer there gets no node and is
                 ' dropped on the next save.
-                If Not [lib].Standard Then CreateNode(tvwTree, nBrowseRoot, New Data.Library(False, ErrorReporter.GetFileNameWithoutExtension([lib].Path), [lib].Path), ErrorReporter.GetFileNameWithoutExtension([lib].Path), NodeItem.NodeType.LibraryBrowseAdded, -1, True)
+                If Not [lib].Standard Then CreateNode(tvwTree, nBrowseRoot, New Data.Library(False, AppUtilities.GetFileNameWithoutExtension([lib].Path), [lib].Path), AppUtilities.GetFileNameWithoutExtension([lib].Path), NodeItem.NodeType.LibraryBrowseAdded, -1, True)
             Next
 
             ' check the ones checked
@@ -125,7 +125,7 @@ Public Class ControlLibraryTree
 
             RaiseEvent SelectionChanged(Me, New LibraryTreeEventArgs(m_libraries))
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -134,7 +134,7 @@ Public Class ControlLibraryTree
             AdjustRemoveButtonEnabledState()
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -228,18 +228,18 @@ Public Class ControlLibraryTree
                 TraverseNode(TraverseDirection.Down, tvwTree.Nodes(0), AddressOf LibraryFound, sFullPath)
 
                 If bLibraryFound Then
-                    ErrorReporter.ShowOwnedMessage(Me, Translation.TranslateText("The library is already in the list."))
+                    AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("The library is already in the list."))
                 Else
                     Dim mod_fileSystem As Microsoft.VisualBasic.MyServices.FileSystemProxy = My.Computer.FileSystem
 
-                    CreateNode(tvwTree, nBrowseRoot, New Data.Library(False, ErrorReporter.GetFileNameWithoutExtension(sFullPath), sFullPath), ErrorReporter.GetFileNameWithoutExtension(sFullPath), NodeItem.NodeType.LibraryBrowseAdded, -1, True)
+                    CreateNode(tvwTree, nBrowseRoot, New Data.Library(False, AppUtilities.GetFileNameWithoutExtension(sFullPath), sFullPath), AppUtilities.GetFileNameWithoutExtension(sFullPath), NodeItem.NodeType.LibraryBrowseAdded, -1, True)
                     HazopData.Modified = True
                     nBrowseRoot.Expand()
 
                 End If
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub lnkRemove_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -248,7 +248,7 @@ Public Class ControlLibraryTree
             tvwTree.SelectedNode.Remove()
             HazopData.Modified = True
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

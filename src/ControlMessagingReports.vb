@@ -130,7 +130,7 @@ Public Class ControlMessagingReports
 
         Catch ex As Exception
             ' Handles the Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
 
         End Try
     End Sub

@@ -66,7 +66,7 @@ Public Class ControlMessagingSetupCredentials
         Try
             UpdateControls()
         Catch ex As Exception
-            ErrorReporter.ReportException(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

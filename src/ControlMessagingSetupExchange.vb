@@ -83,7 +83,7 @@ Public Class ControlMessagingSetupExchange
             End If
         End If
 
-        If ErrorReporter.ValidateIntegerRange(Me.txtTimeout.Text, 0, Integer.MaxValue, Translation.TranslateText("Timeout"), error_, exchangeProviderSettings.Timeout) = False Then
+        If AppUtilities.ValidateIntegerRange(Me.txtTimeout.Text, 0, Integer.MaxValue, Translation.TranslateText("Timeout"), error_, exchangeProviderSettings.Timeout) = False Then
             GoTo fail
         End If
 
@@ -100,7 +100,7 @@ Public Class ControlMessagingSetupExchange
 
 
 fail:
-        ErrorReporter.ShowOwnedMessage(Me, error_)
+        AppUtilities.ShowOwnedMessage(Me, error_)
 
         Return False
 
@@ -112,7 +112,7 @@ fail:
             UpdateControls()
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -46,7 +46,7 @@ Partial Public Class ControlMessagingSetupType
         ' unchanged and False is returned.
         If (Not EMailAddress.IsValidEmailAddress(Me.txtSender.Text)) Then
             tErrorMessage = Translation.TranslateText("You must enter a valid email address")
-            ErrorReporter.ShowErrorMessage(Me, tErrorMessage)
+            AppUtilities.ShowOwnedMessage(Me, tErrorMessage)
             Return False
         End If
 

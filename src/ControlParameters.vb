@@ -36,14 +36,14 @@ Partial Public Class ControlParameters
 
         Me.BindAutocompleteMode(Me.ctlAutocompleteMode, Me.splSplit.Panel2)
         ' This replaces the splitter width of 9 set in the designer.
-        Me.splSplit.SplitterWidth = CInt(ErrorReporter.DefaultIndex)
-        Me.splMain.SplitterWidth = CInt(ErrorReporter.DefaultIndex)
+        Me.splSplit.SplitterWidth = CInt(AppUtilities.DefaultIndex)
+        Me.splMain.SplitterWidth = CInt(AppUtilities.DefaultIndex)
     End Sub
 
     Public Overrides Sub LoadData(ByVal HazopData As Data.Hazop)
         'Load the user settings.
-        ErrorReporter.ApplySplitterState(Me.splMain, AppUserSettings.InstanceSettings.ParametersLibraryState)
-        ErrorReporter.ApplySplitterState(Me.splSplit, AppUserSettings.InstanceSettings.ParametersState)
+        AppUtilities.ApplySplitterState(Me.splMain, AppUserSettings.InstanceSettings.ParametersLibraryState)
+        AppUtilities.ApplySplitterState(Me.splSplit, AppUserSettings.InstanceSettings.ParametersState)
 
         If Me.OperationMode = Project.OperationModeOptions.Project Then
             ' The library panel is only loaded in project mode; in library mode it is collapsed by
@@ -54,7 +54,7 @@ Partial Public Class ControlParameters
         MyBase.Initialise(HazopData, Me.tvwTree)
         ' The right panel is cleared before the tree is rebuilt, so no editor for an object from
         ' earlier data stays shown.
-        ErrorReporter.ClearSplitPanel2(Me.splSplit)
+        AppUtilities.ClearSplitPanel2(Me.splSplit)
 
         ' Clear the tree.
         Me.tvwTree.Nodes.Clear()
@@ -148,9 +148,9 @@ Partial Public Class ControlParameters
                 Me.Add(NodeItem.NodeType.GuideWord)
             End If
         Catch ex As ApplicationException
-            ErrorReporter.ShowOwnedMessage(Me, ex.Message)
+            AppUtilities.ShowOwnedMessage(Me, ex.Message)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -161,7 +161,7 @@ Partial Public Class ControlParameters
             ' up or down.
             Me.RecordUpDownClick(sender Is lnkRecordUp)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -172,7 +172,7 @@ Partial Public Class ControlParameters
             ' to do the work.
             Me.DeleteClick()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -180,7 +180,7 @@ Partial Public Class ControlParameters
         Try
             Me.SpellCheckClick()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -209,7 +209,7 @@ Partial Public Class ControlParameters
             ' Update additional control bits.
             Me.UpdateControls()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -251,7 +251,7 @@ Partial Public Class ControlParameters
             End Select
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub AddPanel(ByVal treeNodeParameter As TreeNode)
@@ -281,7 +281,7 @@ Partial Public Class ControlParameters
                         alreadyCreated = True
                     End If
 
-                    parameterControl = CType(ErrorReporter.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlParameter", Project.OperationModeOptions.Project, False, False), ControlParameter)
+                    parameterControl = CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlParameter", Project.OperationModeOptions.Project, False, False), ControlParameter)
                     parameterControl.AddMode = Me.AddMode
 
                     If alreadyCreated = False Then
@@ -295,7 +295,7 @@ Partial Public Class ControlParameters
                     parameterControl.AutoCompleteBindings.SetLevel(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case NodeItem.NodeType.GuideWord
-                    Dim guideWordControl As ControlGuideWord = CType(ErrorReporter.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlGuideWord", Project.OperationModeOptions.Project, False, False), ControlGuideWord)
+                    Dim guideWordControl As ControlGuideWord = CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlGuideWord", Project.OperationModeOptions.Project, False, False), ControlGuideWord)
                     guideWordControl.AddMode = Me.AddMode
                     guideWordControl.NodeName = Me.tvwTree.SelectedNode.Text
                     guideWordControl.LoadData(HazopData, nodeInfo.ObjectData)
@@ -303,12 +303,12 @@ Partial Public Class ControlParameters
 
                 Case Else
                     ' Clear the right hand side of the screen.
-                    ErrorReporter.ClearSplitPanel2(Me.splSplit)
+                    AppUtilities.ClearSplitPanel2(Me.splSplit)
 
             End Select
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -399,7 +399,7 @@ Partial Public Class ControlParameters
             'Update the parameter objects now that the library item has been added to the hazop.
             Me.UpdateParameterObjects()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
 
         End Try
     End Sub
@@ -521,7 +521,7 @@ Partial Public Class ControlParameters
             'Update the library.
             Me.ctlLibrary.UpdateLibraryItems()
         Catch ex As ApplicationException
-            ErrorReporter.ShowOwnedMessage(Me, ex.Message)
+            AppUtilities.ShowOwnedMessage(Me, ex.Message)
         End Try
     End Sub
 
@@ -773,7 +773,7 @@ Partial Public Class ControlParameters
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -783,7 +783,7 @@ Partial Public Class ControlParameters
         Try
             Me.RaiseHelpRequested()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -797,7 +797,7 @@ Partial Public Class ControlParameters
                 hevent.Handled = True
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -34,38 +34,38 @@ Public Class ControlPerson
         End With
         With ServiceLocator.GetForms().GetMainForm().AutoComplete
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.TitleTextBox, .Titles)))
+             (New AutoCompleteEntry(Me.TitleTextBox, .Titles)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.FirstNameTextBox, .FirstNames)))
+             (New AutoCompleteEntry(Me.FirstNameTextBox, .FirstNames)))
             ' Middle names are completed from the same list as first names.
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.MiddleNameTextBox, .FirstNames)))
+             (New AutoCompleteEntry(Me.MiddleNameTextBox, .FirstNames)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.LastNameTextBox, .LastNames)))
+             (New AutoCompleteEntry(Me.LastNameTextBox, .LastNames)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.InitialsTextBox, .Initials)))
+             (New AutoCompleteEntry(Me.InitialsTextBox, .Initials)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.JobTitleTextBox, .JobTitles)))
+             (New AutoCompleteEntry(Me.JobTitleTextBox, .JobTitles)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.Address1TextBox, .Address1)))
+             (New AutoCompleteEntry(Me.Address1TextBox, .Address1)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.Address2TextBox, .Address2)))
+             (New AutoCompleteEntry(Me.Address2TextBox, .Address2)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.Address3TextBox, .Address3)))
+             (New AutoCompleteEntry(Me.Address3TextBox, .Address3)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.Address4TextBox, .Address4)))
+             (New AutoCompleteEntry(Me.Address4TextBox, .Address4)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.Address5TextBox, .Address5)))
+             (New AutoCompleteEntry(Me.Address5TextBox, .Address5)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.PostCodeTextBox, .PostCodes)))
+             (New AutoCompleteEntry(Me.PostCodeTextBox, .PostCodes)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.TelephoneTextBox, .PhoneNumbers)))
+             (New AutoCompleteEntry(Me.TelephoneTextBox, .PhoneNumbers)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.FAXTextBox, .FAXNumbers)))
+             (New AutoCompleteEntry(Me.FAXTextBox, .FAXNumbers)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.EMailTextBox, .Emails)))
+             (New AutoCompleteEntry(Me.EMailTextBox, .Emails)))
             Me.AutoCompleteBindings.Add( _
-             (New AutoCompleteBinding(Me.CommentsTextBox, .PersonComments)))
+             (New AutoCompleteEntry(Me.CommentsTextBox, .PersonComments)))
         End With
 
         ' This runs after InitializeComponent, so every designer label exists when it is

@@ -32,8 +32,8 @@ Public Class ControlSession
         Me._objDataBindings.Add(New Hazop.DataBinding.DataBinding(New Windows.Forms.Control() {Me.CommentsTextBox}, "Comments"))
 
         With ApplicationContext.GetForms.CurrentAutoComplete.AutoComplete
-            Me.AutoCompleteBindings.Add(New AutoCompleteBinding(Me.NameTextBox, .SessionNames))
-            Me.AutoCompleteBindings.Add(New AutoCompleteBinding(Me.CommentsTextBox, .SessionComments))
+            Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.NameTextBox, .SessionNames))
+            Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.CommentsTextBox, .SessionComments))
         End With
 
         Calbezo.Reporting.Service.SetControlsLanguage(Me.Controls, True)
@@ -74,9 +74,9 @@ Public Class ControlSession
         'load companies
         '***************************
 
-        ErrorReporter.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
-        ErrorReporter.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
-        ErrorReporter.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
+        AppUtilities.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
+        AppUtilities.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
+        AppUtilities.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
 
         '****************************
         'load title
@@ -121,7 +121,7 @@ Public Class ControlSession
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' A location is a company, so choosing one adds no participant.
                     LocationIDTextBox.Tag = frm.ID
-                    ErrorReporter.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
+                    AppUtilities.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
                 End If
 
             ElseIf sender Is Me.btnSelectChairman Then
@@ -129,7 +129,7 @@ Public Class ControlSession
                 Dim frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ChairmanIDTextBox.Tag = frm.ID
-                    ErrorReporter.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
+                    AppUtilities.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
                     ' The person is added only if not already a participant of this session, so
                     ' picking the same person twice leaves one entry.
                     If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
@@ -146,7 +146,7 @@ Public Class ControlSession
                 Dim frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     SecretaryIDTextBox.Tag = frm.ID
-                    ErrorReporter.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
+                    AppUtilities.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
                     If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
                         HazopData.SessionParticipants.Add(New Data.SessionParticipant(ObjectData.ID, frm.ID))
                     End If
@@ -157,7 +157,7 @@ Public Class ControlSession
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

@@ -100,7 +100,7 @@ Partial Public Class ControlStudyRecords
             ' so that it does not reach the grid that raised the event.
             stbStatus.Items(0).Text = e.Text
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -109,7 +109,7 @@ Partial Public Class ControlStudyRecords
             ' An exception thrown by a listener is logged here and is not passed back to the grid.
             RaiseEvent Maximise(Me, e)
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -117,7 +117,7 @@ Partial Public Class ControlStudyRecords
         Try
             RaiseEvent UpdateEditMenus(Me, e)
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -180,7 +180,7 @@ Partial Public Class ControlStudyRecords
                 tipTooltip.Hide(Me)
             End If
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -224,7 +224,7 @@ Partial Public Class ControlStudyRecords
 
             End If
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -278,7 +278,7 @@ Partial Public Class ControlStudyRecords
             hevent.Handled = True
 
         Catch ex As Exception
-            ErrorReporter.LogError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -34,8 +34,8 @@ Partial Public Class ControlTask
         m_DataBindings.Add(New DataBinding.DataBinding(New Control() {StatusComboBox}, "Status", DataBinding.DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.StatusMode)))
 
         Dim autoCompleteData As AutoComplete.AutoComplete = My.Forms.FormMain.AutoComplete
-        AutoCompleteBindings.Add(New AutoCompleteBinding(NameTextBox, autoCompleteData.TaskNames))
-        AutoCompleteBindings.Add(New AutoCompleteBinding(DescriptionTextBox, autoCompleteData.TaskDescriptions))
+        AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, autoCompleteData.TaskNames))
+        AutoCompleteBindings.Add(New AutoCompleteEntry(DescriptionTextBox, autoCompleteData.TaskDescriptions))
         autoCompleteData = Nothing
 
         ' Control captions are translated before the status list is filled.
@@ -55,7 +55,7 @@ Partial Public Class ControlTask
         AutoCompleteBindings.LoadAll(True)
         ' The responsible person's ID is kept in the text box Tag as a Guid, and the shown
         ' text is looked up from it.
-        ErrorReporter.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
+        AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
         CompletionDateDateTimePicker.Format = AppUserSettings.InstanceSettings.DateFormatAsDatePickerFormat
         StartDateDateTimePicker.Format = AppUserSettings.InstanceSettings.DateFormatAsDatePickerFormat
         ' Reset after loading, so filling the controls does not count as an edit.
@@ -90,11 +90,11 @@ Partial Public Class ControlTask
             If frm.ShowDialog() = DialogResult.OK Then
                 ' The Tag is replaced only on OK; cancelling keeps the previous person.
                 ResponsiblePersonIDTextBox.Tag = frm.ID
-                ErrorReporter.SetPersonText(ResponsiblePersonIDTextBox, HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
+                AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
             End If
         Catch ex As Exception
             ' Errors from the dialog are shown here instead of leaving the click handler.
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

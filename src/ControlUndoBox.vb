@@ -107,7 +107,7 @@ Public Class ControlUndoBox
             End If
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -168,7 +168,7 @@ Public Class ControlUndoBox
 
         Catch ex As Exception
             bIgnoreAnnoyingUndoEvents = False
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -185,7 +185,7 @@ Public Class ControlUndoBox
             End If
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -229,7 +229,7 @@ Public Class ControlUndoBox
 
         Catch ex As Exception
             bIsListBoxBeingScrolled = False
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -269,7 +269,7 @@ Public Class ControlUndoBox
             End If
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

@@ -129,7 +129,7 @@ Public Class ControlValueGrid
             MyBase.OnCellValueNeeded(e)
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -149,7 +149,7 @@ Public Class ControlValueGrid
             MyBase.OnCellValuePushed(e)
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -188,7 +188,7 @@ Public Class ControlValueGrid
             MyBase.OnCellValidating(e)
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -217,7 +217,7 @@ Public Class ControlValueGrid
             MyBase.OnRowsRemoved(e)
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -246,7 +246,7 @@ Public Class ControlValueGrid
             MyBase.OnSelectionChanged(e)
 
         Catch ex As Exception
-            ErrorReporter.ReportError(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub

@@ -51,7 +51,7 @@ Public Class FormFlexnetBorrow
             OnHelpRequested(hlp)
         Catch ex As Exception
             'Display The Error Message
-            Call ErrorReporter.ErrMsgBox(ex)
+            Call AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -61,7 +61,7 @@ Public Class FormFlexnetBorrow
             hevent.Handled = True
         Catch ex As Exception
             'Display The Error Message
-            Call ErrorReporter.ErrMsgBox(ex)
+            Call AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 

@@ -189,7 +189,7 @@ Partial Public Class FormMain
                 copyUserLex = False
             End If
             If copyUserLex Then
-                fs.CopyDirectory(ErrorReporter.GetCommonUserDictionariesPath(), userLexFolder)
+                fs.CopyDirectory(AppUtilities.GetCommonUserDictionariesPath(), userLexFolder)
             End If
 
             fs = Nothing
@@ -201,7 +201,7 @@ Partial Public Class FormMain
         Catch ex As Exception
             Throw New ApplicationException( _
                 Translation.TranslateText("The Hazop+ project data directory cannot be created at the location") _
-                & vbCrLf & vbCrLf & ErrorReporter.GetMyDocumentsPath() & "." _
+                & vbCrLf & vbCrLf & AppUtilities.GetMyDocumentsPath() & "." _
                 & vbCrLf & vbCrLf & Translation.TranslateText("Reason:") _
                 & " " & ex.Message _
                 & vbCrLf & vbCrLf & Translation.TranslateText("Please re-install and then run Hazop+ in order to re-create the project data directory."))
@@ -216,7 +216,7 @@ Partial Public Class FormMain
         Try
             UpdateUndoRedoState()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -228,10 +228,10 @@ Partial Public Class FormMain
             If Not ActiveHazop._project Is Nothing AndAlso e.Project.ID = ActiveHazop._project.ID Then
                 e.Cancel = True
 
-                ErrorReporter.ShowMessage(Translation.TranslateText("The project checkout for the selected project cannot be cancelled because it is open in Hazop+"))
+                AppUtilities.ShowMessage(Translation.TranslateText("The project checkout for the selected project cannot be cancelled because it is open in Hazop+"))
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -243,7 +243,7 @@ Partial Public Class FormMain
                 _printControl.Dispose()
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -280,7 +280,7 @@ Partial Public Class FormMain
             mnuHazopEditRedo.Enabled = redoAllowed
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -370,7 +370,7 @@ Partial Public Class FormMain
         Try
             UpdateEditMenuState()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -378,7 +378,7 @@ Partial Public Class FormMain
         Try
             UpdateAddMenuState()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -393,7 +393,7 @@ Partial Public Class FormMain
         Try
             RefreshReportMenus(olbControl.Items(olbControl.SelectedIndex).Key)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -436,9 +436,9 @@ Partial Public Class FormMain
             End If
 
         Catch ex As ApplicationException
-            ErrorReporter.ShowOwnedMessage(Me, ex.Message)
+            AppUtilities.ShowOwnedMessage(Me, ex.Message)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -469,7 +469,7 @@ Partial Public Class FormMain
             tbrHazopEditPaste.Enabled = pasteEnabled
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
 
     End Sub
@@ -535,14 +535,14 @@ Partial Public Class FormMain
         EnterpriseProjectCache.DownloadBufferSize = AppUserSettings.InstanceSettings.EnterpriseDownloadBufferSize
         EnterpriseProjectCache.UploadBufferSize = AppUserSettings.InstanceSettings.EnterpriseUploadBufferSize
         EnterpriseProjectCache.LocalOperations.BackupPath _
-            = ErrorReporter.GetBackupsPath
+            = AppUtilities.GetBackupsPath
         EnterpriseProjectCache.LocalOperations.DraftsPath _
-            = ErrorReporter.GetDraftsPath
+            = AppUtilities.GetDraftsPath
         EnterpriseProjectCache.AdministrationApplicationExtension = "hazx"
         EnterpriseProjectCache.ReportingOperations.InitialDirectory _
-            = ErrorReporter.GetLocaleUserPath
+            = AppUtilities.GetLocaleUserPath
         EnterpriseProjectCache.ReportingOperations.InitialDirectory _
-            = ErrorReporter.GetLocaleEnterpriseReportsPath
+            = AppUtilities.GetLocaleEnterpriseReportsPath
 
     End Sub
 
@@ -570,7 +570,7 @@ Partial Public Class FormMain
             End If
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
             Return Nothing
         End Try
 

@@ -50,7 +50,7 @@ Public Class FormSelectEmailRecipients
             Me.ctlPersonnel.LoadData(hazop)
             UpdateButtons()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -58,7 +58,7 @@ Public Class FormSelectEmailRecipients
         Try
             UpdateButtons()
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -100,7 +100,7 @@ Public Class FormSelectEmailRecipients
                 Me.Close()
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -114,7 +114,7 @@ Public Class FormSelectEmailRecipients
                 textBox.SelectionLength = GetLastCharIndex(textBox, charIndex) - textBox.SelectionStart + 1
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -144,7 +144,7 @@ Public Class FormSelectEmailRecipients
                 End If
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -157,7 +157,7 @@ Public Class FormSelectEmailRecipients
             e.Cancel = True
             OnHelpRequested(hlpevent)
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -168,7 +168,7 @@ Public Class FormSelectEmailRecipients
             ' raised.
             hevent.Handled = True
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
 
@@ -210,7 +210,7 @@ Public Class FormSelectEmailRecipients
         Next
 
         If hasBlankEmailAddress Then
-            ErrorReporter.ShowOwnedMessage(Me, Translation.TranslateText("One or more recipients have not been added because their email addresses are blank."))
+            AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("One or more recipients have not been added because their email addresses are blank."))
         End If
     End Sub
 

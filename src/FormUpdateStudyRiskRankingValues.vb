@@ -60,7 +60,7 @@ Public Class FormUpdateStudyRiskRankingValues
                 e.Value = Me.inputValueIds(e.RowIndex).ID
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub ctlValues_CellValuePushed(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellValueEventArgs)
@@ -70,7 +70,7 @@ Public Class FormUpdateStudyRiskRankingValues
                 Me.inputValueIds(e.RowIndex).ID = CType(e.Value, Guid)
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub ctlValues_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles ctlValues.RowEnter
@@ -85,7 +85,7 @@ Public Class FormUpdateStudyRiskRankingValues
             Next
 
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -98,14 +98,14 @@ Public Class FormUpdateStudyRiskRankingValues
                 Me.Close()
             End If
         Catch ex As Exception
-            ErrorReporter.ShowExceptionDialog(ex)
+            AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
     Private Sub FormUpdateStudyRiskRankingValues_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
         ' Only btnOK_Click sets OK, and only after every value passes validation, so any other
         ' close attempt is cancelled.
         If Me.DialogResult <> Windows.Forms.DialogResult.OK Then
-            ErrorReporter.ShowMessage(Translation.TranslateText("The default risk ranking input values must be set."))
+            AppUtilities.ShowMessage(Translation.TranslateText("The default risk ranking input values must be set."))
             e.Cancel = True
         End If
     End Sub

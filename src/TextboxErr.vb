@@ -11,7 +11,7 @@ Partial Public Class TextboxErr
         'validates an int32 values and clears or sets its error
 
         'validate field
-        If ErrorReporter.ValidateIntegerRange(Me.Text, Min, Max, ValueName, ErrorText, Value) = True Then
+        If AppUtilities.ValidateIntegerRange(Me.Text, Min, Max, ValueName, ErrorText, Value) = True Then
             'value is valid
             ClearError()
             Return True
@@ -27,7 +27,7 @@ Partial Public Class TextboxErr
         'validates a double value and clears or sets its error
 
         'validate field
-        If ErrorReporter.ValidateDoubleRange(Me.Text, Min, Max, ValueName, ErrorText, Value) = True Then
+        If AppUtilities.ValidateDoubleRange(Me.Text, Min, Max, ValueName, ErrorText, Value) = True Then
             'value is valid
             ClearError()
             Return True

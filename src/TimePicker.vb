@@ -16,7 +16,7 @@ Partial Public Class TimePicker
 	Public Function ValidateDateValue(ByVal ValueName As String, ByRef ErrorText As String, ByRef Value As Date) As Boolean
 		' Validates the typed Text rather than Value, then shows or clears the error icon to
 		' match.
-		If ErrorReporter.ValidateDateTime(Me.Text, ValueName, ErrorText, Value) Then
+		If AppUtilities.ValidateDateTime(Me.Text, ValueName, ErrorText, Value) Then
 			ClearError()
 			Return True
 		Else
