@@ -89,6 +89,7 @@ Partial Public Class FormMain
                     .OriginalPath = info.Path
                     .NewReport = False
                     .Dynamic = info.Dynamic
+                    .Tag = info.Parent.Type
                 End With
 
                 Me.GetPrintControl().Print(Me, definition)
@@ -551,7 +552,7 @@ Partial Public Class FormMain
         ' SingleOrDefault throws if two catalog lists share a mode, so each mode may have at most
         ' one list. With no list, or an empty one, addedUnsaved stays False and all four print
         ' entries are disabled.
-        Dim list As ReportList = (From rl As ReportList In ReportCatalog Where rl.Mode = mode).SingleOrDefault()
+        Dim list As ReportList = (From rl As ReportList In ReportCatalog Where rl.Type = GetReportTypeOptions(mode)).SingleOrDefault()
 
         If Not list Is Nothing Then
 

@@ -36,7 +36,7 @@ Namespace Dll
         tbl.Id = objTable.Name
         tbl.Description = objTable.Description
 
-        Dim objData = objTable.SetupData(objHazop)
+        Dim objData = objTable.GetDelegates(objHazop)
 
         Dim columns As New List(Of Calbezo.Hazop.Reports.Column)
         For Each col In objData.CreateColumnsCallback(objTranslation)

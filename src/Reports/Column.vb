@@ -99,10 +99,9 @@ Namespace Reports
                     Case ReportColumnType.Guid
                         Table.Columns.Append(Me.Name, ADOX.DataTypeEnum.adGUID)
                     Case ReportColumnType.Text
-                        catalogGUID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
-                        ' Creates a Column object from this CLSID so that its name, nullability,
-                        ' type and size can be set before it is appended.
-                        Dim textColumn As ADOX.Column = Activator.CreateInstance(System.Type.GetTypeFromCLSID(catalogGUID))
+                        ' Creates a Column object so that its name, nullability, type and size can be
+                        ' set before it is appended.
+                        Dim textColumn As ADOX.Column = New ADOX.Column
                         textColumn.Name = Me.Name
                         textColumn.Attributes = ADOX.ColumnAttributesEnum.adColNullable
                         textColumn.Type = ADOX.DataTypeEnum.adVarWChar
@@ -110,10 +109,9 @@ Namespace Reports
                         textColumn.DefinedSize = 255
                         Table.Columns.Append(textColumn, ADOX.DataTypeEnum.adVarWChar, 0)
                     Case ReportColumnType.Memo
-                        catalogGUID = New System.Guid("0000061B-0000-0010-8000-00AA006D2EA4")
                         ' Memo columns are built the same way but as long text with no defined
                         ' size, so they hold values longer than 255 characters.
-                        Dim memoColumn As ADOX.Column = Activator.CreateInstance(System.Type.GetTypeFromCLSID(catalogGUID))
+                        Dim memoColumn As ADOX.Column = New ADOX.Column
                         memoColumn.Name = Me.Name
                         memoColumn.Attributes = ADOX.ColumnAttributesEnum.adColNullable
                         memoColumn.Type = ADOX.DataTypeEnum.adLongVarWChar
