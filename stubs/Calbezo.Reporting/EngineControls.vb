@@ -209,7 +209,9 @@ Namespace Calbezo.Reporting
             Dim output As ReportOutput = _engine.RunReport(definition)
             If output Is Nothing Then Return
             Dim page As New TabPage(output.Title)
-            page.Controls.Add(New PrintPreviewControl() With {.Dock = DockStyle.Fill, .Document = output.CreatePrintDocument(), .Zoom = 1})
+            Dim preview As New ReportPreview() With {.Dock = DockStyle.Fill}
+            preview.ShowReport(output)
+            page.Controls.Add(preview)
             page.Tag = output
             _tabs.TabPages.Add(page)
             _tabs.SelectedTab = page
@@ -302,6 +304,25 @@ Namespace Calbezo.Reporting
         End Sub
     End Class
 
+    ''' <summary>Shows a report's pages one below the other.</summary>
+    Public Class ReportPreview
+        Inherits Panel
+
+        Public Sub New()
+            AutoScroll = True
+            BackColor = SystemColors.AppWorkspace
+        End Sub
+
+        Public Sub ShowReport(ByVal output As ReportOutput)
+            Controls.Clear()
+            Dim y As Integer = 10
+            For Each image As Bitmap In output.RenderPages()
+                Controls.Add(New PictureBox() With {.Image = image, .SizeMode = PictureBoxSizeMode.AutoSize, .Location = New Point(10, y)})
+                y += image.Height + 10
+            Next
+        End Sub
+    End Class
+
     ''' <summary>The designer as a control, as hosted by a form of the program's own.</summary>
     Public Class ReportDesigner
         Inherits ControlReportDesigner
@@ -328,7 +349,7 @@ Namespace Calbezo.Reporting
         Public Property SaveSettings As Boolean
         Public Property SettingsKey As String
         Public ReadOnly WindowList As New ControlWindowControl()
-        Private ReadOnly _preview As New PrintPreviewControl() With {.Dock = DockStyle.Fill}
+        Private ReadOnly _preview As New ReportPreview() With {.Dock = DockStyle.Fill}
 
         Public Sub New()
             Controls.Add(_preview)
@@ -348,7 +369,7 @@ Namespace Calbezo.Reporting
         Public Sub OpenReport(ByVal fileName As String, ByVal preview As Boolean, ByVal readWrite As Boolean, ByVal title As String, ByVal addToRecentFiles As Boolean, ByVal newReport As Boolean)
             Dim design As Design = Design.Load(fileName, DataSource)
             If Not FillDatabase(design) Then Return
-            _preview.Document = ReportOutput.Run(design, DataSource).CreatePrintDocument()
+            _preview.ShowReport(ReportOutput.Run(design, DataSource))
             RaiseEvent ReportSelected(Me, New ReportSelectedEventArgs(title))
         End Sub
 

@@ -1,7 +1,7 @@
 ' Stand-in for the report design model of the maker's report library Calbezo.Reporting: a report
 ' design (column headings, query, paper), its user-code columns, and the report definition file
 ' (.haz-repx) that holds it. The file format is this stand-in's own, plain XML:
-'   <Report Title="..." Landscape="false">
+'   <Report Title="..." Landscape="false" Paper="A4|Letter">
 '     <Query Name="standard query name">optional SQL; without it the standard query's SQL is used</Query>
 '     <QueryColumn Name="..." Type="Text" />
 '     <UserCode Name="..." ID="guid" ReturnType="Formatting">code</UserCode>
@@ -69,6 +69,7 @@ Namespace Calbezo.Reporting.Reports
 
     ''' <summary>Page size and margins in inches; DrawArea is the printable part.</summary>
     Public Class Paper
+        Public Shared ReadOnly Letter As New SizeF(8.5F, 11)
         Public Landscape As Boolean
         Public PaperSize As SizeF = New SizeF(8.27F, 11.69F)
         Public Margins As New Margins(0.5F, 0.5F, 0.5F, 0.5F)
@@ -176,6 +177,7 @@ Namespace Calbezo.Reporting.Reports
             Dim d As New Design()
             d.Title = If(root.@Title, IO.Path.GetFileNameWithoutExtension(fileName))
             d.Paper.Landscape = (root.@Landscape = "true")
+            If root.@Paper = "Letter" Then d.Paper.PaperSize = Paper.Letter
             Dim q As XElement = root.Element("Query")
             If q IsNot Nothing Then
                 d.Query.Name = If(q.@Name, "")
@@ -210,6 +212,7 @@ Namespace Calbezo.Reporting.Reports
 
         Public Sub Save(ByVal fileName As String)
             Dim root As New XElement("Report", New XAttribute("Title", Title), New XAttribute("Landscape", If(Paper.Landscape, "true", "false")),
+                                     New XAttribute("Paper", If(Paper.PaperSize = Paper.Letter, "Letter", "A4")),
                                      New XElement("Query", New XAttribute("Name", Query.Name), Query.SQLQuery))
             For Each c As UserCode.QueryColumn In Query.UserCode.QueryColumns
                 root.Add(New XElement("QueryColumn", New XAttribute("Name", c.ColumnName), New XAttribute("Type", c.Type.ToString())))

@@ -258,7 +258,51 @@ Namespace Calbezo.Reporting
 
 #Region " Print "
 
-        ''' <summary>A PrintDocument that draws this output, for preview and print.</summary>
+        ''' <summary>Draws one page in hundredths of an inch from (left, top).</summary>
+        Friend Sub DrawPage(ByVal g As Graphics, ByVal page As List(Of LaidRow), ByVal first As Boolean, ByVal left As Single, ByVal top As Single)
+            Dim y As Single = top
+            Using font As New System.Drawing.Font("Arial", FontSize), bold As New System.Drawing.Font("Arial", FontSize, FontStyle.Bold), titleFont As New System.Drawing.Font("Arial", 12, FontStyle.Bold)
+                If first Then
+                    g.DrawString(Title, titleFont, Brushes.Black, left, y)
+                    y += TitleHeight * 100
+                End If
+                For Each row As LaidRow In page
+                    Dim x As Single = left
+                    For i As Integer = 0 To row.Lines.Length - 1
+                        Dim w As Single = Widths(i) * 100
+                        Dim cell As New RectangleF(x, y, w, row.Height * 100)
+                        Dim back As System.Drawing.Color = If(row.Index < 0, System.Drawing.Color.Gainsboro, Fills(row.Index)(i))
+                        If Not back.IsEmpty Then
+                            Using b As New SolidBrush(back)
+                                g.FillRectangle(b, cell)
+                            End Using
+                        End If
+                        g.DrawRectangle(Pens.Gray, cell.X, cell.Y, cell.Width, cell.Height)
+                        g.DrawString(String.Join(vbLf, row.Lines(i)), If(row.Index < 0, bold, font), Brushes.Black, New RectangleF(x + 3, y + 3, w - 6, row.Height * 100 - 3))
+                        x += w
+                    Next
+                    y += row.Height * 100
+                Next
+            End Using
+        End Sub
+
+        ''' <summary>The pages as images at 100 dots an inch, for the preview.</summary>
+        Public Function RenderPages() As List(Of Bitmap)
+            Dim images As New List(Of Bitmap)
+            Dim pages As List(Of List(Of LaidRow)) = Paginate()
+            For p As Integer = 0 To pages.Count - 1
+                Dim image As New Bitmap(CInt(Paper.Size.Width * 100), CInt(Paper.Size.Height * 100))
+                image.SetResolution(100, 100)
+                Using g As Graphics = Graphics.FromImage(image)
+                    g.Clear(System.Drawing.Color.White)
+                    DrawPage(g, pages(p), p = 0, Paper.DrawArea.Left * 100, Paper.DrawArea.Top * 100)
+                End Using
+                images.Add(image)
+            Next
+            Return images
+        End Function
+
+        ''' <summary>A PrintDocument that draws this output, for print.</summary>
         Public Function CreatePrintDocument() As PrintDocument
             Return New OutputDocument(Me)
         End Function
@@ -285,29 +329,7 @@ Namespace Calbezo.Reporting
 
             Protected Overrides Sub OnPrintPage(ByVal e As PrintPageEventArgs)
                 MyBase.OnPrintPage(e)
-                Dim g As Graphics = e.Graphics
-                Dim left As Single = e.MarginBounds.Left, y As Single = e.MarginBounds.Top
-                Using font As New System.Drawing.Font("Arial", FontSize), bold As New System.Drawing.Font("Arial", FontSize, FontStyle.Bold), title As New System.Drawing.Font("Arial", 12, FontStyle.Bold)
-                    If _page = 0 Then g.DrawString(_output.Title, title, Brushes.Black, left, y)
-                    If _page = 0 Then y += _output.TitleHeight * 100
-                    For Each row As LaidRow In _pages(_page)
-                        Dim x As Single = left
-                        For i As Integer = 0 To row.Lines.Length - 1
-                            Dim w As Single = _output.Widths(i) * 100
-                            Dim cell As New RectangleF(x, y, w, row.Height * 100)
-                            Dim back As System.Drawing.Color = If(row.Index < 0, System.Drawing.Color.Gainsboro, _output.Fills(row.Index)(i))
-                            If Not back.IsEmpty Then
-                                Using b As New SolidBrush(back)
-                                    g.FillRectangle(b, cell)
-                                End Using
-                            End If
-                            g.DrawRectangle(Pens.Gray, cell.X, cell.Y, cell.Width, cell.Height)
-                            g.DrawString(String.Join(vbLf, row.Lines(i)), If(row.Index < 0, bold, font), Brushes.Black, New RectangleF(x + 3, y + 3, w - 6, row.Height * 100 - 3))
-                            x += w
-                        Next
-                        y += row.Height * 100
-                    Next
-                End Using
+                _output.DrawPage(e.Graphics, _pages(_page), _page = 0, e.MarginBounds.Left, e.MarginBounds.Top)
                 _page += 1
                 e.HasMorePages = _page < _pages.Count
             End Sub
