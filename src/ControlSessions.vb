@@ -210,7 +210,7 @@ Public Class ControlSessions
                 Next
                 ' A single undo entry covers all removals and additions, and it is recorded even
                 ' when nothing changed.
-                Me.HazopData._undo.Add(Translation.TranslateText("Select session participants"))
+                Me.HazopData._undo.method_1(Translation.TranslateText("Select session participants"))
 
                 Me.AddSessionParticipants(Me.tvwTree.SelectedNode, session.ID)
 
@@ -316,7 +316,7 @@ Public Class ControlSessions
                     ' Add the session.
                     Me.HazopData.Sessions.Add(session)
                     ' Add this to the undo/redo store.
-                    Me.HazopData._undo.Add(Translation.TranslateText("Add session"))
+                    Me.HazopData._undo.method_1(Translation.TranslateText("Add session"))
                     ' Cause the treeview to select the new node.
                     Me.tvwTree.SelectedNode = Nothing
                     ' Add the new session to the treeview.
@@ -378,7 +378,7 @@ Public Class ControlSessions
                 ' Delete the selected object.
                 Me.HazopData.Sessions.Remove(session)
                 ' Add this to the undo/redo store.
-                Me.HazopData._undo.Add(Translation.TranslateText("Delete session"))
+                Me.HazopData._undo.method_1(Translation.TranslateText("Delete session"))
                 ' Delete the current node.
                 Me.tvwTree.SelectedNode.Remove()
                 ' When removal leaves nothing selected, no select event refreshes the detail
@@ -397,7 +397,7 @@ Public Class ControlSessions
                 ' Delete the person.
                 Me.HazopData.SessionParticipants.Delete(sessionParticipant.SessionID, sessionParticipant.PersonID)
                 ' Add this to the undo/redo store.
-                Me.HazopData._undo.Add(Translation.TranslateText("Delete session participant"))
+                Me.HazopData._undo.method_1(Translation.TranslateText("Delete session participant"))
                 ' Delete the current node.
                 Me.tvwTree.SelectedNode.Remove()
 

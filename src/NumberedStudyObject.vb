@@ -1,6 +1,8 @@
 Imports System.Collections
 Imports System.Collections.Generic
 
+Namespace Data
+
 ''' <summary>
 ''' One study item number, made of Node, Parameter, GuideWord, Deviation and Number.
 ''' </summary>
@@ -127,3 +129,4 @@ Public Class NumberedStudyObjects
     Return Text
   End Function
 End Class
+End Namespace

@@ -74,7 +74,7 @@ Public Class NodeDeviations
     ''' <summary>
     ''' Linear scan that returns the first link with both IDs, or Nothing when there is none.
     ''' </summary>
-    Public Function FindByID(ByVal NodeID As Guid, ByVal DeviationID As Guid) As NodeDeviation
+    Public Overloads Function FindByID(ByVal NodeID As Guid, ByVal DeviationID As Guid) As NodeDeviation
         For Each candidate As NodeDeviation In Me
             If candidate.DeviationID = DeviationID And candidate.NodeID = NodeID Then
                 Return candidate

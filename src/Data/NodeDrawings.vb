@@ -68,7 +68,7 @@ Public Class NodeDrawings
         Next
     End Sub
 
-    Public Function FindByID(ByVal NodeID As Guid, ByVal DrawingID As Guid) As NodeDrawing
+    Public Overloads Function FindByID(ByVal NodeID As Guid, ByVal DrawingID As Guid) As NodeDrawing
         For Each candidate As NodeDrawing In Me
             If candidate.DrawingID = DrawingID And candidate.NodeID = NodeID Then
                 Return candidate

@@ -77,7 +77,7 @@ Public Class NodeParameters
 
 	End Sub
 
-	Public Function FindByID(NodeID As Guid, ParameterID As Guid) As NodeParameter
+	Public Overloads Function FindByID(NodeID As Guid, ParameterID As Guid) As NodeParameter
 
 		For Each CurrentNodeParameter As NodeParameter In Me
 			If CurrentNodeParameter.ParameterID = ParameterID And CurrentNodeParameter.NodeID = NodeID Then

@@ -66,7 +66,7 @@ Public Class ParameterGuideWords
     ''' <summary>
     ''' Linear scan; returns the first pair matching both IDs, or Nothing.
     ''' </summary>
-    Public Function FindByID(ByVal ParameterID As Guid, ByVal GuideWordID As Guid) As ParameterGuideWord
+    Public Overloads Function FindByID(ByVal ParameterID As Guid, ByVal GuideWordID As Guid) As ParameterGuideWord
         Dim GuideWord As ParameterGuideWord
         For Each GuideWord In Me
             If (GuideWord.ParameterID = ParameterID And GuideWord.GuideWordID = GuideWordID) Then Return GuideWord

@@ -106,7 +106,7 @@ Public Class Persons
         Return New Person(CompanyID, "", "", "", MakeUniqueLastName(CompanyID, Translation.TranslateText("New Person")), ParentHazop.Setup.SetupCustomPerson)
     End Function
 
-    Public Function FindByName(ByVal CompanyID As Guid, ByVal Title As String, ByVal FirstName As String, ByVal MiddleName As String, ByVal Lastname As String) As Person
+    Public Overloads Function FindByName(ByVal CompanyID As Guid, ByVal Title As String, ByVal FirstName As String, ByVal MiddleName As String, ByVal Lastname As String) As Person
         For Each Person As Person In Me
             ' Every part must match after trimming and ignoring case; a blank part matches only a
             ' blank part. No argument may be Nothing, since each is trimmed.

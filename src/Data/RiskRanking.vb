@@ -249,10 +249,10 @@ Namespace Data
                 End If
             Else
                 'Add the field values
-                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(3), "", New Color(Drawing.Color.Tomato)))
-                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(2), "", New Color(Drawing.Color.Plum)))
-                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(1), "", New Color(Drawing.Color.Khaki)))
-                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(0), "", New Color(Drawing.Color.PaleGreen)))
+                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(3), "", New Color(System.Drawing.Color.Tomato)))
+                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(2), "", New Color(System.Drawing.Color.Plum)))
+                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(1), "", New Color(System.Drawing.Color.Khaki)))
+                Hazop.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(FieldID, InputFieldValueNames(0), "", New Color(System.Drawing.Color.PaleGreen)))
             End If
 
             'Get the field values

@@ -72,7 +72,7 @@ Namespace Data
             Next
 
         End Sub
-        Public Function FindByID(ByVal sessionParticipantID As System.Guid, ByVal roleID As System.Guid) As SessionParticipantRole
+        Public Overloads Function FindByID(ByVal sessionParticipantID As System.Guid, ByVal roleID As System.Guid) As SessionParticipantRole
             For Each sessionParticipantRole As SessionParticipantRole In Me
                 If sessionParticipantRole.SessionParticipantID = sessionParticipantID And sessionParticipantRole.RoleID = roleID Then
                     Return sessionParticipantRole
@@ -85,7 +85,7 @@ Namespace Data
         ''' True matches guid against SessionParticipantID, and False matches it against RoleID. The
         ''' result holds the same role objects, not copies.
         ''' </summary>
-        Public Function FindByID(bySessionParticipant As Boolean, ByVal guid As System.Guid) As SessionParticipantRoles
+        Public Overloads Function FindByID(bySessionParticipant As Boolean, ByVal guid As System.Guid) As SessionParticipantRoles
             Dim sessionParticipantRoles As New SessionParticipantRoles
             For Each sessionParticipantRole As SessionParticipantRole In Me
                 If bySessionParticipant Then

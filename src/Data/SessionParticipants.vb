@@ -101,7 +101,7 @@ Namespace Data
         '****************************************************************************************************
         'Find the specified object
         '****************************************************************************************************
-        Public Function FindByID(ByVal SessionID As Guid, ByVal PersonID As Guid) As SessionParticipant
+        Public Overloads Function FindByID(ByVal SessionID As Guid, ByVal PersonID As Guid) As SessionParticipant
             ' Returns the first participant matching both session and person, or Nothing if there
             ' is none.
             For Each tmpObject As SessionParticipant In Me
@@ -113,7 +113,7 @@ Namespace Data
         '****************************************************************************************************
         'Return subset of objects that match the specified ID
         '****************************************************************************************************
-        Public Function FindByID(ByVal BySession As Boolean, ByVal ID As Guid) As SessionParticipants
+        Public Overloads Function FindByID(ByVal BySession As Boolean, ByVal ID As Guid) As SessionParticipants
 
             ' Always returns a collection, which is empty when nothing matches.
             Dim tmpSubset As New SessionParticipants

@@ -101,7 +101,7 @@ Namespace Data
         ''' <summary>
         ''' Returns the first link matching both IDs, or Nothing.
         ''' </summary>
-        Public Function FindByID(ByVal StudyRecordID As Guid, ByVal ActionID As Guid) As StudyRecordAction
+        Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal ActionID As Guid) As StudyRecordAction
             For Each item As StudyRecordAction In Me
                 If item.StudyRecordID = StudyRecordID And item.ActionID = ActionID Then
                     Return item

@@ -73,7 +73,7 @@ Public Class StudyRecordCauses
         Next
     End Sub
 
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal CauseID As Guid) As StudyRecordCause
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal CauseID As Guid) As StudyRecordCause
         For Each link As StudyRecordCause In Me
             If link.StudyRecordID = StudyRecordID And link.CauseID = CauseID Then
                 Return link
@@ -169,7 +169,7 @@ Public Class StudyRecordCauses
         Return result
     End Function
 
-    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Column)
+    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Reports.Column)
         ReportColumns.Clear()
         ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
         ReportColumns.Add(New Reports.Column("StudyRecordID", translation.Translate("Study Record"), ReportColumnType.Guid, True, "Study Records", "ID"))

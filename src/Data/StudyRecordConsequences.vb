@@ -79,7 +79,7 @@ Public Class StudyRecordConsequences
         Next
     End Sub
 
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal ConsequenceID As Guid) As StudyRecordConsequence
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal ConsequenceID As Guid) As StudyRecordConsequence
         For Each link As StudyRecordConsequence In Me
             If link.StudyRecordID = StudyRecordID And link.ConsequenceID = ConsequenceID Then
                 Return link
@@ -175,7 +175,7 @@ Public Class StudyRecordConsequences
         Return result
     End Function
 
-    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Column)
+    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Reports.Column)
         ReportColumns.Clear()
         ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
         ReportColumns.Add(New Reports.Column("StudyRecordID", translation.Translate("Study Record"), ReportColumnType.Guid, True, _

@@ -71,7 +71,7 @@ Public Class StudyRecordDeviationDetails
         Next
     End Sub
     ' find a StudyRecordDeviationDetail by its ID
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal DeviationDetailID As Guid) As StudyRecordDeviationDetail
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal DeviationDetailID As Guid) As StudyRecordDeviationDetail
         ' Returns the first link matching both IDs, or Nothing when the pair is not linked.
         For Each FindByIDStudyRecordDeviationDetail As StudyRecordDeviationDetail In Me
             If FindByIDStudyRecordDeviationDetail.StudyRecordID = StudyRecordID And FindByIDStudyRecordDeviationDetail.DeviationDetailID = DeviationDetailID Then

@@ -117,7 +117,7 @@ Public Class StudyRecordSafeguards
     ''' <param name="StudyRecordID">Study record ID for matching against objects in the collection</param>
     ''' <param name="SafeguardID">Safeguard ID for matching against objects in the collection</param>
     ''' <returns>Reference to the found object, or nothing</returns>
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal SafeguardID As Guid) As StudyRecordSafeguard
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal SafeguardID As Guid) As StudyRecordSafeguard
 
         Dim StudyRecordSafeguard As StudyRecordSafeguard
 
