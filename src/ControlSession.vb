@@ -101,7 +101,7 @@ Public Class ControlSession
 
         If MyBase.SaveData() Then
             ' Participant roles are saved only after the base save succeeds.
-            Me.HazopData.SessionParticipantRoles.Save(Me.HazopData, DirectCast(Me.ObjectData, Data.Session))
+            Me.HazopData.SessionParticipantRoles.EnsureSessionRoles(Me.HazopData, DirectCast(Me.ObjectData, Data.Session))
             Return True
         End If
 

@@ -44,7 +44,7 @@ Public Class DeviationDetails
       CountError = 0
       For Each StudyRecordDeviationDetail In Me.ParentHazop.StudyRecordDeviationDetails
         If StudyRecordDeviationDetail.DeviationDetailID = DeviationDetail.ID Then
-          Message = AppendSummaryLine(Message, Translation.TranslateText("Cannot delete Deviation Detail, in use by Study Record") & " " & Me.ParentHazop.StudyRecords.FindByID(StudyRecordDeviationDetail.StudyRecordID).Label(Me.ParentHazop) & ".", CountError)
+          Message = AppUtilities.AppendSummaryLine(Message, Translation.TranslateText("Cannot delete Deviation Detail, in use by Study Record") & " " & Me.ParentHazop.StudyRecords.FindByID(StudyRecordDeviationDetail.StudyRecordID).Label(Me.ParentHazop) & ".", CountError)
         End If
       Next
 
@@ -211,7 +211,7 @@ Public Class Deviations
       CountError = 0
       For Each StudyRecord In Me.ParentHazop.StudyRecords
         If StudyRecord.DeviationID = Deviation.ID Then
-          Message = AppendSummaryLine(Message, Translation.TranslateText("Cannot delete Deviation, in use by Study Record") & ": " & StudyRecord.Label(Me.ParentHazop) & ".", CountError)
+          Message = AppUtilities.AppendSummaryLine(Message, Translation.TranslateText("Cannot delete Deviation, in use by Study Record") & ": " & StudyRecord.Label(Me.ParentHazop) & ".", CountError)
         End If
       Next
 
@@ -303,7 +303,7 @@ Public Class Deviations
       Case 0 'ID
         Return "{" & DeviationRow.ID.ToString & "}"
       Case 1 'Name
-        Return ToDbValueOrNull(DeviationRow.Name)
+        Return AppUtilities.ToDbValueOrNull(DeviationRow.Name)
       Case 2 'Number
         ' RowIndex 0 reports Number 1.
         Return RowIndex + 1

@@ -107,7 +107,7 @@ Public Class Drawings
       CountError = 0
       For Each NodeDrawing In Me.ParentHazop.NodeDrawings
         If NodeDrawing.DrawingID = Drawing.ID Then
-          Message = AppendSummaryLine(Message, Translation.TranslateText("Cannot delete drawing, in use by Node") & ": " & Me.ParentHazop.Nodes.FindByID(NodeDrawing.NodeID).Name & ".", CountError)
+          Message = AppUtilities.AppendSummaryLine(Message, Translation.TranslateText("Cannot delete drawing, in use by Node") & ": " & Me.ParentHazop.Nodes.FindByID(NodeDrawing.NodeID).Name & ".", CountError)
         End If
       Next
 
@@ -198,15 +198,15 @@ Public Class Drawings
         ' The ID is written as text wrapped in braces.
         Return "{" & DrawingRow.ID.ToString & "}"
       Case 1 'Name
-        Return ToDbValueOrNull(DrawingRow.Name)
+        Return AppUtilities.ToDbValueOrNull(DrawingRow.Name)
       Case 2 'Revision Number
         Return DrawingRow.RevisionNumber
       Case 3 'Revision Date
         Return DrawingRow.RevisionDate
       Case 4 'Description
-        Return ToDbValueOrNull(DrawingRow.Description)
+        Return AppUtilities.ToDbValueOrNull(DrawingRow.Description)
       Case 5 'Drawing File
-        Return ToDbValueOrNull(DrawingRow.DrawingFile)
+        Return AppUtilities.ToDbValueOrNull(DrawingRow.DrawingFile)
 
       Case Else
         ' Custom fields are numbered from 1 after the six fixed columns, so FieldIndex 6 gives 6 -

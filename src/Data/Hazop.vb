@@ -140,7 +140,7 @@ Public Class Hazop
 		Setup.SetupRoles.ParentHazop = Me
 		' Roles are linked and read before EnsureAllSessionRoles. That call receives the study
 		' directly, since the collection links are set only afterwards.
-		Setup.SetupRoles.PostRead()
+		Setup.SetupRoles.EnsureBuiltinRoles()
 
 		SessionParticipantRoles.EnsureAllSessionRoles(Me)
 

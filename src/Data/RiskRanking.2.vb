@@ -637,11 +637,11 @@ Namespace Data
             Dim Session As Session = CType(HazopData.Sessions.FindByID(Me.SessionID), Session)
 
             If (Me.PersonID = Session.ChairmanID) And (Me.PersonID = Session.SecretaryID) Then
-                Return HazopData.Setup.SetupRoles.ChairmanName & " & " & HazopData.Setup.SetupRoles.SecretaryName & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
+                Return HazopData.Setup.SetupRoles.GetChairmanName() & " & " & HazopData.Setup.SetupRoles.GetSecretaryName() & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
             ElseIf Me.PersonID = Session.ChairmanID Then
-                Return HazopData.Setup.SetupRoles.ChairmanName & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
+                Return HazopData.Setup.SetupRoles.GetChairmanName() & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
             ElseIf Me.PersonID = Session.SecretaryID Then
-                Return HazopData.Setup.SetupRoles.SecretaryName & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
+                Return HazopData.Setup.SetupRoles.GetSecretaryName() & ": " & HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
             End If
             Return HazopData.Persons.FindByID(Me.PersonID).Label(HazopData)
         End Function

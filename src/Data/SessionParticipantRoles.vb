@@ -156,7 +156,7 @@ Namespace Data
         Friend Sub EnsureSessionRoles(hazop As Hazop, session As Session)
             Dim sessionParticipantChairman As SessionParticipant = hazop.SessionParticipants.FindByID(session.ID, session.ChairmanID)
             Dim sessionParticipantSecretary As SessionParticipant = hazop.SessionParticipants.FindByID(session.ID, session.SecretaryID)
-            Dim sql = From sessionParticipantRole As SessionParticipantRole In hazop.SessionParticipantRoles Join sessionParticipant As SessionParticipant In hazop.SessionParticipants On sessionParticipantRole.SessionParticipantID Equals sessionParticipant.ID Where (sessionParticipantRole.RoleID = hazop.Setup.SetupRoles.GetSecretaryRoleID Or sessionParticipantRole.RoleID = hazop.Setup.SetupRoles.GetChairmanRoleID) And sessionParticipant.SessionID = session.ID
+            Dim sql = From sessionParticipantRole As SessionParticipantRole In hazop.SessionParticipantRoles Join sessionParticipant As SessionParticipant In hazop.SessionParticipants On sessionParticipantRole.SessionParticipantID Equals sessionParticipant.ID Where (sessionParticipantRole.RoleID = hazop.Setup.SetupRoles.GetSecretaryId Or sessionParticipantRole.RoleID = hazop.Setup.SetupRoles.GetChairmanId) And sessionParticipant.SessionID = session.ID
             ' Walks backwards so removing an entry does not shift the indexes still to be visited.
             For n As Integer = hazop.SessionParticipantRoles.Count - 1 To 0 Step -1
                 ' The query is deferred, so it runs again on every pass and sees the entries

@@ -305,7 +305,7 @@ Public Class Setup
     ' by one only. The order must match GetFieldDefinitionIdColumns.
     Select Case intProperty
       Case 0 : Return intIndex
-      Case Else : Return Hazop.Setup.SetupStudyGrid.CustomColumns.GetFieldLabel(Translation, intIndex, intProperty - 1)
+      Case Else : Return Hazop.Setup.SetupStudyGrid.CustomColumns.GetColumnHeading(Translation, intIndex, intProperty - 1)
     End Select
   End Function
 

@@ -198,6 +198,15 @@ Namespace Data
         End Sub
 
         ''' <summary>
+        ''' Called after a study is read: sets the initial display indices and adds any missing default format.
+        ''' </summary>
+        Public Sub PostRead()
+            SetInitialDisplayIndices()
+            If CellFormats.GetDefaultCellFormat() Is Nothing Then CellFormats.Add(New GridCellFormat(GridCellFormat.FormatType.DefaultCell))
+            If CellFormats.GetDefaultColumnHeadingFormat() Is Nothing Then CellFormats.Add(New GridCellFormat(GridCellFormat.FormatType.DefaultColumnHeading))
+        End Sub
+
+        ''' <summary>
         ''' The list items carry the enum values, so the selected item's value can be assigned to
         ''' ReportLineSpacing.
         ''' </summary>
