@@ -10,6 +10,10 @@ Namespace Data
 
         Public Color As Color
 
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
         Public Sub New(ByVal ParentID As Guid, ByVal Name As String, ByVal Description As String, ByVal Color As Color)
             Me.Color = Color
             Me.ParentID = ParentID
