@@ -471,7 +471,7 @@ Public Class Actions
         Dim record As Data.StudyRecord
         For Each record In records
             If nodeList.FindByID(record.NodeID) Is Nothing Then
-                nodeList.Add(ParentHazop.Nodes.FindByID(record.NodeID))
+                nodeList.Add(CType(ParentHazop.Nodes.FindByID(record.NodeID), Data.Node))
             End If
         Next
         Dim nodeItem As Data.Node

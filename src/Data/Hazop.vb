@@ -187,7 +187,7 @@ Public Class Hazop
 
 		'   Check column widths have been set for all tables
 		For Each reportTable As Table In TableList.GetTableList(translator)
-			reportTable.CreateColumns(Me).CreateColumnsCallback.Invoke(translator)
+			reportTable.GetDelegates(Me).CreateColumnsCallback.Invoke(translator)
 		Next
 
 		' Runs only after all links and report columns are in place.

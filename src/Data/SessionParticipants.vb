@@ -156,10 +156,10 @@ Namespace Data
             ' must stay in step with the FieldIndex cases in SetDatabaseValue.
             ReportColumns.Clear()
 
-            ReportColumns.Add(New Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
-            ReportColumns.Add(New Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
-            ReportColumns.Add(New Column("PersonID", translation.Translate("Person"), ReportColumnType.Guid, True, "Persons", "ID"))
-            ReportColumns.Add(New Column("Roles", translation.Translate("Roles"), ReportColumnType.Text, False))
+            ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
+            ReportColumns.Add(New Reports.Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
+            ReportColumns.Add(New Reports.Column("PersonID", translation.Translate("Person"), ReportColumnType.Guid, True, "Persons", "ID"))
+            ReportColumns.Add(New Reports.Column("Roles", translation.Translate("Roles"), ReportColumnType.Text, False))
 
             Return ReportColumns
 

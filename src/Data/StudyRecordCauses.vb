@@ -209,7 +209,7 @@ Public Class StudyRecordCauses
         If ParentHazop.Setup.SetupStudyGrid.CauseNumberingMode = SetupStudyGrid.NumberingModeOptions.Deviation Then
             ' The record must be in ParentHazop.StudyRecords, because its node and deviation or
             ' parameter and guide word pick the records that share one sequence.
-            With ParentHazop.StudyRecords.FindByID(StudyRecordID)
+            With CType(ParentHazop.StudyRecords.FindByID(StudyRecordID), StudyRecord)
                 Dim subsetRecords As StudyRecords
                 If ParentHazop.Setup.SetupDeviations.UseParameterGuideWords Then
                     subsetRecords = ParentHazop.StudyRecords.GetSubset(Guid.Empty, .NodeID, .ParameterID, .GuideWordID, StudyRecords.SubsetMode.Normal, Nothing)

@@ -216,7 +216,7 @@ Public Class StudyRecordConsequences
         If ParentHazop.Setup.SetupStudyGrid.ConsequenceNumberingMode = SetupStudyGrid.NumberingModeOptions.Deviation Then
             ' The record must be in ParentHazop.StudyRecords, because its node and deviation or
             ' parameter and guide word select the records that share one sequence.
-            With ParentHazop.StudyRecords.FindByID(StudyRecordID)
+            With CType(ParentHazop.StudyRecords.FindByID(StudyRecordID), StudyRecord)
                 Dim subsetRecords As StudyRecords
                 If ParentHazop.Setup.SetupDeviations.UseParameterGuideWords Then
                     subsetRecords = ParentHazop.StudyRecords.GetSubset(Guid.Empty, .NodeID, .ParameterID, .GuideWordID, StudyRecords.SubsetMode.Normal, Nothing)

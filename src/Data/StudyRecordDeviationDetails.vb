@@ -240,7 +240,7 @@ Public Class StudyRecordDeviationDetails
             Dim SubsetStudyRecords As StudyRecords
             Dim DeviationDetail As StudyRecordDeviationDetail
             'As the deviation is the same for all SubsetStudyRecords, we can take the first.
-            StudyRecord = ParentHazop.StudyRecords.FindByID(StudyRecordID)
+            StudyRecord = CType(ParentHazop.StudyRecords.FindByID(StudyRecordID), StudyRecord)
             If ParentHazop.Setup.SetupDeviations.UseParameterGuideWords Then
                 SubsetStudyRecords = ParentHazop.StudyRecords.GetSubset(Guid.Empty, StudyRecord.NodeID, StudyRecord.ParameterID, StudyRecord.GuideWordID, StudyRecords.SubsetMode.Normal, Nothing)
             Else

@@ -111,7 +111,7 @@ Public Class StudyRecordExFind
         'output fields
         If Not HazopData.RiskRankings.IsOutputField("Safety Ranking") Is Nothing Then
             If Not SafetyRanking Is Nothing Then
-                CustomFieldValue = HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid))
+                CustomFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)), RiskRankingMatrixValue)
                 SafetyRanking = HazopData.RiskRankingOutputFieldValues.FindByID(CustomFieldValue.OutputFieldValueID).Name
             Else
                 SafetyRanking = ""
@@ -120,7 +120,7 @@ Public Class StudyRecordExFind
 
         If Not HazopData.RiskRankings.IsOutputField("Cost Ranking") Is Nothing Then
             If Not CostRanking Is Nothing Then
-                OutputFieldValue = HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid))
+                OutputFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)), RiskRankingMatrixValue)
                 CostRanking = HazopData.RiskRankingOutputFieldValues.FindByID(OutputFieldValue.OutputFieldValueID).Name
             Else
                 CostRanking = ""

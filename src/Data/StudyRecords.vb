@@ -172,7 +172,7 @@ Public Class StudyRecords : Inherits ObjectBaseCollection
     ''' Counterpart for deviation-based records: records with a ParameterID are skipped. The filters
     ''' and SubsetMode behave as in the other overload.
     ''' </summary>
-    Public Function GetSubset(ByVal SessionID As Guid, ByVal NodeID As Guid, ByVal DeviationID As Guid, Optional ByVal SubsetMode As SubsetMode = SubsetMode.Normal, Optional ByVal SubsetID As GuidEx = Nothing)
+    Public Function GetSubset(ByVal SessionID As Guid, ByVal NodeID As Guid, ByVal DeviationID As Guid, Optional ByVal SubsetMode As SubsetMode = SubsetMode.Normal, Optional ByVal SubsetID As GuidEx = Nothing) As StudyRecords
 
       'returns a collection which is a subset of the full collection
       Dim subset As New StudyRecords
@@ -261,25 +261,25 @@ Public Class StudyRecords : Inherits ObjectBaseCollection
 
       ReportColumns.Clear()
 
-      ReportColumns.Add(New Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
-      ReportColumns.Add(New Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
-      ReportColumns.Add(New Column("NodeID", translation.Translate("Node"), ReportColumnType.Guid, True, "Nodes", "ID"))
-      ReportColumns.Add(New Column("ParameterID", translation.Translate("Parameter"), ReportColumnType.Guid, True, "Parameters", "ID"))
-      ReportColumns.Add(New Column("GuideWordID", translation.Translate("Guide Word"), ReportColumnType.Guid, True, "Guide Words", "ID"))
-      ReportColumns.Add(New Column("DeviationID", translation.Translate("Deviation"), ReportColumnType.Guid, True, "Deviations", "ID"))
-      ReportColumns.Add(New Column("Number", translation.Translate("Number"), ReportColumnType.Int, False))
-      ReportColumns.Add(New Column("Severity", translation.Translate("Severity"), ReportColumnType.Text, False))
-      ReportColumns.Add(New Column("Likelihood", translation.Translate("Likelihood"), ReportColumnType.Text, False))
-      ReportColumns.Add(New Column("Comments", translation.Translate("Comments"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Safety Ranking", translation.Translate("Safety Ranking"), ReportColumnType.Text, False))
-      ReportColumns.Add(New Column("Cost Ranking", translation.Translate("Cost Ranking"), ReportColumnType.Text, False))
-      ReportColumns.Add(New Column("Deviation Details", translation.Translate("Deviation Details"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Causes", translation.Translate("Causes"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Consequences", translation.Translate("Consequences"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Safeguards", translation.Translate("Safeguards"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Actions", translation.Translate("Actions"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Actions (Numbered)", translation.Translate("Actions (Numbered)"), ReportColumnType.Memo, False))
-      ReportColumns.Add(New Column("Record Number", translation.Translate("Record Number"), ReportColumnType.Int, False))
+      ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
+      ReportColumns.Add(New Reports.Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
+      ReportColumns.Add(New Reports.Column("NodeID", translation.Translate("Node"), ReportColumnType.Guid, True, "Nodes", "ID"))
+      ReportColumns.Add(New Reports.Column("ParameterID", translation.Translate("Parameter"), ReportColumnType.Guid, True, "Parameters", "ID"))
+      ReportColumns.Add(New Reports.Column("GuideWordID", translation.Translate("Guide Word"), ReportColumnType.Guid, True, "Guide Words", "ID"))
+      ReportColumns.Add(New Reports.Column("DeviationID", translation.Translate("Deviation"), ReportColumnType.Guid, True, "Deviations", "ID"))
+      ReportColumns.Add(New Reports.Column("Number", translation.Translate("Number"), ReportColumnType.Int, False))
+      ReportColumns.Add(New Reports.Column("Severity", translation.Translate("Severity"), ReportColumnType.Text, False))
+      ReportColumns.Add(New Reports.Column("Likelihood", translation.Translate("Likelihood"), ReportColumnType.Text, False))
+      ReportColumns.Add(New Reports.Column("Comments", translation.Translate("Comments"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Safety Ranking", translation.Translate("Safety Ranking"), ReportColumnType.Text, False))
+      ReportColumns.Add(New Reports.Column("Cost Ranking", translation.Translate("Cost Ranking"), ReportColumnType.Text, False))
+      ReportColumns.Add(New Reports.Column("Deviation Details", translation.Translate("Deviation Details"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Causes", translation.Translate("Causes"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Consequences", translation.Translate("Consequences"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Safeguards", translation.Translate("Safeguards"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Actions", translation.Translate("Actions"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Actions (Numbered)", translation.Translate("Actions (Numbered)"), ReportColumnType.Memo, False))
+      ReportColumns.Add(New Reports.Column("Record Number", translation.Translate("Record Number"), ReportColumnType.Int, False))
 
       Return ReportColumns
 
