@@ -92,13 +92,13 @@ Public Class ControlMessaging
         Dim myControl As ISettingsPage
         If eControl = MessagingSection.Setup Then
             'load the sub control into the panel
-            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlSetupMessaging", Project.OperationModeOptions.None, False, False), ISettingsPage)
+            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlSetupMessaging", Project.OperationModeOptions.Project, False, False), ISettingsPage)
         ElseIf eControl = MessagingSection.Actions Then
             'load the sub control into the panel
-            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlMessagingActions", Project.OperationModeOptions.None, False, False), ISettingsPage)
+            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlMessagingActions", Project.OperationModeOptions.Project, False, False), ISettingsPage)
         ElseIf eControl = MessagingSection.Reports Then
             'load the sub control into the panel
-            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlMessagingReports", Project.OperationModeOptions.None, False, False), ISettingsPage)
+            myControl = CType(AppUtilities.ShowHostedControl(pnlControls.Controls, "Hazop.ControlMessagingReports", Project.OperationModeOptions.Project, False, False), ISettingsPage)
         End If
 
         'controls

@@ -182,7 +182,7 @@ Public Class ControlSession
 
             ' Date and time are checked together; this session itself is passed in so its own
             ' start time does not count as a clash.
-            If HazopData.Sessions.IsTimeInUse(Me.DatePicker, Me.TimePicker, Me.ObjectData, Translation.TranslateText("The session start time must be unique."), False) Then
+            If HazopData.Sessions.ValidateStartTime(Me.DatePicker, Me.TimePicker, Me.ObjectData, Translation.TranslateText("The session start time must be unique."), False) Then
                 Me.IsValidData = False
             End If
 

@@ -139,7 +139,7 @@ Partial Public Class FormProjectWizard
             Dim created As Boolean = False
             ' The first page is always loaded from SettingKeysSetup. The deviation mode is not yet
             ' chosen here, and index 0 is the same in both arrays.
-            AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysSetup(_activeControlIndex), Project.OperationModeOptions.View, created, True)
+            AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysSetup(_activeControlIndex), Project.OperationModeOptions.Project, created, True)
             LoadControl()
             lblText.Text = Message
 
@@ -188,10 +188,10 @@ Partial Public Class FormProjectWizard
                             ' parameters or deviations.
                             If _data.Setup.SetupDeviations.UseParameterGuideWords Then
                                 created = False
-                                ctrl = AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysSetup(_activeControlIndex), Project.OperationModeOptions.View, created, True)
+                                ctrl = AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysSetup(_activeControlIndex), Project.OperationModeOptions.Project, created, True)
                             Else
                                 created = False
-                                ctrl = AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysDeviations(_activeControlIndex), Project.OperationModeOptions.View, created, True)
+                                ctrl = AppUtilities.ShowHostedControl(pnlMain.Controls, SettingKeysDeviations(_activeControlIndex), Project.OperationModeOptions.Project, created, True)
                             End If
                             LoadControl()
                         Finally

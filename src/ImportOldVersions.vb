@@ -863,20 +863,20 @@ Public Class ImportOldVersions
                         If CustomField.Visible Then
                             Select Case CustomField.Type
                                 Case Hazop.Data.CustomFieldType.MultiLineText
-                                    Action.Item(CustomField.Index) = AppUtilities.GetStringByName(.DataReader, CustomField.Label)
+                                    Action.CustomField(CustomField.Index) = AppUtilities.GetStringByName(.DataReader, CustomField.Label)
                                 Case Hazop.Data.CustomFieldType.DateTime
-                                    Action.Item(CustomField.Index) = AppUtilities.GetDateTimeByName(.DataReader, CustomField.Label)
+                                    Action.CustomField(CustomField.Index) = AppUtilities.GetDateTimeByName(.DataReader, CustomField.Label)
                                 Case Hazop.Data.CustomFieldType.FloatNumber
                                     Try
-                                        Action.Item(CustomField.Index) = AppUtilities.GetDoubleByName(.DataReader, CustomField.Label)
+                                        Action.CustomField(CustomField.Index) = AppUtilities.GetDoubleByName(.DataReader, CustomField.Label)
                                     Catch ex As System.InvalidCastException
-                                        Action.Item(CustomField.Index) = 0.0
+                                        Action.CustomField(CustomField.Index) = 0.0
                                     End Try
                                 Case Hazop.Data.CustomFieldType.IntegerNumber
                                     Try
-                                        Action.Item(CustomField.Index) = AppUtilities.GetInt32ByName(.DataReader, CustomField.Label)
+                                        Action.CustomField(CustomField.Index) = AppUtilities.GetInt32ByName(.DataReader, CustomField.Label)
                                     Catch ex As System.InvalidCastException
-                                        Action.Item(CustomField.Index) = 0
+                                        Action.CustomField(CustomField.Index) = 0
                                     End Try
                             End Select
                         End If
@@ -937,20 +937,20 @@ Public Class ImportOldVersions
                         If CustomField.Visible Then
                             Select Case CustomField.Type
                                 Case Hazop.Data.CustomFieldType.MultiLineText
-                                    Task.Item(CustomField.Index) = AppUtilities.GetStringByName(.DataReader, CustomField.Label)
+                                    Task.CustomField(CustomField.Index) = AppUtilities.GetStringByName(.DataReader, CustomField.Label)
                                 Case Hazop.Data.CustomFieldType.DateTime
-                                    Task.Item(CustomField.Index) = AppUtilities.GetDateTimeByName(.DataReader, CustomField.Label)
+                                    Task.CustomField(CustomField.Index) = AppUtilities.GetDateTimeByName(.DataReader, CustomField.Label)
                                 Case Hazop.Data.CustomFieldType.FloatNumber
                                     Try
-                                        Task.Item(CustomField.Index) = AppUtilities.GetDoubleByName(.DataReader, CustomField.Label)
+                                        Task.CustomField(CustomField.Index) = AppUtilities.GetDoubleByName(.DataReader, CustomField.Label)
                                     Catch ex As System.InvalidCastException
-                                        Task.Item(CustomField.Index) = 0.0
+                                        Task.CustomField(CustomField.Index) = 0.0
                                     End Try
                                 Case Hazop.Data.CustomFieldType.IntegerNumber
                                     Try
-                                        Task.Item(CustomField.Index) = AppUtilities.GetInt32ByName(.DataReader, CustomField.Label)
+                                        Task.CustomField(CustomField.Index) = AppUtilities.GetInt32ByName(.DataReader, CustomField.Label)
                                     Catch ex As System.InvalidCastException
-                                        Task.Item(CustomField.Index) = 0
+                                        Task.CustomField(CustomField.Index) = 0
                                     End Try
                             End Select
                         End If
@@ -1025,31 +1025,31 @@ Public Class ImportOldVersions
         ' ImportVersion2_Study_UpdateRiskRanking.
         If inputField Is Nothing And outputField Is Nothing Then
             If customField.Type = Hazop.Data.CustomFieldType.MultiLineText Then
-                studyRecord.Item(customField.Index) = AppUtilities.GetStringByName(dataReader.DataReader, customField.Label)
+                studyRecord.CustomField(customField.Index) = AppUtilities.GetStringByName(dataReader.DataReader, customField.Label)
             ElseIf customField.Type = Hazop.Data.CustomFieldType.FloatNumber Then
                 Try
-                    studyRecord.Item(customField.Index) = AppUtilities.GetDoubleByName(dataReader.DataReader, customField.Label)
+                    studyRecord.CustomField(customField.Index) = AppUtilities.GetDoubleByName(dataReader.DataReader, customField.Label)
                 Catch ex As System.InvalidCastException
-                    studyRecord.Item(customField.Index) = 0.0
+                    studyRecord.CustomField(customField.Index) = 0.0
                 End Try
             ElseIf customField.Type = Hazop.Data.CustomFieldType.IntegerNumber Then
                 Try
-                    studyRecord.Item(customField.Index) = AppUtilities.GetInt32ByName(dataReader.DataReader, customField.Label)
+                    studyRecord.CustomField(customField.Index) = AppUtilities.GetInt32ByName(dataReader.DataReader, customField.Label)
                 Catch ex As System.InvalidCastException
-                    studyRecord.Item(customField.Index) = 0
+                    studyRecord.CustomField(customField.Index) = 0
                 End Try
             ElseIf customField.Type = Hazop.Data.CustomFieldType.DateTime Then
                 Try
-                    studyRecord.Item(customField.Index) = AppUtilities.GetDateTimeByName(dataReader.DataReader, customField.Label)
+                    studyRecord.CustomField(customField.Index) = AppUtilities.GetDateTimeByName(dataReader.DataReader, customField.Label)
                 Catch ex As System.InvalidCastException
                     ' An unreadable date becomes the current time, not a blank.
-                    studyRecord.Item(customField.Index) = DateTime.Now
+                    studyRecord.CustomField(customField.Index) = DateTime.Now
                 End Try
             End If
 
         ElseIf inputField IsNot Nothing Then
             Dim Value1 As Guid = Data.RiskRankingInputFieldValues.GetSubset(inputField.ID).FindByName(AppUtilities.GetStringByName(dataReader.DataReader, customField.Label)).ID
-            studyRecord.Item(customField.Index) = Value1
+            studyRecord.CustomField(customField.Index) = Value1
         End If
     End Sub
 End Class

@@ -95,6 +95,10 @@ Public Class DataBinding
         ValidateControlType()
     End Sub
 
+    Public Sub New(control As Control, propertyName As String)
+        Me.New(New Control() {control}, propertyName)
+    End Sub
+
     Public Sub New(control As Control(), propertyName As String, controlType As ControlTypeOptions, custom As Boolean)
         Me.Control = control
         Me.PropertyName = propertyName
