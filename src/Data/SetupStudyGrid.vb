@@ -198,12 +198,11 @@ Namespace Data
         End Sub
 
         ''' <summary>
-        ''' Called after a study is read: sets the initial display indices and adds any missing default format.
+        ''' Called after a study is read or created. The default formats come from PostCreate and are
+        ''' stored with the study.
         ''' </summary>
         Public Sub PostRead()
             SetInitialDisplayIndices()
-            If CellFormats.GetDefaultCellFormat() Is Nothing Then CellFormats.Add(New GridCellFormat(GridCellFormat.FormatType.DefaultCell))
-            If CellFormats.GetDefaultColumnHeadingFormat() Is Nothing Then CellFormats.Add(New GridCellFormat(GridCellFormat.FormatType.DefaultColumnHeading))
         End Sub
 
         ''' <summary>
