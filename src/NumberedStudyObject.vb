@@ -31,35 +31,17 @@ Public Class SortNumberedStudyObject
     Object1 = x
     Object2 = y
     With Object1
-      ' With parameters and guide words, only Node, Parameter, GuideWord and Number are compared.
-      ' Without them, only Node, Deviation and Number are compared.
+      ' With parameters and guide words, Node, Parameter, GuideWord and Number are compared in turn.
+      ' Without them, Node, Deviation and Number are compared in turn.
       If _UseParameterGuideWords Then
-        If .Node < Object2.Node Or _
-           .Parameter < Object2.Parameter Or _
-           .GuideWord < Object2.GuideWord Or _
-           .Number < Object2.Number Then
-          Return -1
-        ElseIf .Node > Object2.Node Or _
-               .Parameter > Object2.Parameter Or _
-               .GuideWord > Object2.GuideWord Or _
-               .Number > Object2.Number Then
-          Return 1
-        Else
-          Return 0
-        End If
+        If .Node <> Object2.Node Then Return .Node.CompareTo(Object2.Node)
+        If .Parameter <> Object2.Parameter Then Return .Parameter.CompareTo(Object2.Parameter)
+        If .GuideWord <> Object2.GuideWord Then Return .GuideWord.CompareTo(Object2.GuideWord)
       Else
-        If .Node < Object2.Node And _
-           .Deviation < Object2.Deviation And _
-           .Number < Object2.Number Then
-          Return -1
-        ElseIf .Node > Object2.Node And _
-               .Deviation > Object2.Deviation And _
-               .Number > Object2.Number Then
-          Return 1
-        Else
-          Return 0
-        End If
+        If .Node <> Object2.Node Then Return .Node.CompareTo(Object2.Node)
+        If .Deviation <> Object2.Deviation Then Return .Deviation.CompareTo(Object2.Deviation)
       End If
+      Return .Number.CompareTo(Object2.Number)
     End With
   End Function
 End Class
