@@ -43,6 +43,25 @@ Public Class CollectionColumn
     Private mColumns As List(Of CollectionColumnChildColumn)
     Friend _controlStudyCollectionEditor As ControlStudyCollectionEditor
 
+    ''' <summary>
+    ''' Sub-columns as the editor's inner grid lays them out: number and name, and for actions
+    ''' also date, person and priority.
+    ''' </summary>
+    Public Sub New(ByVal Type As CollectionType)
+        MyBase.New(New CollectionCell)
+        Me.Type = Type
+        Me.Margins = New Reporting.Margins(0, 0, 0, 0)
+        mColumns = New List(Of CollectionColumnChildColumn)
+        mColumns.Add(New CollectionColumnChildColumn(CollectionColumnChildColumn.ColumnType.NumberColumn, CollectionColumnChildColumn.SizeModeType.Auto, 0, 25))
+        mColumns.Add(New CollectionColumnChildColumn(CollectionColumnChildColumn.ColumnType.GuidColumn, CollectionColumnChildColumn.SizeModeType.Fill, 120, 100))
+        If Type = CollectionType.Actions Then
+            mColumns.Add(New CollectionColumnChildColumn(CollectionColumnChildColumn.ColumnType.DateColumn, CollectionColumnChildColumn.SizeModeType.Auto, 0, 80))
+            mColumns.Add(New CollectionColumnChildColumn(CollectionColumnChildColumn.ColumnType.PersonColumn, CollectionColumnChildColumn.SizeModeType.None, 120, 80))
+            mColumns.Add(New CollectionColumnChildColumn(CollectionColumnChildColumn.ColumnType.PriorityColumn, CollectionColumnChildColumn.SizeModeType.Auto, 0, 30))
+        End If
+        _controlStudyCollectionEditor = New ControlStudyCollectionEditor
+    End Sub
+
     Public Overrides Property CellTemplate() As System.Windows.Forms.DataGridViewCell
         Get
             Return MyBase.CellTemplate

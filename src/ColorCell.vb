@@ -17,7 +17,7 @@ Public Class ColorCell
         MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         ' The cast holds because the grid creates the editing control from the type given by
         ' EditType.
-        Dim ctl As DataGridColorEditingControl = CType(DataGridView.EditingControl, DataGridColorEditingControl)
+        Dim ctl As ControlColorCellEditor = CType(DataGridView.EditingControl, ControlColorCellEditor)
         ctl.Color = CType(Me.Value, Color)
 
     End Sub
@@ -25,7 +25,7 @@ Public Class ColorCell
 
     Public Overrides ReadOnly Property EditType() As Type
         Get
-            Return GetType(DataGridColorEditingControl)
+            Return GetType(ControlColorCellEditor)
         End Get
     End Property
 

@@ -17,7 +17,7 @@ Partial Public Class ControlAnalysisSummaryDetail
         'Load the module and force it to re-initialise
         Me.HazopData = HazopData
         ' Runs before the grid is sized from AnalysisSummary.Count.
-        Me.HazopData.AnalysisSummary.Clear(New Translation())
+        Me.HazopData.AnalysisSummary.BuildSummaryLines(New Translation())
 
         ' Cleared first so a reload replaces the rows instead of adding to them.
         ctlGrid.Rows.Clear()

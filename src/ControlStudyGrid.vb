@@ -1313,7 +1313,7 @@ Partial Public Class ControlStudyGrid
     Private Sub GetCellValue(ByVal columnTag As ColumnTag, ByVal studyCustomColumns As StudyCustomColumns, ByVal fieldNumber As Integer, ByVal e As DataGridViewCellValueEventArgs)
         Dim value As Object = Nothing
 
-        value = mStudyRecords.Item(e.RowIndex).Item(fieldNumber)
+        value = mStudyRecords.Item(e.RowIndex).CustomField(fieldNumber)
         Dim customField As CustomField
 
         If columnTag._kind = ColumnTag.ColumnKind.Custom Then
@@ -1369,7 +1369,7 @@ Partial Public Class ControlStudyGrid
 
             value = e.Value
         End If
-        mStudyRecords.Item(e.RowIndex).Item(fieldNumber) = value
+        mStudyRecords.Item(e.RowIndex).CustomField(fieldNumber) = value
 
     End Sub
 

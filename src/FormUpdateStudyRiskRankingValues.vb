@@ -93,7 +93,7 @@ Public Class FormUpdateStudyRiskRankingValues
             If Not Me.ValidateValues() Then
             Else
                 ' If this throws, DialogResult stays unset and the dialog remains open.
-                Me.currentHazop.StudyRecords.SetMissingRiskRankingValues(selectedRiskRankings, inputFields, inputValueIds)
+                Me.currentHazop.StudyRecords.ApplyRiskRankings(selectedRiskRankings, inputFields, inputValueIds)
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             End If

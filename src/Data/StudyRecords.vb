@@ -608,7 +608,7 @@ Public Class StudyRecords : Inherits ObjectBaseCollection
 
 #Region " Risk Rankings "
 
-    Private Sub UpdateAllRiskRankingValues()
+    Friend Sub UpdateAllRiskRankingValues()
 
     End Sub
 
