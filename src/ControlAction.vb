@@ -14,14 +14,14 @@ Partial Public Class ControlAction
 
         ' Add any initialization after the InitializeComponent() call.
         actionBindings = New DataBindings
-        actionBindings.Add(New DataBinding(New Control() {NameTextBox}, "Name"))
-        actionBindings.Add(New DataBinding(New Control() {CommentsTextBox}, "Comments"))
-        actionBindings.Add(New DataBinding(New Control() {CompletionDateDateTimePicker}, "CompletionDate", DataBinding.ControlTypeOptions.DateValue, False))
-        actionBindings.Add(New DataBinding(New Control() {ResponsiblePersonIDTextBox}, "ResponsiblePersonID", DataBinding.ControlTypeOptions.IDValue, False))
-        actionBindings.Add(New DataBinding(New Control() {StatusComboBox}, "Status", DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.StatusMode)))
-        actionBindings.Add(New DataBinding(New Control() {PriorityComboBox}, "Priority", DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.PriorityMode)))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {CommentsTextBox}, "Comments"))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {CompletionDateDateTimePicker}, "CompletionDate", DataBinding.DataBinding.ControlTypeOptions.DateValue, False))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {ResponsiblePersonIDTextBox}, "ResponsiblePersonID", DataBinding.DataBinding.ControlTypeOptions.IDValue, False))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {StatusComboBox}, "Status", DataBinding.DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.StatusMode)))
+        actionBindings.Add(New DataBinding.DataBinding(New Control() {PriorityComboBox}, "Priority", DataBinding.DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.PriorityMode)))
 
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .ActionNames))
             AutoCompleteBindings.Add(New AutoCompleteEntry(CommentsTextBox, .ActionComments))
         End With

@@ -154,7 +154,7 @@ Public Class ControlCompanies
             ' nothing is selected.
             Select Case objNode.NodeKind
                 Case NodeItem.NodeType.Company
-                    Dim ctlCompany As ControlCompany = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlCompany", Project.OperationModeOptions.Normal, False, False), ControlCompany)
+                    Dim ctlCompany As ControlCompany = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlCompany", Project.OperationModeOptions.Project, False, False), ControlCompany)
                     ' AddMode is True only while Add is creating the node, so a freshly added
                     ' entry opens its panel in add mode.
                     ctlCompany.AddMode = AddMode
@@ -162,19 +162,19 @@ Public Class ControlCompanies
                     ctlCompany.LoadData(HazopData, objNode.ObjectData)
                     ctlCompany.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Person
-                    Dim ctlPerson As ControlPerson = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlPerson", Project.OperationModeOptions.Normal, False, False), ControlPerson)
+                    Dim ctlPerson As ControlPerson = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlPerson", Project.OperationModeOptions.Project, False, False), ControlPerson)
                     ctlPerson.AddMode = AddMode
                     ctlPerson.NodeName = tvwTree.SelectedNode.Text
                     ctlPerson.LoadData(HazopData, objNode.ObjectData)
                     ctlPerson.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Action
-                    Dim cAction As ControlAction = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlAction", Project.OperationModeOptions.Normal, False, False), ControlAction)
+                    Dim cAction As ControlAction = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlAction", Project.OperationModeOptions.Project, False, False), ControlAction)
                     cAction.DisableResponsiblePerson = True
                     cAction.NodeName = tvwTree.SelectedNode.Text
                     cAction.LoadData(HazopData, objNode.ObjectData)
                     cAction.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Task
-                    Dim ctlTask As ControlTask = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlTask", Project.OperationModeOptions.Normal, False, False), ControlTask)
+                    Dim ctlTask As ControlTask = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlTask", Project.OperationModeOptions.Project, False, False), ControlTask)
                     ctlTask.DisableResponsiblePerson = True
                     ctlTask.NodeName = tvwTree.SelectedNode.Text
                     ctlTask.LoadData(HazopData, objNode.ObjectData)

@@ -15,19 +15,19 @@ Public Class ControlCompany
         InitializeComponent()
 
         companyDataBindings = New DataBinding.DataBindings
-        companyDataBindings.Add(New DataBinding.DataBinding(NameTextBox, "Name"))
-        companyDataBindings.Add(New DataBinding.DataBinding(Address1TextBox, "Address1"))
-        companyDataBindings.Add(New DataBinding.DataBinding(Address2TextBox, "Address2"))
-        companyDataBindings.Add(New DataBinding.DataBinding(Address3TextBox, "Address3"))
-        companyDataBindings.Add(New DataBinding.DataBinding(Address4TextBox, "Address4"))
-        companyDataBindings.Add(New DataBinding.DataBinding(Address5TextBox, "Address5"))
-        companyDataBindings.Add(New DataBinding.DataBinding(PostCodeTextBox, "PostCode"))
-        companyDataBindings.Add(New DataBinding.DataBinding(TelephoneTextBox, "Telephone"))
-        companyDataBindings.Add(New DataBinding.DataBinding(FAXTextBox, "FAX"))
-        companyDataBindings.Add(New DataBinding.DataBinding(CommentsTextBox, "Comments"))
+        companyDataBindings.Add(New DataBinding.DataBinding({NameTextBox}, "Name"))
+        companyDataBindings.Add(New DataBinding.DataBinding({Address1TextBox}, "Address1"))
+        companyDataBindings.Add(New DataBinding.DataBinding({Address2TextBox}, "Address2"))
+        companyDataBindings.Add(New DataBinding.DataBinding({Address3TextBox}, "Address3"))
+        companyDataBindings.Add(New DataBinding.DataBinding({Address4TextBox}, "Address4"))
+        companyDataBindings.Add(New DataBinding.DataBinding({Address5TextBox}, "Address5"))
+        companyDataBindings.Add(New DataBinding.DataBinding({PostCodeTextBox}, "PostCode"))
+        companyDataBindings.Add(New DataBinding.DataBinding({TelephoneTextBox}, "Telephone"))
+        companyDataBindings.Add(New DataBinding.DataBinding({FAXTextBox}, "FAX"))
+        companyDataBindings.Add(New DataBinding.DataBinding({CommentsTextBox}, "Comments"))
 
         ' Suggestion lists are held by MainForm and shared with other controls.
-        With My.Forms.MainForm.AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .CompanyNames))
             AutoCompleteBindings.Add(New AutoCompleteEntry(Address1TextBox, .Address1))
             AutoCompleteBindings.Add(New AutoCompleteEntry(Address2TextBox, .Address2))

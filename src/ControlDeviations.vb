@@ -563,7 +563,7 @@ Public Partial Class ControlDeviations
 
                 ' The pasted copy gets a unique name, so pasting into the same project never
                 ' duplicates a name.
-                newDeviation.Name = Me.HazopData.Deviations.GetUniqueName(newDeviation.Name)
+                newDeviation.Name = Me.HazopData.Deviations.MakeUniqueName(newDeviation.Name)
 
                 Me.HazopData.Deviations.Add(newDeviation)
 

@@ -253,10 +253,10 @@ Public Class ControlDrawing
             If DrawingFileTextBox.Text.Trim <> "" AndAlso Not .FileExists(DrawingFileTextBox.Text) Then
 
                 'see if the file exists in the last known project location
-                If HazopData._formMain.Project.GetProjectFolder() <> "" Then
+                If HazopData._formMain.Project.GetProjectDirectory() <> "" Then
                     ' Only the file name is kept. For example, "C:\Old\P1.dwg" with project folder
                     ' "D:\Proj" becomes "D:\Proj\P1.dwg".
-                    Dim fileName As String = .CombinePath(HazopData._formMain.Project.GetProjectFolder(), .GetFileInfo(DrawingFileTextBox.Text).Name)
+                    Dim fileName As String = .CombinePath(HazopData._formMain.Project.GetProjectDirectory(), .GetFileInfo(DrawingFileTextBox.Text).Name)
                     If .FileExists(fileName) Then
                         DrawingFileTextBox.Text = fileName
                         Call LoadPictureBox()

@@ -193,7 +193,7 @@ Public Class ControlDrawings
                 Dim ctlDrawing As ControlDrawing = _
                     CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, _
                                              "Hazop.ControlDrawing", _
-                                             Project.OperationModeOptions.None, _
+                                             Project.OperationModeOptions.Project, _
                                              MustSaveRecord, _
                                              False), _
                           Hazop.ControlDrawing)

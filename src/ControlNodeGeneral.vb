@@ -137,7 +137,7 @@ Public Class ControlNodeGeneral
         ElseIf sender Is btnAdd Then
 
             ' Display the drawing selection form
-            Dim selectForm As New FormSelectDrawing(Me.HazopData, Me.HazopData.NodeDrawings.GetSubset(Data.NodeDrawings.Mode.OnlyNodeAndNodeParentDrawingID, Me.ObjectData.ID).GetDrawingIDs)
+            Dim selectForm As New FormSelectDrawing(Me.HazopData, Me.HazopData.NodeDrawings.GetSubset(Data.NodeDrawings.Mode.ByNode, Me.ObjectData.ID).GetDrawingIDs)
             If selectForm.ShowDialog() = DialogResult.OK Then
 
                 With CType(Me.ObjectData, Data.Node)
@@ -198,7 +198,7 @@ Public Class ControlNodeGeneral
 
         Me.lvwDrawings.Items.Clear()
 
-        For Each NodeDrawing As Data.NodeDrawing In Me.HazopData.NodeDrawings.GetSubset(Data.NodeDrawings.Mode.OnlyNodeAndNodeParentDrawingID, Me.ObjectData.ID)
+        For Each NodeDrawing As Data.NodeDrawing In Me.HazopData.NodeDrawings.GetSubset(Data.NodeDrawings.Mode.ByNode, Me.ObjectData.ID)
 
             Dim lvi As ListViewItem
 

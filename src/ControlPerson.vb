@@ -13,26 +13,26 @@ Public Class ControlPerson
 
         Me.personBindings = New DataBindings
         With Me.personBindings
-            .Add(New DataBinding({Me.TitleTextBox}, "Title"))
-            .Add(New DataBinding({Me.FirstNameTextBox}, "FirstName"))
-            .Add(New DataBinding({Me.MiddleNameTextBox}, "MiddleName"))
+            .Add(New DataBinding.DataBinding({Me.TitleTextBox}, "Title"))
+            .Add(New DataBinding.DataBinding({Me.FirstNameTextBox}, "FirstName"))
+            .Add(New DataBinding.DataBinding({Me.MiddleNameTextBox}, "MiddleName"))
             ' The property is spelt "Lastname", as on Data.Person. The binding string must match
             ' that spelling.
-            .Add(New DataBinding({Me.LastNameTextBox}, "Lastname"))
-            .Add(New DataBinding({Me.InitialsTextBox}, "Initials"))
-            .Add(New DataBinding({Me.JobTitleTextBox}, "JobTitle"))
-            .Add(New DataBinding({Me.Address1TextBox}, "Address1"))
-            .Add(New DataBinding({Me.Address2TextBox}, "Address2"))
-            .Add(New DataBinding({Me.Address3TextBox}, "Address3"))
-            .Add(New DataBinding({Me.Address4TextBox}, "Address4"))
-            .Add(New DataBinding({Me.Address5TextBox}, "Address5"))
-            .Add(New DataBinding({Me.PostCodeTextBox}, "PostCode"))
-            .Add(New DataBinding({Me.TelephoneTextBox}, "Telephone"))
-            .Add(New DataBinding({Me.FAXTextBox}, "FAX"))
-            .Add(New DataBinding({Me.EMailTextBox}, "EMail"))
-            .Add(New DataBinding({Me.CommentsTextBox}, "Comments"))
+            .Add(New DataBinding.DataBinding({Me.LastNameTextBox}, "Lastname"))
+            .Add(New DataBinding.DataBinding({Me.InitialsTextBox}, "Initials"))
+            .Add(New DataBinding.DataBinding({Me.JobTitleTextBox}, "JobTitle"))
+            .Add(New DataBinding.DataBinding({Me.Address1TextBox}, "Address1"))
+            .Add(New DataBinding.DataBinding({Me.Address2TextBox}, "Address2"))
+            .Add(New DataBinding.DataBinding({Me.Address3TextBox}, "Address3"))
+            .Add(New DataBinding.DataBinding({Me.Address4TextBox}, "Address4"))
+            .Add(New DataBinding.DataBinding({Me.Address5TextBox}, "Address5"))
+            .Add(New DataBinding.DataBinding({Me.PostCodeTextBox}, "PostCode"))
+            .Add(New DataBinding.DataBinding({Me.TelephoneTextBox}, "Telephone"))
+            .Add(New DataBinding.DataBinding({Me.FAXTextBox}, "FAX"))
+            .Add(New DataBinding.DataBinding({Me.EMailTextBox}, "EMail"))
+            .Add(New DataBinding.DataBinding({Me.CommentsTextBox}, "Comments"))
         End With
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             Me.AutoCompleteBindings.Add( _
              (New AutoCompleteEntry(Me.TitleTextBox, .Titles)))
             Me.AutoCompleteBindings.Add( _

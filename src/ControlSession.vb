@@ -31,7 +31,7 @@ Public Class ControlSession
         Me._objDataBindings.Add(New Hazop.DataBinding.DataBinding(New Windows.Forms.Control() {Me.SecretaryIDTextBox}, "SecretaryID", DataBinding.DataBinding.ControlTypeOptions.IDValue, False))
         Me._objDataBindings.Add(New Hazop.DataBinding.DataBinding(New Windows.Forms.Control() {Me.CommentsTextBox}, "Comments"))
 
-        With ApplicationContext.GetForms.CurrentAutoComplete.AutoComplete
+        With My.Forms.FormMain.AutoComplete
             Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.NameTextBox, .SessionNames))
             Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.CommentsTextBox, .SessionComments))
         End With
@@ -101,7 +101,7 @@ Public Class ControlSession
 
         If MyBase.SaveData() Then
             ' Participant roles are saved only after the base save succeeds.
-            Me.HazopData.SessionParticipantRoles.Save(Me.HazopData, DirectCast(Me.ObjectData, Data.Session))
+            Me.HazopData.SessionParticipantRoles.EnsureSessionRoles(Me.HazopData, DirectCast(Me.ObjectData, Data.Session))
             Return True
         End If
 
@@ -182,7 +182,7 @@ Public Class ControlSession
 
             ' Date and time are checked together; this session itself is passed in so its own
             ' start time does not count as a clash.
-            If HazopData.Sessions.IsTimeInUse(Me.DatePicker, Me.TimePicker, Me.ObjectData, Translation.TranslateText("The session start time must be unique."), False) Then
+            If HazopData.Sessions.ValidateStartTime(Me.DatePicker, Me.TimePicker, Me.ObjectData, Translation.TranslateText("The session start time must be unique."), False) Then
                 Me.IsValidData = False
             End If
 

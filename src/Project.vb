@@ -15,6 +15,8 @@ Public Class Project
 		Project
 		Library
 		Template
+		' Pages hosted by the project wizard.
+		View
 	End Enum
 
 	Public Event UndoUpdate(ByVal sender As Object, ByVal e As EventArgs)

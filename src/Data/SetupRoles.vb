@@ -237,6 +237,17 @@ Namespace Data
             Return value
         End Function
 
+        ''' <summary>
+        ''' Caption for the session screen, e.g. "Chairman:".
+        ''' </summary>
+        Friend Function GetChairmanLabel() As String
+            Return GetChairmanName() & ":"
+        End Function
+
+        Friend Function GetSecretaryLabel() As String
+            Return GetSecretaryName() & ":"
+        End Function
+
         Friend Function GetChairmanId() As Guid
             ' Single throws unless exactly one Chairman role exists.
             Return (From item As Role In Me Where item.Mode = Role.ModeOptions.Chairman).Single.ID
