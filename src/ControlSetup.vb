@@ -504,6 +504,75 @@ Public Class ControlSetup
 
     End Function
 
+    ''' <summary>
+    ''' Builds the setup tree: a custom field group for every record kind and for the study custom
+    ''' columns, the study and action sheet settings with the default cell formats, and the
+    ''' personnel roles. The delegates of each group come from the collection holding its records.
+    ''' </summary>
+    Private Sub AddTextNode()
+
+        tvwTree.BeginUpdate()
+        tvwTree.Nodes.Clear()
+
+        Dim CustomFieldsNode As TreeNode = AddDataNode(Nothing, TreeNodeData.TreeItemKind.CustomFields, TreeNodeData.TreeItemKind.CustomFields, 0, Nothing, Nothing, Nothing, Nothing)
+        Dim SheetsNode As TreeNode = AddDataNode(Nothing, TreeNodeData.TreeItemKind.StudyAndActionSheets, TreeNodeData.TreeItemKind.StudyAndActionSheets, 0, Nothing, Nothing, Nothing, Nothing)
+        Dim PersonnelNode As TreeNode = AddDataNode(Nothing, TreeNodeData.TreeItemKind.Personnel, TreeNodeData.TreeItemKind.Personnel, 0, Nothing, Nothing, Nothing, Nothing)
+
+        With HazopData
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Summary, AddressOf .Summary.CheckColumnName, AddressOf .Summary.GetRowLimit, AddressOf .Summary.SetDefaultValue, AddressOf .Summary.ReadCustomField)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Company, .Companies)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Person, .Persons)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Session, .Sessions)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Drawing, .Drawings)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Node, .Nodes)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Parameter, .Parameters)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.GuideWord, .GuideWords)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Deviation, .Deviations)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.DeviationDetail, .DeviationDetails)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Cause, .Causes)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Consequence, .Consequences)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Safeguard, .Safeguards)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Action, .Actions)
+            AddCustomFieldNodes(CustomFieldsNode, TreeNodeData.TreeItemKind.Task, .Tasks)
+
+            AddDataNode(SheetsNode, TreeNodeData.TreeItemKind.Deviations, TreeNodeData.TreeItemKind.Deviations, 0, Nothing, Nothing, Nothing, Nothing)
+            AddDataNode(SheetsNode, TreeNodeData.TreeItemKind.StudySheet, TreeNodeData.TreeItemKind.StudySheet, 0, Nothing, Nothing, Nothing, Nothing)
+            AddDataNode(SheetsNode, TreeNodeData.TreeItemKind.StudyNumberingModes, TreeNodeData.TreeItemKind.StudyNumberingModes, 0, Nothing, Nothing, Nothing, Nothing)
+            AddCustomFieldNodes(SheetsNode, TreeNodeData.TreeItemKind.CustomColumns, .StudyRecords)
+            AddDataNode(SheetsNode, TreeNodeData.TreeItemKind.ActionsSheet, TreeNodeData.TreeItemKind.ActionsSheet, 0, Nothing, Nothing, Nothing, Nothing)
+            Dim FormatsNode As TreeNode = AddDataNode(SheetsNode, TreeNodeData.TreeItemKind.GridCellFormats, TreeNodeData.TreeItemKind.GridCellFormats, 0, Nothing, Nothing, Nothing, Nothing)
+            AddDataNode(FormatsNode, TreeNodeData.TreeItemKind.DefaultCellFormat, TreeNodeData.TreeItemKind.DefaultCellFormat, 0, Nothing, Nothing, Nothing, Nothing, .Setup.SetupStudyGrid.CellFormats.GetDefaultCellFormat())
+            AddDataNode(FormatsNode, TreeNodeData.TreeItemKind.DefaultColumnHeadingFormat, TreeNodeData.TreeItemKind.DefaultColumnHeadingFormat, 0, Nothing, Nothing, Nothing, Nothing, .Setup.SetupStudyGrid.CellFormats.GetDefaultColumnHeadingFormat())
+        End With
+
+        AddDataNode(PersonnelNode, TreeNodeData.TreeItemKind.Roles, TreeNodeData.TreeItemKind.Roles, 0, Nothing, Nothing, Nothing, Nothing)
+
+        CustomFieldsNode.Expand()
+        SheetsNode.Expand()
+        PersonnelNode.Expand()
+        tvwTree.EndUpdate()
+
+    End Sub
+
+    Private Sub AddCustomFieldNodes(ByVal parentNode As TreeNode, ByVal eListItem As TreeNodeData.TreeItemKind, ByVal Collection As Data.ObjectBaseCollection)
+
+        AddCustomFieldNodes(parentNode, eListItem, AddressOf Collection.ColumnNameExists, AddressOf Collection.GetRowLimit, AddressOf Collection.SetCustomValueForAll, AddressOf Collection.ValidateCustomFieldValues)
+
+    End Sub
+
+    ''' <summary>
+    ''' The group node carries the delegates; one child node per custom field, numbered from 1.
+    ''' </summary>
+    Private Sub AddCustomFieldNodes(ByVal parentNode As TreeNode, ByVal eListItem As TreeNodeData.TreeItemKind, ByVal NewCheckColumnNameDelegate As Data.ObjectBaseCollection.DelegateCheckColumnName, ByVal NewRowLimitDelegate As Data.ObjectBaseCollection.DelegateGetRowLimit, ByVal NewSetDefaultValueDelegate As Data.ObjectBaseCollection.DelegateSetDefaultValue, ByVal NewCheckLimitsDelegate As Data.ObjectBaseCollection.DelegateChecklimits)
+
+        Dim GroupNode As TreeNode = AddDataNode(parentNode, eListItem, eListItem, 0, NewCheckColumnNameDelegate, NewRowLimitDelegate, NewSetDefaultValueDelegate, NewCheckLimitsDelegate)
+
+        For Index As Integer = 1 To GetDefinitionProvider(GroupNode).GetCustomFields().Count
+            AddDataNode(GroupNode, eListItem, TreeNodeData.TreeItemKind.CustomField, Index, Nothing, Nothing, Nothing, Nothing)
+        Next
+
+    End Sub
+
     Private Function GetCustomField(ByVal node As TreeNode) As Data.CustomField
 
         ' returns custom field assoicated with the tree node
