@@ -289,7 +289,7 @@ Public Class ControlBase
                         ControlPersonSelect = CType(CustomControl.BoundControl, Hazop.ControlPersonSelect)
                         ' The person control gets its current ID directly from the object before
                         ' its binding is added.
-                        ControlPersonSelect.PersonID = CType(ObjectBaseCustom.Item(CustomControl.BoundCustomField.Index), Guid)
+                        ControlPersonSelect.PersonID = CType(ObjectBaseCustom.CustomField(CustomControl.BoundCustomField.Index), Guid)
                         DataBindings.Add(New DataBinding.DataBinding(New System.Windows.Forms.Control() {CustomControl.BoundControl}, "CustomField" & CustomControl.BoundCustomField.Index.ToString, DataBinding.DataBinding.ControlTypeOptions.PersonnelIDValue, True))
 
                 End Select

@@ -186,7 +186,7 @@ Partial Public Class ControlLibraryParameters
                 Else
                     lvwItem.SubItems.Add(Translation.TranslateText("In project"))
                     lvwItem.ForeColor = System.Drawing.SystemColors.GrayText
-                    lvwItem.Font = New Drawing.Font(lvwItem.Font, System.Drawing.FontStyle.Italic)
+                    lvwItem.Font = New System.Drawing.Font(lvwItem.Font, System.Drawing.FontStyle.Italic)
                     ' A missing Tag marks the row as not addable.
                     lvwItem.Tag = Nothing
                 End If
@@ -202,7 +202,7 @@ Partial Public Class ControlLibraryParameters
                 Else
                     lvwItem.SubItems.Add(Translation.TranslateText("In project"))
                     lvwItem.ForeColor = System.Drawing.SystemColors.GrayText
-                    lvwItem.Font = New Drawing.Font(lvwItem.Font, System.Drawing.FontStyle.Italic)
+                    lvwItem.Font = New System.Drawing.Font(lvwItem.Font, System.Drawing.FontStyle.Italic)
                     lvwItem.Tag = Nothing
                 End If
                 Me.lvwGuideWords.Items.Add(lvwItem)

@@ -207,7 +207,7 @@ Public Class ControlLibrarySelection
                     Else
                         lst.SubItems.Add(Translation.TranslateText("In project"))
                         lst.ForeColor = SystemColors.GrayText
-                        lst.Font = New Font(lst.Font, FontStyle.Italic)
+                        lst.Font = New System.Drawing.Font(lst.Font, FontStyle.Italic)
                         lst.Tag = Nothing
                     End If
                     lvwSelection.Items.Add(lst)

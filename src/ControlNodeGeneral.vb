@@ -11,9 +11,9 @@ Public Class ControlNodeGeneral
 
         ' Set up data bindings
         nodeBindings = New DataBinding.DataBindings
-        nodeBindings.Add(New DataBinding.DataBinding(Me.NameTextBox, "Name"))
-        nodeBindings.Add(New DataBinding.DataBinding(Me.DescriptionTextBox, "Description"))
-        nodeBindings.Add(New DataBinding.DataBinding(Me.DesignIntentTextBox, "DesignIntent"))
+        nodeBindings.Add(New DataBinding.DataBinding({Me.NameTextBox}, "Name"))
+        nodeBindings.Add(New DataBinding.DataBinding({Me.DescriptionTextBox}, "Description"))
+        nodeBindings.Add(New DataBinding.DataBinding({Me.DesignIntentTextBox}, "DesignIntent"))
 
         ' Set up auto-complete
         With My.Forms.FormMain.AutoComplete
@@ -54,7 +54,7 @@ Public Class ControlNodeGeneral
         nodeBindings.Load(ObjectData)
 
         ' Set auto-complete dictionary
-        Me.AutoCompleteBindings.LoadData(True)
+        Me.AutoCompleteBindings.ApplyAutoComplete(True)
 
         Me.PopulateDrawings()
         Me.ButtonEnable()
