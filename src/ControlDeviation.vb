@@ -19,7 +19,7 @@ Partial Public Class ControlDeviation
         mDataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
         'set autocompletes
-        With ApplicationContext.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .DeviationNames))
         End With
 
@@ -47,7 +47,7 @@ Partial Public Class ControlDeviation
         ' into the controls.
         mDataBindings.Load(ObjectData)
 
-        AutoCompleteBindings.CheckControlDelegates(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         'set focus
         If MyBase.AddMode Then
