@@ -36,7 +36,7 @@ Public Class ControlImportColumns
         MyBase.LoadData(HazopData, ObjectData)
         ' One row per mapping; the row index is the mapping index read in
         ' ctlTables_CellValueNeeded.
-        For Each item In obj.Mappings
+        For Each item In obj.Mappings.TableMaps
             ctlTables.Rows.Add()
         Next
         ' Selecting the first row raises SelectionChanged, which fills the column grid.
@@ -58,7 +58,7 @@ Public Class ControlImportColumns
     Private Sub ctlTables_CellValueNeeded(sender As Object, e As DataGridViewCellValueEventArgs)
         Try
             Dim controlObject As ImportControl = ObjectData
-            Dim tableMap As TableMap = controlObject.Mappings(e.RowIndex)
+            Dim tableMap As TableMap = controlObject.Mappings.TableMaps(e.RowIndex)
             e.Value = tableMap.SourceName & " -> " & tableMap.ApplicationName
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
@@ -80,7 +80,7 @@ Public Class ControlImportColumns
                 ctlColumns.Rows.Clear()
                 If ctlTables.SelectedRows.Count > 0 Then
                     _selectedRowIndex = ctlTables.SelectedRows(0).Index
-                    _tableMap = controlObject.Mappings(_selectedRowIndex)
+                    _tableMap = controlObject.Mappings.TableMaps(_selectedRowIndex)
 
                     Dim appColumn As DataGridViewComboBoxColumn = ctlColumns.Columns(2)
                     appColumn.Items.Clear()

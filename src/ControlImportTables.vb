@@ -110,14 +110,14 @@ Public Class ControlImportTables
                     If e.Value Is Nothing = False Then
                         TableMap.ApplicationName = e.Value
                     Else
-                        ImportControl.Mappings.Items.Remove(TableMap)
+                        ImportControl.Mappings.TableMaps.Remove(TableMap)
                     End If
                 Else
                     ' The first choice for a source table creates its mapping.
                     TableMap = New TableMap
                     TableMap.SourceName = SourceName
                     TableMap.ApplicationName = e.Value
-                    ImportControl.Mappings.Items.Add(TableMap)
+                    ImportControl.Mappings.TableMaps.Add(TableMap)
                 End If
             End If
             ImportControl = Nothing

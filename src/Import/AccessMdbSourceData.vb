@@ -11,8 +11,8 @@ Namespace Import
         Public Overrides Function GetSchema() As Boolean
 
             ' Get the source data
-            Dim Source As New DataSource.Source
-            Source.Mode = DataSource.Source.ConnectionMode.AccessMDB
+            Dim Source As New Reporting.DataSource.Source
+            Source.Mode = Reporting.DataSource.Source.ConnectionMode.AccessMDB
             Source.Database = Me.Filename
 
 
@@ -20,11 +20,11 @@ Namespace Import
             Tables.Clear()
             RaiseMessage(New MessageEventArgs(MessageEventArgs.MessageMode.Progress, "", 0))
 
-            Dim SourceTables As DataSource.Tables = Nothing
-            Dim Table As DataSource.Table = Nothing, SourceTable As SourceTable
-            Dim Column As DataSource.Column = Nothing
-            Dim SourceColumns As DataSource.Columns = Nothing
-            Using Connection As New DataSource.Connection(Source, True)
+            Dim SourceTables As Reporting.DataSource.Tables = Nothing
+            Dim Table As Reporting.DataSource.Table = Nothing, SourceTable As SourceTable
+            Dim Column As Reporting.DataSource.Column = Nothing
+            Dim SourceColumns As Reporting.DataSource.Columns = Nothing
+            Using Connection As New Reporting.DataSource.Connection(Source, True)
 
                 SourceTables = Source.GetTables(Connection)
                 For idx As Integer = 0 To SourceTables.Count - 1
@@ -53,8 +53,8 @@ Namespace Import
             Dim SourceTable As SourceTable = Me.FindTable(TableMap.SourceName)
 
             ' Get the source data
-            Dim Source As New DataSource.Source
-            Source.Mode = DataSource.Source.ConnectionMode.AccessMDB
+            Dim Source As New Reporting.DataSource.Source
+            Source.Mode = Reporting.DataSource.Source.ConnectionMode.AccessMDB
             Source.Database = Me.Filename
 
             ' Create SQL statement
@@ -74,8 +74,8 @@ Namespace Import
             SQLstring &= " FROM [" & Replace(TableMap.SourceName, "]", "]]") & "] "
 
             ' Read the source data and write to the application database
-            Using Connection As New DataSource.Connection(Source, False)
-                Using DataReader As New DataSource.DataReader(Connection, Source, SQLstring)
+            Using Connection As New Reporting.DataSource.Connection(Source, False)
+                Using DataReader As New Reporting.DataSource.DataReader(Connection, Source, SQLstring)
                     With DataReader
                         Dim rowCount As Integer = 0
                         Do While .DataReader.Read()
@@ -108,8 +108,8 @@ Namespace Import
         Public Overrides Function RecordCount(ByVal TableName As String) As Integer
 
             ' Get the source data
-            Dim Source As New DataSource.Source
-            Source.Mode = DataSource.Source.ConnectionMode.AccessMDB
+            Dim Source As New Reporting.DataSource.Source
+            Source.Mode = Reporting.DataSource.Source.ConnectionMode.AccessMDB
             Source.Database = Me.Filename
 
             ' Get record count
@@ -119,8 +119,8 @@ Namespace Import
             ' to have loaded this table with at least one column; otherwise FindTable or
             ' Columns(0) fails.
             Dim SQLstring As String = "SELECT [" & Replace(Me.FindTable(TableName).Columns(0).Name, "]", "]]") & "] FROM [" & Replace(TableName, "]", "]]") & "]"
-            Using Connection As New DataSource.Connection(Source, False)
-                Using DataReader As New DataSource.DataReader(Connection, Source, SQLstring)
+            Using Connection As New Reporting.DataSource.Connection(Source, False)
+                Using DataReader As New Reporting.DataSource.DataReader(Connection, Source, SQLstring)
                     With DataReader
                         Do While .DataReader.Read()
                             RecordCount = RecordCount + 1

@@ -66,4 +66,33 @@ Namespace Import
 
     End Class
 
+    Partial Public Class ApplicationTable
+
+        ''' <summary>
+        ''' The handler is the CreateImportColumns of the collection the table is named after;
+        ''' "Roles" are the setup's roles.
+        ''' </summary>
+        Friend Function GetCreateColumnsState(ByVal HazopData As Calbezo.Hazop.Data.Hazop) As CreateColumnsState
+            Dim State As New CreateColumnsState
+            Select Case Me.Name.Trim
+                Case "Actions" : State._createColumnsHandler = AddressOf HazopData.Actions.CreateImportColumns
+                Case "Causes" : State._createColumnsHandler = AddressOf HazopData.Causes.CreateImportColumns
+                Case "Companies" : State._createColumnsHandler = AddressOf HazopData.Companies.CreateImportColumns
+                Case "Consequences" : State._createColumnsHandler = AddressOf HazopData.Consequences.CreateImportColumns
+                Case "Deviations" : State._createColumnsHandler = AddressOf HazopData.Deviations.CreateImportColumns
+                Case "Drawings" : State._createColumnsHandler = AddressOf HazopData.Drawings.CreateImportColumns
+                Case "Guide Words" : State._createColumnsHandler = AddressOf HazopData.GuideWords.CreateImportColumns
+                Case "Nodes" : State._createColumnsHandler = AddressOf HazopData.Nodes.CreateImportColumns
+                Case "Parameters" : State._createColumnsHandler = AddressOf HazopData.Parameters.CreateImportColumns
+                Case "Persons" : State._createColumnsHandler = AddressOf HazopData.Persons.CreateImportColumns
+                Case "Roles" : State._createColumnsHandler = AddressOf HazopData.Setup.SetupRoles.CreateImportColumns
+                Case "Safeguards" : State._createColumnsHandler = AddressOf HazopData.Safeguards.CreateImportColumns
+                Case "Sessions" : State._createColumnsHandler = AddressOf HazopData.Sessions.CreateImportColumns
+                Case "Tasks" : State._createColumnsHandler = AddressOf HazopData.Tasks.CreateImportColumns
+            End Select
+            Return State
+        End Function
+
+    End Class
+
 End Namespace

@@ -8,16 +8,14 @@ Namespace Import
 Public Class ExcelSourceData : Inherits SourceData
     Public Overrides Function GetSchema() As Boolean
         Dim Application As Excel.Application = Nothing
-        Dim ExcelGuid As Guid
 
         Tables.Clear()
 
         Try
 
-            ' Creating Excel from its class ID inside this Try means a missing Excel install shows
-            ' the message below and returns False.
-            ExcelGuid = New Guid("00024500-0000-0000-C000-000000000046") 'Excel.Application
-            Application = DirectCast(Activator.CreateInstance(Type.GetTypeFromCLSID(ExcelGuid)), Excel.Application)
+            ' Creating Excel inside this Try means a missing Excel install shows the message below
+            ' and returns False.
+            Application = New Excel.Application
         Catch e As Exception
             AppUtilities.ShowMessage(Translation.TranslateText("Excel must be installed to import Excel data."))
             Return False
@@ -257,7 +255,7 @@ Public Class ExcelSourceData : Inherits SourceData
         ' can stay alive.
         GC.Collect()
         GC.WaitForPendingFinalizers()
-        System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Worksheet)
+        If System.Runtime.InteropServices.Marshal.IsComObject(Worksheet) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Worksheet)
         Worksheet = Nothing
     End Sub
     Private Sub ReleaseObject(ByRef Range As Excel.Range)
@@ -269,7 +267,7 @@ Public Class ExcelSourceData : Inherits SourceData
         GC.Collect()
         GC.WaitForPendingFinalizers()
         Workbook.Close()
-        System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Workbook)
+        If System.Runtime.InteropServices.Marshal.IsComObject(Workbook) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Workbook)
         Workbook = Nothing
     End Sub
     Private Sub ReleaseObject(ByRef Application As Excel.Application)
@@ -278,7 +276,7 @@ Public Class ExcelSourceData : Inherits SourceData
         ' Quit must come before the final release, because releasing alone leaves the Excel
         ' process running.
         Application.Quit()
-        System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Application)
+        If System.Runtime.InteropServices.Marshal.IsComObject(Application) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(Application)
         Application = Nothing
     End Sub
 End Class
