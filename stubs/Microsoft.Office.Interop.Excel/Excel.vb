@@ -4,7 +4,7 @@
 ' String values as Excel gives them, and Nothing when empty.
 Imports ExcelDataReader
 
-Namespace Global.Microsoft.Office.Interop.Excel
+Namespace Microsoft.Office.Interop.Excel
 
     <System.Runtime.InteropServices.ProgId("Excel.Application")>
     Public Class Application
