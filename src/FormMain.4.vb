@@ -168,7 +168,7 @@ Partial Public Class FormMain
                     If _currentProject.Save(OperationMode2, ActiveHazop, False) Then
                         ' Only a project with no _project link goes into the recent list.
                         ' Enterprise projects are not added.
-                        If ActiveHazop._project Is Nothing Then
+                        If ActiveHazop IsNot Nothing AndAlso ActiveHazop._project Is Nothing Then
                             AppUserSettings.InstanceSettings.AddRecentProject(_currentProject.Filename)
                             UpdateRecentProjectsList()
                         End If
