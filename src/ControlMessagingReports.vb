@@ -2,7 +2,7 @@ Imports Calbezo.Hazop.Data
 Imports Calbezo.Hazop.Messaging
 
 Public Class ControlMessagingReports
-    Implements IMessagingHost
+    Implements ISettingsPage
 
 #Region "Enums"
     Private Enum WizardStep
@@ -54,7 +54,7 @@ Public Class ControlMessagingReports
     ''' <param name="hazop">Hazop</param>
     ''' <param name="settings">Messaging settings</param>
     Public Sub LoadData(ByVal hazop As Data.Hazop, _
-        ByVal settings As Messaging.Settings) Implements IMessagingHost.LoadData
+        ByVal settings As Messaging.Settings) Implements ISettingsPage.Initialize
         m_hazop = hazop
         m_settings = settings
 
@@ -62,7 +62,7 @@ Public Class ControlMessagingReports
         ' wizard has finished.
         If m_settings.RunSetupWizard Then
             ' Update the settings.RunSetupWizard 
-            SetupWizardLauncher.ShowSetupWizard(Me)
+            NotificationHelper.ShowMessagingSetupReminder(Me)
         End If
 
         ' Updates the Screen according to the m_wizard parameter
@@ -76,7 +76,7 @@ Public Class ControlMessagingReports
     ''' </summary>
     ''' <param name="allowExitOnError">if set to <c>true</c> allowes to exit regardless of the error status of the wizard.</param>
     ''' <returns>always true</returns>
-    Public Function CanClose(ByVal allowExitOnError As Boolean) As Boolean Implements IMessagingHost.CanClose
+    Public Function CanClose(ByVal allowExitOnError As Boolean) As Boolean Implements ISettingsPage.Validate
         ' allowExitOnError is ignored.
         Return True
     End Function
@@ -86,7 +86,7 @@ Public Class ControlMessagingReports
         DirectCast(pnlPanel.Controls(0), IReportNotificationDialog).ShowHelp(hevent)
     End Sub
 
-    Private Sub ShowHelp(ByVal hevent As HelpEventArgs) Implements IMessagingHost.ShowHelp
+    Private Sub ShowHelp(ByVal hevent As HelpEventArgs) Implements ISettingsPage.ShowHelp
         HelpRequest(hevent)
     End Sub
 

@@ -42,7 +42,7 @@ Public Class ControlMessagingReportsDelivery
     Public Sub LoadData(ByVal hazop As Data.Hazop, ByVal settings As Settings, ByVal reportNotificationControl As ReportNotificationControl) Implements IReportNotificationDialog.Initialize
 
         ' The fields are assigned before any control is set. Setting Checked below raises
-        ' CheckedChanged, and UpdateControls reads these fields.
+        ' CheckedChanged, and RefreshView reads these fields.
         _hazop = hazop
         _settings = settings
         _reportNotificationControl = reportNotificationControl
@@ -74,7 +74,7 @@ Public Class ControlMessagingReportsDelivery
         Me.RefreshLists()
 
         Me.RefreshTexts()
-        Me.UpdateControls()
+        Me.RefreshView()
     End Sub
 
     Private Sub button_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -86,14 +86,14 @@ Public Class ControlMessagingReportsDelivery
                 Me.SendEMail()
             ElseIf sender Is btnPreviewEmail Then
                 _expandEmailPreview = Not _expandEmailPreview
-                Me.UpdateControls()
+                Me.RefreshView()
             ElseIf sender Is btnAddRecipient Then
                 Me.AddRecipients()
             ElseIf sender Is btnRemoveRecipient Then
                 Me.RemoveRecipients()
-                ' RemoveRecipients clears the selection by rebuilding the list. UpdateControls
+                ' RemoveRecipients clears the selection by rebuilding the list. RefreshView
                 ' then disables Remove again.
-                Me.UpdateControls()
+                Me.RefreshView()
             End If
         Catch ex As SystemException
             AppUtilities.ShowExceptionDialog(ex)
@@ -102,7 +102,7 @@ Public Class ControlMessagingReportsDelivery
 
     Private Sub listView_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            UpdateControls()
+            RefreshView()
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
         End Try
@@ -110,7 +110,7 @@ Public Class ControlMessagingReportsDelivery
 
     Private Sub checkRadioButton_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            UpdateControls()
+            RefreshView()
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
         End Try
@@ -161,7 +161,7 @@ Public Class ControlMessagingReportsDelivery
                                          Next notificationReport
 
                                          For Each reportItem As Report In reports
-                                             Dim exporter As Calbezo.Reporting.ControlExport = Me._hazop._formMain.ReturnExportControl()
+                                             Dim exporter As Calbezo.Reporting.ControlExport = Me._hazop._formMain.GetExportControl()
 
                                              Dim definition As New ReportDefinition()
                                              definition.NewReport = False

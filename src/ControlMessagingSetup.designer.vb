@@ -24,9 +24,9 @@ Partial Class ControlMessagingSetup
     Private Sub InitializeComponent()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()
         Me.TableLayoutPanel2 = New System.Windows.Forms.TableLayoutPanel()
-        Me.lnkSetupWizard = New Calbezo.Reporting.LinkLabelEx()
+        Me.lnkSetupWizard = New LinkLabelEx()
         Me.Label1 = New System.Windows.Forms.Label()
-        Me.lnkHelp = New Calbezo.Reporting.LinkLabelEx()
+        Me.lnkHelp = New LinkLabelEx()
         Me.TableLayoutPanel3 = New System.Windows.Forms.TableLayoutPanel()
         Me.Label2 = New System.Windows.Forms.Label()
         Me.txtSettings = New System.Windows.Forms.TextBox()
@@ -168,10 +168,10 @@ Partial Class ControlMessagingSetup
     Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents lnkHelp As Calbezo.Reporting.LinkLabelEx
+    Friend WithEvents lnkHelp As LinkLabelEx
     Friend WithEvents TableLayoutPanel3 As System.Windows.Forms.TableLayoutPanel
     Friend WithEvents Label2 As System.Windows.Forms.Label
     Friend WithEvents txtSettings As System.Windows.Forms.TextBox
-    Friend WithEvents lnkSetupWizard As Calbezo.Reporting.LinkLabelEx
+    Friend WithEvents lnkSetupWizard As LinkLabelEx
 
 End Class

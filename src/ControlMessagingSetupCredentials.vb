@@ -1,7 +1,7 @@
 Imports Calbezo.Hazop.Messaging
 
 Public Class ControlMessagingSetupCredentials
-    Implements IControlStateRefresher
+    Implements IStatusReporter
     Implements ICredentialSettingsApplier
 
     Private currentSettings As CredentialSettings
@@ -42,7 +42,7 @@ Public Class ControlMessagingSetupCredentials
     ''' the stored user name, password and domain are left as loaded rather than cleared. The same
     ''' applies to Domain when the default domain is used.
     ''' </summary>
-    Public Function SaveSettings() As Boolean Implements IControlStateRefresher.SaveSettings
+    Public Function SaveSettings() As Boolean Implements IStatusReporter.IsComplete
         currentSettings.UseDefaultCredentials = rdbDefaultTrue.Checked
 
         If Not currentSettings.UseDefaultCredentials Then
@@ -70,7 +70,7 @@ Public Class ControlMessagingSetupCredentials
         End Try
     End Sub
 
-    Private Sub UpdateControls() Implements IControlStateRefresher.UpdateControls
+    Private Sub UpdateControls() Implements IStatusReporter.Finish
         If rdbDefaultFalse.Checked Then
 
             lblDefaultDomain.Enabled = True

@@ -1,7 +1,7 @@
 Imports Microsoft.Exchange.WebServices.Data
 
 Public Class ControlMessagingSetupExchange
-    Implements IControlStateRefresher, IProviderSettingsPanel
+    Implements IStatusReporter, IProviderSettingsPanel
 
     Private exchangeProviderSettings As Messaging.ExchangeProviderSettings
 
@@ -65,7 +65,7 @@ Public Class ControlMessagingSetupExchange
 
     End Sub
 
-    Public Function ValidateSettings() As Boolean Implements IControlStateRefresher.IsComplete
+    Public Function ValidateSettings() As Boolean Implements IStatusReporter.IsComplete
 
         Dim error_ As String = ""
 
@@ -116,7 +116,7 @@ fail:
         End Try
     End Sub
 
-    Private Sub UpdateControls() Implements IControlStateRefresher.Finish
+    Private Sub UpdateControls() Implements IStatusReporter.Finish
 
         If Me.rdbAutoTrue.Checked Then
             Me.txtServer.Enabled = False

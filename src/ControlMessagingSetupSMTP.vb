@@ -1,5 +1,5 @@
 Public Class ControlMessagingSetupSMTP
-    Implements IControlStateRefresher, ISmtpSettingsApplier
+    Implements IStatusReporter, ISmtpSettingsApplier
 
 
     ''' <summary>
@@ -55,7 +55,7 @@ Public Class ControlMessagingSetupSMTP
 
     End Sub
 
-    Public Function SaveSettings() As Boolean Implements ISmtpSettingsApplier.SaveSettings
+    Public Function SaveSettings() As Boolean Implements ISmtpSettingsApplier.SaveSettings, IStatusReporter.IsComplete
 
         Dim Help As String = ""
 
@@ -96,7 +96,7 @@ PageError:
 
 #End Region
 
-    Private Sub UpdateControls() Implements IControlStateRefresher.UpdateControls
+    Private Sub UpdateControls() Implements IStatusReporter.Finish
 
 
         'enable/disable the port textbox

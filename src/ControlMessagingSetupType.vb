@@ -1,7 +1,7 @@
 Imports Calbezo.Hazop.Messaging
 
 Partial Public Class ControlMessagingSetupType
-    Implements IControlStateRefresher, IGeneralSettingsApplier
+    Implements IStatusReporter, IGeneralSettingsApplier
 
     ''' <summary>
     ''' The designer layout is built first, so the translation pass and the help text below have
@@ -39,7 +39,7 @@ Partial Public Class ControlMessagingSetupType
 
     Private _generalProviderSettings As GeneralProviderSettings
 
-    Function SaveSettings() As Boolean Implements IControlStateRefresher.SaveSettings
+    Function SaveSettings() As Boolean Implements IStatusReporter.IsComplete
         Dim tErrorMessage As String = ""
 
         ' Validation happens before any field is written, so on failure the settings stay
@@ -60,7 +60,7 @@ Partial Public Class ControlMessagingSetupType
         Return True
     End Function
 
-    Sub Reset() Implements IControlStateRefresher.Reset
+    Sub Reset() Implements IStatusReporter.Finish
 
     End Sub
 End Class

@@ -31,7 +31,7 @@ Namespace Messaging
         ''' Serializes as ReportNotification, so the template receives the Reports list.
         ''' </summary>
         Friend Overrides Function GetXMLTransform(xsltFilename As String) As String
-            Return XsltTransformer.TransformToString(NotificationHelper.SerializeToXmlDocument(Me, GetType(ReportNotification)), xsltFilename)
+            Return XSLT.TransformToString(NotificationHelper.SerializeToXmlDocument(Me, GetType(ReportNotification)), xsltFilename)
         End Function
     End Class
 

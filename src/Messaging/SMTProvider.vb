@@ -81,10 +81,15 @@ Namespace Messaging
 
             client.EnableSsl = Me._smtpProviderSettings.UseSSL
 
-            client.UseDefaultCredentials = Me._credentialSettings.UseDefaultCredentials
+            Try
+                client.UseDefaultCredentials = Me._credentialSettings.UseDefaultCredentials
+            Catch ex As NotImplementedException
+                ' Mono has no default (logged-on user) credentials; the mail then goes without
+                ' authentication.
+            End Try
             ' With UseDefaultDomain the credential carries no domain. Otherwise the Domain setting
             ' is passed as well.
-            If client.UseDefaultCredentials = False Then
+            If Me._credentialSettings.UseDefaultCredentials = False Then
                 If Me._credentialSettings.UseDefaultDomain = True Then
                     client.Credentials = New NetworkCredential(Me._credentialSettings.UserName, Me._credentialSettings.Password)
                 Else

@@ -27,7 +27,7 @@ Namespace Messaging
         ''' including Task.
         ''' </summary>
         Friend Overrides Function GetXMLTransform(xsltFilename As String) As String
-            Return XsltTransformer.TransformToString(NotificationHelper.SerializeToXmlDocument(Me, GetType(TaskNotification)), xsltFilename)
+            Return XSLT.TransformToString(NotificationHelper.SerializeToXmlDocument(Me, GetType(TaskNotification)), xsltFilename)
         End Function
     End Class
 End Namespace
