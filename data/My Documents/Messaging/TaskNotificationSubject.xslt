@@ -1,0 +1,5 @@
+<?xml version="1.0" encoding="utf-8"?>
+<xsl:stylesheet version="1.0" xmlns:xsl="http://www.w3.org/1999/XSL/Transform">
+  <xsl:output method="text"/>
+  <xsl:template match="/">Hazop+ task notification: <xsl:value-of select="normalize-space(TaskNotification/Task/Name)"/></xsl:template>
+</xsl:stylesheet>
