@@ -245,3 +245,33 @@ Public Class FormMessagingSetupWizard
     End Sub
 
 End Class
+
+''' <summary>
+''' A page of the messaging setup wizard: IsComplete checks and stores the page's entries, Finish
+''' brings the page's controls up to date.
+''' </summary>
+Public Interface IStatusReporter
+    Function IsComplete() As Boolean
+    Sub Finish()
+End Interface
+
+Public Interface IGeneralSettingsApplier
+    Sub Apply(ByVal settings As Messaging.GeneralProviderSettings)
+End Interface
+
+Public Interface ICredentialSettingsApplier
+    Sub Apply(ByVal settings As Messaging.CredentialSettings)
+End Interface
+
+Public Interface ISmtpSettingsApplier
+    Sub Apply(ByVal generalSettings As Messaging.GeneralProviderSettings, ByVal settings As Messaging.SMTPProviderSettings)
+    Function SaveSettings() As Boolean
+End Interface
+
+Public Interface IProviderSettingsPanel
+    Sub Apply(ByVal generalSettings As Messaging.GeneralProviderSettings, ByVal settings As Messaging.ExchangeProviderSettings)
+End Interface
+
+Public Interface ISettingsApplier
+    Sub Apply(ByVal settings As Messaging.Settings)
+End Interface

@@ -54,4 +54,19 @@ Public Class ActionEx
         End If
     End Sub
 End Class
+
+''' <summary>
+''' A person as written into the notification XML.
+''' </summary>
+Public Class PersonEx
+    Inherits Data.Person
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal person As Data.Person)
+        MyBase.New(person)
+    End Sub
+End Class
+
 End Namespace
