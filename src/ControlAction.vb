@@ -46,7 +46,7 @@ Partial Public Class ControlAction
 
         Me.actionBindings.Load(ObjectData)
 
-        AutoCompleteBindings.LoadAutoCompleteLists(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' The shown name comes from the ID in Tag, not from any text that was saved.
         AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))

@@ -460,7 +460,7 @@ Public Class ControlActions
                     ctlActionSelection.AddMode = Me.AddMode
                     ctlActionSelection.NodeName = Me.tvwTree.SelectedNode.Text
                     ctlActionSelection.LoadData(Me.HazopData, objNodeItem.ObjectData)
-                    ctlActionSelection.AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    ctlActionSelection.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case NodeItem.NodeType.StudyRecord
                     blnNew = False
@@ -481,7 +481,7 @@ Public Class ControlActions
                     ctlTask.AddMode = Me.AddMode
                     ctlTask.NodeName = Me.tvwTree.SelectedNode.Text
                     ctlTask.LoadData(Me.HazopData, objNodeItem.ObjectData)
-                    ctlTask.AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    ctlTask.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case Else
 

@@ -41,7 +41,7 @@ Public Class ControlCollection
 			Me.controlBindings.Load(ObjectData)
 		End With
 
-		AutoCompleteBindings.DisplayItems(True)
+		AutoCompleteBindings.ApplyAutoComplete(True)
 
 		' The name box gets focus only when a new item is being added.
 		If Me.AddMode Then

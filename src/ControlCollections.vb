@@ -458,7 +458,7 @@ Public Class ControlCollections
                     ControlStudyRecords.LoadData(HazopData, StudyRecord.SessionID, StudyRecord.NodeID, StudyRecord.ParameterID, StudyRecord.GuideWordID, StudyRecord.DeviationID, True, StudyRecord.IsParameterGuideWordRecord, Subset, New GuidEx(NodeID))
 
                     'Set the autocomplete mode
-                    ControlStudyRecords.AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    ControlStudyRecords.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case NodeItem.NodeType.Cause, NodeItem.NodeType.Consequence, NodeItem.NodeType.Safeguard, NodeItem.NodeType.DeviationDetail
                     ' Any of the four item kinds uses the same ControlCollection listing and is
@@ -473,7 +473,7 @@ Public Class ControlCollections
                     ControlCollection.LoadData(HazopData, NodeItem.ObjectData)
 
                     'Set the autocomplete mode
-                    ControlCollection.AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    ControlCollection.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case Else
                     AppUtilities.ClearSplitPanel2(splSplit)

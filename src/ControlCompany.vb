@@ -58,7 +58,7 @@ Public Class ControlCompany
         Initialise(ObjectData, companyDataBindings, hazopData.Setup.SetupCustomCompany)
 
         companyDataBindings.Load(ObjectData)
-        AutoCompleteBindings.Load(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' Only a new record gets the cursor in the name box.
         If AddMode Then

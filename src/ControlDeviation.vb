@@ -47,7 +47,7 @@ Partial Public Class ControlDeviation
         ' into the controls.
         mDataBindings.Load(ObjectData)
 
-        AutoCompleteBindings.CheckControlDelegates(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         'set focus
         If MyBase.AddMode Then

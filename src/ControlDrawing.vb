@@ -63,7 +63,7 @@ Public Class ControlDrawing
         dataBindings1.Load(ObjectData)
 
         'Set up AutoComplete list
-        AutoCompleteBindings.SetupAutoCompleteLists(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
 
         'Assign current locale and input format to date time control

@@ -203,7 +203,7 @@ Public Class ControlDrawings
                 ctlDrawing.AddMode = Me.AddMode
                 ctlDrawing.NodeName = Me.tvwTree.SelectedNode.Text
                 ctlDrawing.LoadData(Me.HazopData, NodeItem.ObjectData)
-                ctlDrawing.AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                ctlDrawing.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case Hazop.NodeItem.NodeType.StudyRecord
 

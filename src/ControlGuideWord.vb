@@ -44,7 +44,7 @@ Public Class ControlGuideWord
         controlDataBindings.Load(ObjectData)
 
         'Load auto complete bindings.
-        AutoCompleteBindings.LoadAll(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' Focus moves to the name only when a new guide word is being added.
         If AddMode Then NameTextBox.Focus()

@@ -54,7 +54,7 @@ Public Class ControlNodeGeneral
         nodeBindings.Load(ObjectData)
 
         ' Set auto-complete dictionary
-        Me.AutoCompleteBindings.LoadData(True)
+        Me.AutoCompleteBindings.ApplyAutoComplete(True)
 
         Me.PopulateDrawings()
         Me.ButtonEnable()

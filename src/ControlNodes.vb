@@ -270,7 +270,7 @@ Public Class ControlNodes
                     ' from AfterSelect.
                     .NodeName = tvwTree.SelectedNode.Text
                     .LoadData(HazopData, nodeItem.ObjectData)
-                    .ctlGeneral.AutoCompleteBindings.SetEnabled(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    .ctlGeneral.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 End With
 
             Else
@@ -865,7 +865,7 @@ Public Class ControlNodes
 
         If splSplit.Panel2.Controls.Count > 0 Then
             Dim control As ControlNode = CType(splSplit.Panel2.Controls(0), ControlNode)
-            control.ctlGeneral.AutoCompleteBindings.SetEnabled(AppUserSettings.InstanceSettings.AutoCompleteMode)
+            control.ctlGeneral.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
         End If
 
     End Sub

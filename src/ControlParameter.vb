@@ -27,7 +27,7 @@ Public Class ControlParameter
 
         dataBindings.Load(ObjectData)
 
-        AutoCompleteBindings.DisableAutoComplete(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' must always look it up as forms are reused and not re-initialised
         parameterGuideWords = HazopData.ParameterGuideWords.GetSubset(Data.ParameterGuideWords.Mode.ByParameter, DirectCast(ObjectData, Data.Parameter).ID)

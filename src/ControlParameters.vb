@@ -292,14 +292,14 @@ Partial Public Class ControlParameters
                     ' node.
                     parameterControl.NodeName = Me.tvwTree.SelectedNode.Text
                     parameterControl.LoadData(HazopData, nodeInfo.ObjectData)
-                    parameterControl.AutoCompleteBindings.SetLevel(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    parameterControl.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case NodeItem.NodeType.GuideWord
                     Dim guideWordControl As ControlGuideWord = CType(AppUtilities.ShowHostedControl(Me.splSplit.Panel2.Controls, "Hazop.ControlGuideWord", Project.OperationModeOptions.Project, False, False), ControlGuideWord)
                     guideWordControl.AddMode = Me.AddMode
                     guideWordControl.NodeName = Me.tvwTree.SelectedNode.Text
                     guideWordControl.LoadData(HazopData, nodeInfo.ObjectData)
-                    guideWordControl.AutoCompleteBindings.SetLevel(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    guideWordControl.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
                 Case Else
                     ' Clear the right hand side of the screen.

@@ -86,7 +86,7 @@ Public Class ControlPerson
         Me.personBindings.Clear(True)
         Me.Initialise(ObjectData, Me.personBindings, HazopData.Setup.SetupCustomPerson)
         Me.personBindings.Load(ObjectData)
-        Me.AutoCompleteBindings.Load(True)
+        Me.AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' Focus moves to the first field only for a new person.
         If Me.AddMode Then

@@ -87,7 +87,7 @@ Public Class ControlSession
         '****************************
         'load auto complete values
         '****************************
-        Me.AutoCompleteBindings.Load(True)
+        Me.AutoCompleteBindings.ApplyAutoComplete(True)
 
         'select name
         If Me.AddMode Then

@@ -95,7 +95,7 @@ Public Class ControlSessions
                 End If
                 m_ControlSessions.NodeName = Me.tvwTree.SelectedNode.Text
                 m_ControlSessions.LoadData(Me.HazopData, selectedNodeItem.ObjectData)
-                m_ControlSessions.AutoCompleteBindings.ResetMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                m_ControlSessions.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
             ElseIf selectedNodeItem.NodeKind = NodeItem.NodeType.Participant Then
 
@@ -106,7 +106,7 @@ Public Class ControlSessions
                 m_ControlSessionParticipant.AddMode = Me.AddMode
                 m_ControlSessionParticipant.NodeName = Me.tvwTree.SelectedNode.Text
                 m_ControlSessionParticipant.LoadData(Me.HazopData, selectedNodeItem.ObjectData)
-                m_ControlSessionParticipant.AutoCompleteBindings.ResetMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                m_ControlSessionParticipant.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
 
             Else
                 ' Either no node selected or multiselect is on. Either way collapse the panel.

@@ -52,7 +52,7 @@ Partial Public Class ControlTask
         m_DataBindings.Clear(True)
         Initialise(ObjectData, m_DataBindings, HazopData.Setup.SetupCustomTask)
         m_DataBindings.Load(ObjectData)
-        AutoCompleteBindings.LoadAll(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
         ' The responsible person's ID is kept in the text box Tag as a Guid, and the shown
         ' text is looked up from it.
         AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))

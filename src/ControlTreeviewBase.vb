@@ -896,7 +896,7 @@ Public Class ControlTreeviewBase
     Protected Overridable Sub OnAutoCompleteChanged()
         AppUserSettings.InstanceSettings.AutoCompleteMode = Me.pControlAutoCompleteMode.AutocompleteMode
         If Me.pPanel.Controls.Count > 0 Then
-            CType(Me.pPanel.Controls.Item(0), ControlBase).AutoCompleteBindings.method_1(AppUserSettings.InstanceSettings.AutoCompleteMode)
+            CType(Me.pPanel.Controls.Item(0), ControlBase).AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
         End If
     End Sub
 #End Region

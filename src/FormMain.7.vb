@@ -314,8 +314,8 @@ Partial Public Class FormMain
             ' The bindings are refreshed before the mode is applied, so the mode also reaches
             ' controls bound since the last refresh. The mode is read from the settings at call
             ' time, so changes saved in Options take effect here.
-            CType(target, ControlBase).AutoCompleteBindings.UpdateBindings(False)
-            CType(target, ControlBase).AutoCompleteBindings.ApplyMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
+            CType(target, ControlBase).AutoCompleteBindings.ApplyAutoComplete(False)
+            CType(target, ControlBase).AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
         End If
         Return Nothing
     End Function
