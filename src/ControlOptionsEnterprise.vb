@@ -83,6 +83,7 @@ Public Class ControlOptionsEnterprise
 
             .EnterpriseUploadBufferSize = uploadBufferSize
 
+            .DifferencingBindingName = Me.cmbDifferencingBindingName.Text
             .DifferencingHost = Me.txtDifferencingHost.Text
             .DifferencingScheme = Me.txtDifferencingScheme.Text
 
