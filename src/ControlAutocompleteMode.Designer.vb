@@ -57,7 +57,7 @@ Partial Class ControlAutocompleteMode
         '
         Me.tlsDropdownButton.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         Me.tlsDropdownButton.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.btnNone, Me.btnStartsWith, Me.btnWildcard})
-        Me.tlsDropdownButton.Image = New System.Drawing.Bitmap(16, 16)
+        Me.tlsDropdownButton.Image = CType(resources.GetObject("tlsDropdownButton.Image"), System.Drawing.Image)
         Me.tlsDropdownButton.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tlsDropdownButton.Name = "tlsDropdownButton"
         Me.tlsDropdownButton.Size = New System.Drawing.Size(49, 22)

@@ -38,7 +38,7 @@ Partial Class FormDemoMode
         '
         'pictureBox
         '
-        Me.pictureBox.Image = New System.Drawing.Bitmap(1, 1)
+        Me.pictureBox.Image = CType(resources.GetObject("pictureBox.Image"), System.Drawing.Image)
         Me.pictureBox.Location = New System.Drawing.Point(3, 3)
         Me.pictureBox.Name = "pictureBox"
         Me.pictureBox.Size = New System.Drawing.Size(131, 349)
@@ -74,7 +74,7 @@ Partial Class FormDemoMode
         Me.rtfInfo.Name = "rtfInfo"
         Me.rtfInfo.Size = New System.Drawing.Size(315, 308)
         Me.rtfInfo.TabIndex = 6
-        Me.rtfInfo.Text = ""
+        Me.rtfInfo.Text = resources.GetString("rtfInfo.Text")
         '
         'TableLayoutPanel1
         '
