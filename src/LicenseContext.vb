@@ -130,7 +130,7 @@ Friend Class LicenseContext
         m_Features = New LicenseFeatures(False, False)
     End Sub
 
-    Private Function Acquire(ByRef message As String) As Boolean
+    Friend Function Acquire(ByRef message As String) As Boolean
         ReleaseLicense()
         Select Case m_LicenseConfig.Type
             Case License.LicenseConfig.TypeOptions.HASPKey
