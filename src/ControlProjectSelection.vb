@@ -1,5 +1,3 @@
-Imports Calbezo.Reporting
-
 ''' <summary>
 ''' The choices of the startup dialog: an empty project, the project wizard, a project from a
 ''' template, or an existing project (browsed for or picked from the recent list). Selected carries
@@ -25,7 +23,6 @@ Public Class ControlProjectSelection
     ''' <summary> Lists the recent projects, most recent first. </summary>
     Friend Sub LoadData(ByVal mainForm As FormMain)
         m_mainForm = mainForm
-        Service.SetFormLanguage(Me, False)
         lstRecentProjects.Items.Clear()
         If AppUserSettings.InstanceSettings.RecentProjects IsNot Nothing Then
             For Each filename As String In AppUserSettings.InstanceSettings.RecentProjects

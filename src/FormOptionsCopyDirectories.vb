@@ -105,7 +105,7 @@ Public Class FormOptionsCopyDirectories
         Dim directoryCopy As New FileCopier
 
         ' Set the report status delegate
-        directoryCopy.AddProgressHandler(New FileCopier.ProgressHandler(AddressOf SetReportStatus))
+        AddHandler directoryCopy.FileCopyProcess, New FileCopier.ProgressHandler(AddressOf SetReportStatus)
 
         ' Get the source directory
         If rdbMyDocuments.Checked = True Then
