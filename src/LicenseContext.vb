@@ -81,15 +81,12 @@ Friend Class LicenseContext
 
     ''' <summary>
     ''' Acquires the licence of the configured type at start. In demonstration mode, or when no licence
-    ''' can be had, the reason is shown and then the demonstration notice, whose License button opens
-    ''' the licence configuration.
+    ''' can be had, the demonstration notice is shown; its License button opens the licence
+    ''' configuration.
     ''' </summary>
     Friend Sub method_6()
         Dim message As String = ""
-        If m_LicenseConfig.Type <> License.LicenseConfig.TypeOptions.Demo AndAlso Not Acquire(message) Then
-            AppUtilities.ShowMessage(Translation.TranslateText("No licence could be obtained; Hazop+ will run in demonstration mode.") & vbCrLf & vbCrLf & message)
-        End If
-        If Not m_Features.Fulllicense Then
+        If m_LicenseConfig.Type = License.LicenseConfig.TypeOptions.Demo OrElse Not Acquire(message) Then
             Using demoForm As New FormDemoMode
                 If demoForm.ShowDialog() = DialogResult.OK Then
                     Using configurationForm As New FormLicenseConfiguration(Me)
