@@ -165,7 +165,7 @@ Partial Public Class FormMain
     ''' This and the object fields below start as Nothing, so members used before assignment need a
     ''' Nothing check.
     ''' </summary>
-    Private _licenseContext As ProjectSession
+    Private _licenseContext As LicenseContext
     'Project and project file 
     Private ActiveHazop As Data.Hazop
     Private _currentProject As Project
