@@ -21,7 +21,7 @@ Partial Public Class ControlAction
         actionBindings.Add(New DataBinding(New Control() {StatusComboBox}, "Status", DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.StatusMode)))
         actionBindings.Add(New DataBinding(New Control() {PriorityComboBox}, "Priority", DataBinding.ControlTypeOptions.ListItemValue, False, GetType(Data.Action.PriorityMode)))
 
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .ActionNames))
             AutoCompleteBindings.Add(New AutoCompleteEntry(CommentsTextBox, .ActionComments))
         End With

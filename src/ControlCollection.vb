@@ -15,7 +15,7 @@ Public Class ControlCollection
 	Public Overrides Sub LoadData(ByVal HazopData As Data.Hazop, ByVal ObjectData As Data.ObjectBase)
 		AutoCompleteBindings.Clear()
 
-		With appdat.AutoComplete
+		With My.Forms.FormMain.AutoComplete
 			Dim SetupCustomFields As Data.SetupCustomFields = Nothing
 			Dim autoCompleteCollection As List(Of String) = Nothing
 			' For any other object type, SetupCustomFields and autoCompleteCollection stay Nothing

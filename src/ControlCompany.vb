@@ -27,7 +27,7 @@ Public Class ControlCompany
         companyDataBindings.Add(New DataBinding.DataBinding(CommentsTextBox, "Comments"))
 
         ' Suggestion lists are held by MainForm and shared with other controls.
-        With My.Forms.MainForm.AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .CompanyNames))
             AutoCompleteBindings.Add(New AutoCompleteEntry(Address1TextBox, .Address1))
             AutoCompleteBindings.Add(New AutoCompleteEntry(Address2TextBox, .Address2))

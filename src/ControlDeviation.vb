@@ -19,7 +19,7 @@ Partial Public Class ControlDeviation
         mDataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
         'set autocompletes
-        With ApplicationContext.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .DeviationNames))
         End With
 

@@ -16,7 +16,7 @@ Public Class ControlGuideWord
         controlDataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
         'Load auto complete bindings
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .GuideWordNames))
         End With
 

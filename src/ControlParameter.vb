@@ -11,7 +11,7 @@ Public Class ControlParameter
 
         dataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
-        AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, My.Forms.MainForm.AutoComplete.ParameterNames))
+        AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, My.Forms.FormMain.AutoComplete.ParameterNames))
         ' our dataBindings for custom attributes are added upon LoadData
 
         AddHandler ParameterGuideWordsDataGridView.CellValueNeeded, AddressOf ParameterGuideWordsDataGridView_CellValueNeeded

@@ -32,7 +32,7 @@ Public Class ControlPerson
             .Add(New DataBinding({Me.EMailTextBox}, "EMail"))
             .Add(New DataBinding({Me.CommentsTextBox}, "Comments"))
         End With
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             Me.AutoCompleteBindings.Add( _
              (New AutoCompleteEntry(Me.TitleTextBox, .Titles)))
             Me.AutoCompleteBindings.Add( _

@@ -31,7 +31,7 @@ Public Class ControlSession
         Me._objDataBindings.Add(New Hazop.DataBinding.DataBinding(New Windows.Forms.Control() {Me.SecretaryIDTextBox}, "SecretaryID", DataBinding.DataBinding.ControlTypeOptions.IDValue, False))
         Me._objDataBindings.Add(New Hazop.DataBinding.DataBinding(New Windows.Forms.Control() {Me.CommentsTextBox}, "Comments"))
 
-        With ApplicationContext.GetForms.CurrentAutoComplete.AutoComplete
+        With My.Forms.FormMain.AutoComplete
             Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.NameTextBox, .SessionNames))
             Me.AutoCompleteBindings.Add(New AutoCompleteEntry(Me.CommentsTextBox, .SessionComments))
         End With

@@ -308,6 +308,17 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>
+    ''' Marks startup finished, so later status updates are dropped, and closes the splash form.
+    ''' </summary>
+    Private Sub CompleteStartup()
+        IsReady = True
+        If SplashForm IsNot Nothing Then
+            SplashForm.Close()
+            SplashForm = Nothing
+        End If
+    End Sub
+
+    ''' <summary>
     ''' Toggling Enabled restarts the timer's interval, so each new text gets the full time before
     ''' StatusTextTick fires. The value must not be Nothing: with And (not AndAlso) Trim is always
     ''' evaluated, even when PlaySound is False.

@@ -219,7 +219,7 @@ Partial Public Class FormMain
             ElseIf sender Is mnuHazopToolsLicenseConfiguration Then
                 Dim licenseConfigurationForm As New FormLicenseConfiguration(Me._licenseContext)
                 licenseConfigurationForm.Owner = Me
-                licenseConfigurationForm.SetLicenseChangedCallback(AddressOf Me.LicenseConfigurationChanged)
+                AddHandler licenseConfigurationForm.LicenseApproved, AddressOf Me.LicenseConfigurationChanged
                 If licenseConfigurationForm.ShowDialog() = DialogResult.OK Then
                     Return
                 End If

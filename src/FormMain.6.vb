@@ -159,6 +159,17 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>
+    ''' Stores the bounds RestoreWindowBounds reads; a maximised or minimised window keeps its
+    ''' normal bounds.
+    ''' </summary>
+    Private Sub SaveUserLayout()
+        Dim bounds As Rectangle = If(WindowState = FormWindowState.Normal, Me.Bounds, Me.RestoreBounds)
+        AppUserSettings.InstanceSettings.FormMainLocation = bounds.Location
+        AppUserSettings.InstanceSettings.FormMainSize = bounds.Size
+        AppUserSettings.InstanceSettings.FormMainWindowState = WindowState
+    End Sub
+
+    ''' <summary>
     ''' Reads through the session's license state, so the session must exist before this is called.
     ''' </summary>
     Friend ReadOnly Property IsLicensed() As Boolean
@@ -176,7 +187,7 @@ Partial Public Class FormMain
             Dim copier As New FileCopier
             copier.AddProgressHandler(AddressOf RaiseSplashStatus)
 
-            Dim fs As Microsoft.VisualBasic.MyServices.FileSystemProxy = ApplicationContext.GetComputer.FileSystem
+            Dim fs As Microsoft.VisualBasic.MyServices.FileSystemProxy = My.Computer.FileSystem
 
             EnsureDirectories(copier)
 
@@ -225,7 +236,7 @@ Partial Public Class FormMain
 
         Try
             ' Ensure that no project which is open gets cancelled from the project library
-            If Not ActiveHazop._project Is Nothing AndAlso e.Project.ID = ActiveHazop._project.ID Then
+            If ActiveHazop IsNot Nothing AndAlso Not ActiveHazop._project Is Nothing AndAlso e.Project.ID = ActiveHazop._project.ID Then
                 e.Cancel = True
 
                 AppUtilities.ShowMessage(Translation.TranslateText("The project checkout for the selected project cannot be cancelled because it is open in Hazop+"))

@@ -134,7 +134,7 @@ Partial Public Class FormMain
 
                 AddHandler _reportDesigner.UpdateWindowList, AddressOf formReportDesigner_0_UpdateWindowList
                 AddHandler _reportDesigner.SelectApplication, AddressOf formReportDesigner_0_SelectApplication
-                AddHandler _reportDesigner.FormClosed, AddressOf formReportDesigner_0_FormClosed
+                AddHandler _reportDesigner.FormClosed, AddressOf _reportDesigner_FormClosed
                 ' The designer, the print control and the export control all route WriteDatabase
                 ' and DynamicReport to the same handlers on this form.
                 AddHandler _reportDesigner.WriteDatabase, AddressOf Me.controlExport_0_WriteDatabase
@@ -291,6 +291,10 @@ Partial Public Class FormMain
             AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
+
+    Private Shared Function IsChecked(ByVal item As OutlookBarItem) As Boolean
+        Return item.Checked
+    End Function
 
     ''' <summary>
     ''' Only the first control in pnlControls is examined, because the panel hosts the single data

@@ -174,6 +174,48 @@ Public Class UserSettings
 
 #End Region
 
+#Region "Constructors"
+
+    ''' <summary>
+    ''' Starting values for a user with no saved settings; saved values replace them on load.
+    ''' </summary>
+    Public Sub New()
+        RecentProjects = New List(Of String)
+        LastProjectDirectory = ""
+        LastLibraryDirectory = ""
+        LastTemplateDirectory = ""
+        LastLibraryBrowseDirectory = ""
+        ShowProjectSelectionDialog = True
+        UndoBufferSize = 50
+        ProjectBackupInterval = 5
+        IsFirstRun61 = True
+        EnterpriseBindingName = ""
+        EnterpriseScheme = ""
+        EnterpriseHost = ""
+        EnterprisePort = 80
+        EnterpriseUserPrincipalName = ""
+        EnterpriseDownloadBufferSize = 1048576
+        EnterpriseUploadBufferSize = 1048576
+        DifferencingBindingName = ""
+        DifferencingScheme = ""
+        DifferencingHost = ""
+        DifferencingPort = 808
+        LicenseConfig = New License.LicenseConfig
+        MessagingSettings = New Messaging.Settings
+        DirectoryParent = ""
+        DirectoryProjects = ""
+        DirectoryLibraries = ""
+        DirectoryTemplates = ""
+        DirectoryReports = ""
+        DirectoryMessaging = ""
+        DirectoryEnterpriseProjects = ""
+        DirectoryEnterpriseReports = ""
+        AutoCompleteMode = TextBoxEx.AutoCompleteModeOptions.StartsWith
+        AutoCompleteMaxListSize = 20
+    End Sub
+
+#End Region
+
 #Region "Public Read-only Properties"
 
     Public ReadOnly Property DateFormatAsDatePickerFormat As DateTimePickerFormat

@@ -56,7 +56,7 @@ Public Class Libraries
 	End Sub
 
 	Public Sub Resolve()
-		With ServiceLocator.GetComputer().FileSystem
+		With My.Computer.FileSystem
 			' Walks backwards so RemoveAt does not shift the indices still to be visited.
 			For Index As Integer = Count - 1 To 0 Step -1
 				Dim Library As Library = Item(Index)

@@ -17,7 +17,7 @@ Namespace My
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
         Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
             If My.Application.SaveMySettingsOnExit Then
-                Global.MySettingsModule.GetSettings.Save()
+                Global.Calbezo.Hazop.MySettingsModule.GetSettings.Save()
             End If
         End Sub
 #End If
@@ -37,6 +37,14 @@ Namespace My
                     End If
 #End If
                 Return defaultInstance
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")> _
+        Public ReadOnly Property LicenseConfigOverrideUserSettings() As Boolean
+            Get
+                Return CType(Me("LicenseConfigOverrideUserSettings"), Boolean)
             End Get
         End Property
     End Class
