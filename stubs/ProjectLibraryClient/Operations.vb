@@ -1,6 +1,6 @@
 ' Stands in for ProjectLibraryClient.Operations: check-out, view, check-in and administration
 ' against the folder store (LibraryStore), local drafts and backups, the login test and the
-' reporting database. Choices are made in a small list dialog; Chooser can be replaced (tests).
+' reporting database. Choices are made in a small list dialog (ProjectPicker).
 Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml.Serialization
@@ -28,10 +28,13 @@ Namespace Global.ProjectLibraryClient.Operations
 
     End Class
 
-    ''' <summary>Picks one of a list of names: returns its index, or -1 when cancelled.</summary>
+    ''' <summary>Picks one of a list of names: returns its index, or -1 when cancelled. Chooser and Notify can be replaced (tests).</summary>
     Public NotInheritable Class ProjectPicker
 
         Public Shared Property Chooser As Func(Of String, String(), Integer) = AddressOf ShowDialog
+
+        ''' <summary>Shows the library's messages (refusals, failures).</summary>
+        Public Shared Property Notify As Action(Of String) = Sub(text) MessageBox.Show(text, "Project Library", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
         Private Shared Function ShowDialog(ByVal title As String, ByVal names As String()) As Integer
             Using form As New Form With {.Text = title, .Width = 420, .Height = 360, .StartPosition = FormStartPosition.CenterParent,
@@ -52,7 +55,7 @@ Namespace Global.ProjectLibraryClient.Operations
         End Function
 
         Friend Shared Sub ShowMessage(ByVal text As String)
-            MessageBox.Show(text, "Project Library", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Notify.Invoke(text)
         End Sub
 
     End Class
