@@ -147,7 +147,7 @@ Namespace Global.ProjectLibraryClient.Operations
             Return True
         End Function
 
-        ''' <summary>Lists the projects; New, Delete and Cancel Check-out act on the store.</summary>
+        ''' <summary>Lists the projects; New (named in the box above the list), Delete and Cancel Check-out act on the store.</summary>
         Public Sub Administration(ByVal owner As IntPtr)
             Try
                 Dim projects As List(Of StoredProject) = OpenStore().List()
@@ -171,10 +171,11 @@ Namespace Global.ProjectLibraryClient.Operations
                                                            End Sub
                                   buttons.Controls.Add(button)
                               End Sub
-                    add("New...", Sub()
-                                      Dim name As String = Microsoft.VisualBasic.Interaction.InputBox("Project name:", form.Text).Trim()
-                                      If name <> "" Then CreateProject(name)
-                                  End Sub)
+                    Dim newName As New TextBox With {.Dock = DockStyle.Top}
+                    add("New", Sub()
+                                   If newName.Text.Trim() <> "" Then CreateProject(newName.Text.Trim())
+                                   newName.Clear()
+                               End Sub)
                     add("Delete", Sub()
                                       If list.SelectedIndex >= 0 AndAlso Not DeleteProject(projects(list.SelectedIndex).ID) Then
                                           ProjectPicker.ShowMessage("A checked out project cannot be deleted.")
@@ -183,7 +184,7 @@ Namespace Global.ProjectLibraryClient.Operations
                     add("Cancel Check-out", Sub()
                                                 If list.SelectedIndex >= 0 Then CancelCheckout(projects(list.SelectedIndex).ID)
                                             End Sub)
-                    form.Controls.AddRange({list, buttons})
+                    form.Controls.AddRange({list, newName, buttons})
                     refresh()
                     form.ShowDialog()
                 End Using
