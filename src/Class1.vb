@@ -111,7 +111,7 @@ Class FileCopier
                 Dim myFilename = .CombinePath(destFolder, .GetFileInfo(fileX).Name)
 
                 ' Only destination paths over 56 characters are shortened: the root before the
-                ' first backslash (or the server name of a UNC path) plus "..." plus the last 56
+                ' first directory separator (or the server name of a UNC path) plus "..." plus the last 56
                 ' characters. For example, "C:\" followed by 70 more characters becomes "C:" +
                 ' "..." + the last 56, which is 61 characters.
                 If myFilename.Length > 56 Then
@@ -120,7 +120,7 @@ Class FileCopier
                     If myFilename.Substring(0, 2) = "\\" Then
                         myIndex = myFilename.IndexOf("\"c, 2)
                     Else
-                        myIndex = myFilename.IndexOf("\"c)
+                        myIndex = myFilename.IndexOf(IO.Path.DirectorySeparatorChar)
                     End If
                     myFilename = myFilename.Substring(0, myIndex) + "..." + myFilename.Substring(myFilename.Length - 56)
 

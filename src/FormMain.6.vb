@@ -185,7 +185,7 @@ Partial Public Class FormMain
     Private Sub InitializeProjectData()
         Try
             Dim copier As New FileCopier
-            copier.AddProgressHandler(AddressOf RaiseSplashStatus)
+            AddHandler copier.FileCopyProcess, AddressOf RaiseSplashStatus
 
             Dim fs As Microsoft.VisualBasic.MyServices.FileSystemProxy = My.Computer.FileSystem
 
