@@ -49,7 +49,7 @@ Namespace Calbezo.Reporting
         Public Sub ComboBoxSelectByValue(ByVal comboBox As ComboBox, ByVal value As Object, ByVal defaultIndex As Integer)
             For i As Integer = 0 To comboBox.Items.Count - 1
                 Dim item As ListItem = TryCast(comboBox.Items(i), ListItem)
-                If item IsNot Nothing AndAlso Object.Equals(item.Value, value) Then
+                If item IsNot Nothing AndAlso ListItem.ValuesEqual(item.Value, value) Then
                     comboBox.SelectedIndex = i
                     Return
                 End If

@@ -21,10 +21,26 @@ Namespace Calbezo.Reporting
         Public Overrides Function ToString() As String
             Return Name
         End Function
+
+        ''' <summary>Equal values, an enum value and its number counting as equal.</summary>
+        Friend Shared Function ValuesEqual(ByVal a As Object, ByVal b As Object) As Boolean
+            If Object.Equals(a, b) Then Return True
+            If a Is Nothing OrElse b Is Nothing Then Return False
+            If (TypeOf a Is [Enum] OrElse IsNumeric(a)) AndAlso (TypeOf b Is [Enum] OrElse IsNumeric(b)) Then Return CLng(a) = CLng(b)
+            Return False
+        End Function
     End Class
 
     Public Class ListItems
         Inherits List(Of ListItem)
+
+        Public Function FindByValue(ByVal value As Object) As ListItem
+            Return Find(Function(item) ListItem.ValuesEqual(item.Value, value))
+        End Function
+
+        Public Function FindByName(ByVal name As String) As ListItem
+            Return Find(Function(item) String.Equals(item.Name, name, StringComparison.OrdinalIgnoreCase))
+        End Function
     End Class
 
     Public Class Color
