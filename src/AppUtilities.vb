@@ -640,6 +640,75 @@ Friend Class AppUtilities
         Return rectangle_Text
     End Function 'GetCellTextBounds
 
+    ''' <summary>
+    ''' Space kept between the text and each edge of its rectangle, by the measuring and the
+    ''' drawing below alike.
+    ''' </summary>
+    Private Const Int_TextMarginX As Integer = 2
+    Private Const Int_TextMarginY As Integer = 2
+
+    ''' <summary>
+    ''' Text flags for the style: its alignment (NotSet is top left) and, when WrapMode is True,
+    ''' word wrapping.
+    ''' </summary>
+    Private Shared Function GetTextFlags(ByVal cellStyle As DataGridViewCellStyle) As TextFormatFlags
+        Dim flags As TextFormatFlags = TextFormatFlags.NoPrefix Or TextFormatFlags.NoPadding
+        Select Case cellStyle.Alignment
+            Case DataGridViewContentAlignment.MiddleLeft, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.MiddleRight
+                flags = flags Or TextFormatFlags.VerticalCenter
+            Case DataGridViewContentAlignment.BottomLeft, DataGridViewContentAlignment.BottomCenter, DataGridViewContentAlignment.BottomRight
+                flags = flags Or TextFormatFlags.Bottom
+        End Select
+        Select Case cellStyle.Alignment
+            Case DataGridViewContentAlignment.TopCenter, DataGridViewContentAlignment.MiddleCenter, DataGridViewContentAlignment.BottomCenter
+                flags = flags Or TextFormatFlags.HorizontalCenter
+            Case DataGridViewContentAlignment.TopRight, DataGridViewContentAlignment.MiddleRight, DataGridViewContentAlignment.BottomRight
+                flags = flags Or TextFormatFlags.Right
+        End Select
+        If cellStyle.WrapMode = DataGridViewTriState.True Then flags = flags Or TextFormatFlags.WordBreak
+        Return flags
+    End Function 'GetTextFlags
+
+    ''' <summary>
+    ''' Height the text needs in the style's font, wrapped to the rectangle's width when the style
+    ''' wraps, margins included. Blank text measures as one line.
+    ''' </summary>
+    Friend Shared Function MeasureStringHeight(ByVal graphics As Graphics, ByVal rect As Rectangle, ByVal text As String, ByVal cellStyle As DataGridViewCellStyle) As Integer
+        If String.IsNullOrEmpty(text) Then text = "^_"
+        Dim width As Integer = Math.Max(1, rect.Width - 2 * Int_TextMarginX)
+        Dim size As Size = TextRenderer.MeasureText(graphics, text, cellStyle.Font, New Size(width, Integer.MaxValue), GetTextFlags(cellStyle))
+        Return size.Height + 2 * Int_TextMarginY
+    End Function 'MeasureStringHeight
+
+    ''' <summary>
+    ''' Width of the text's widest line in the style's font, unwrapped, margins included.
+    ''' </summary>
+    Friend Shared Function MeasureStringWidth(ByVal graphics As Graphics, ByVal text As String, ByVal cellStyle As DataGridViewCellStyle) As Integer
+        If String.IsNullOrEmpty(text) Then Return 2 * Int_TextMarginX
+        Dim flags As TextFormatFlags = GetTextFlags(cellStyle) And Not TextFormatFlags.WordBreak
+        Return TextRenderer.MeasureText(graphics, text, cellStyle.Font, New Size(Integer.MaxValue, Integer.MaxValue), flags).Width + 2 * Int_TextMarginX
+    End Function 'MeasureStringWidth
+
+    ''' <summary>
+    ''' Draws the text inside the rectangle in the style's font, alignment and wrapping, in the
+    ''' selection fore colour when selected. The sides the border's Mode names get a line of its
+    ''' colour and width; a border of Nothing draws none. The background is left to the caller.
+    ''' </summary>
+    Friend Shared Sub DrawToGraphicsStringRect(ByVal graphics As Graphics, ByVal rect As Rectangle, ByVal border As Reporting.Border, ByVal text As Object, ByVal cellStyle As DataGridViewCellStyle, ByVal selected As Boolean)
+        Dim foreColor As System.Drawing.Color = If(selected, cellStyle.SelectionForeColor, cellStyle.ForeColor)
+        Dim textRect As Rectangle = Rectangle.Inflate(rect, -Int_TextMarginX, -Int_TextMarginY)
+        If text IsNot Nothing AndAlso textRect.Width > 0 AndAlso textRect.Height > 0 Then
+            TextRenderer.DrawText(graphics, text.ToString, cellStyle.Font, textRect, foreColor, GetTextFlags(cellStyle))
+        End If
+        If border Is Nothing OrElse border.Mode = Reporting.Border.BorderMode.None Then Return
+        Using pen As New Pen(border.Color.ToColor, border.Width)
+            If (border.Mode And Reporting.Border.BorderMode.Left) <> 0 Then graphics.DrawLine(pen, rect.Left, rect.Top, rect.Left, rect.Bottom - 1)
+            If (border.Mode And Reporting.Border.BorderMode.Top) <> 0 Then graphics.DrawLine(pen, rect.Left, rect.Top, rect.Right - 1, rect.Top)
+            If (border.Mode And Reporting.Border.BorderMode.Right) <> 0 Then graphics.DrawLine(pen, rect.Right - 1, rect.Top, rect.Right - 1, rect.Bottom - 1)
+            If (border.Mode And Reporting.Border.BorderMode.Bottom) <> 0 Then graphics.DrawLine(pen, rect.Left, rect.Bottom - 1, rect.Right - 1, rect.Bottom - 1)
+        End Using
+    End Sub 'DrawToGraphicsStringRect
+
 #End Region 'Draw Text
 
 #Region "IsNull"

@@ -534,11 +534,11 @@ Public Class ControlStudy
                     If HazopData.StudyRecords.GetCount(Guid.Empty, node.ID, Guid.Empty, Guid.Empty) > 0 Then
                         ' Make text black if records exist for this node
                         tvNode.ForeColor = SystemColors.WindowText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Regular)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Regular)
                     Else
                         ' Make text red if no study records exist for this node
                         tvNode.ForeColor = SystemColors.GrayText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Italic)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Italic)
                     End If
 
 				Case NodeItem.NodeType.Parameter
@@ -547,11 +547,11 @@ Public Class ControlStudy
                     If HazopData.StudyRecords.GetCount(Guid.Empty, nodeID, CType(item.ObjectData, Data.Parameter).ID, Guid.Empty) > 0 Then
                         ' Make text black if records exist for this node
                         tvNode.ForeColor = SystemColors.WindowText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Regular)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Regular)
                     Else
                         ' Make text red if no study records exist for this node
                         tvNode.ForeColor = SystemColors.GrayText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Italic)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Italic)
                     End If
 
 				Case NodeItem.NodeType.ParameterGuideWord
@@ -561,11 +561,11 @@ Public Class ControlStudy
                     If HazopData.StudyRecords.GetCount(Guid.Empty, nodeID, parameterID, CType(item.ObjectData, Data.GuideWord).ID) > 0 Then
                         ' Make text black if records exist for this node
                         tvNode.ForeColor = SystemColors.WindowText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Regular)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Regular)
                     Else
                         ' Make text red if no study records exist for this node
                         tvNode.ForeColor = SystemColors.GrayText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Italic)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Italic)
                     End If
 
 			End Select
@@ -581,11 +581,11 @@ Public Class ControlStudy
                     If HazopData.StudyRecords.GetCount(Guid.Empty, node.ID, Guid.Empty) > 0 Then
                         ' Make text black if records exist for this node
                         tvNode.ForeColor = SystemColors.WindowText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Regular)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Regular)
                     Else
                         ' Make text red if no study records exist for this node
                         tvNode.ForeColor = SystemColors.GrayText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Italic)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Italic)
                     End If
 
 				Case NodeItem.NodeType.Deviation
@@ -593,11 +593,11 @@ Public Class ControlStudy
                     If HazopData.StudyRecords.GetCount(Guid.Empty, nodeID, CType(item.ObjectData, Data.Deviation).ID) > 0 Then
                         ' Make text black if records exist for this node
                         tvNode.ForeColor = SystemColors.WindowText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Regular)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Regular)
                     Else
                         ' Make text red if no study records exist for this node
                         tvNode.ForeColor = SystemColors.GrayText
-                        tvNode.NodeFont = New Font(tvwTree.Font, FontStyle.Italic)
+                        tvNode.NodeFont = New System.Drawing.Font(tvwTree.Font, FontStyle.Italic)
                     End If
 
 			End Select

@@ -164,7 +164,7 @@ Public Class PersonCell
 
 
                 ' The label is formatted again from value rather than taken from formattedValue.
-                AppUtilities.DrawString(graphics, rect, Object_To_FormattedValue(value), cellStyle, Me.Selected())
+                AppUtilities.DrawToGraphicsStringRect(graphics, rect, Nothing, Object_To_FormattedValue(value), cellStyle, Me.Selected())
 
             End If
 
@@ -215,13 +215,13 @@ Public Class PersonCell
 
                 ' Only the height is fixed, so the width is measured for that height.
                 rect = New Rectangle(0, 0, 21, constraintSize.Height - 1)
-                Return New Size(AppUtilities.GetWidth(graphics, rect, item, cellStyle), constraintSize.Height)
+                Return New Size(AppUtilities.MeasureStringWidth(graphics, item, cellStyle), constraintSize.Height)
 
             Else
 
                 ' The width is fixed, so the height is measured for text wrapped to that width.
                 rect = New Rectangle(0, 0, constraintSize.Width - 1, 21)
-                Return New Size(constraintSize.Width, AppUtilities.GetHeight(graphics, rect, item, cellStyle))
+                Return New Size(constraintSize.Width, AppUtilities.MeasureStringHeight(graphics, rect, item, cellStyle))
 
             End If
 

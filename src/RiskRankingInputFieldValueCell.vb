@@ -154,12 +154,12 @@ Public Class RiskRankingInputFieldValueCell
             Dim rect = New Rectangle(0, 0, 21, constraintSize.Height - 1)
 
             ' Adds 22 to the measured text width, so text 80 wide asks for 102.
-            Return New Size(AppUtilities.GetWidth(graphics, item, cellStyle) + 22, constraintSize.Height)
+            Return New Size(AppUtilities.MeasureStringWidth(graphics, item, cellStyle) + 22, constraintSize.Height)
 
         Else
             Dim rect = New Rectangle(0, 0, constraintSize.Width - 1, 21)
             ' Adds 12 to the measured height, so a 15-pixel line asks for 27.
-            Return New Size(constraintSize.Width, AppUtilities.GetHeight(graphics, rect, item, cellStyle) + 12)
+            Return New Size(constraintSize.Width, AppUtilities.MeasureStringHeight(graphics, rect, item, cellStyle) + 12)
 
         End If
 
@@ -244,7 +244,7 @@ Public Class RiskRankingInputFieldValueCell
                     End Using
 
 
-                    AppUtilities.DrawString(graphics, rect, Object_To_FormattedValue(value), cellStyle, Me.Selected)
+                    AppUtilities.DrawToGraphicsStringRect(graphics, rect, Nothing, Object_To_FormattedValue(value), cellStyle, Me.Selected)
 
                 Finally
 

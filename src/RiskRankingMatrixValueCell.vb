@@ -160,12 +160,12 @@ Public Class RiskRankingMatrixValueCell
 
             Dim rect = New Rectangle(0, 0, 21, constraintSize.Height - 1)
 
-            Return New Size(AppUtilities.GetWidth(graphics, item, cellStyle), constraintSize.Height)
+            Return New Size(AppUtilities.MeasureStringWidth(graphics, item, cellStyle), constraintSize.Height)
 
         Else
             Dim rect = New Rectangle(0, 0, constraintSize.Width - 1, 21)
 
-            Return New Size(constraintSize.Width, AppUtilities.GetHeight(graphics, rect, item, cellStyle))
+            Return New Size(constraintSize.Width, AppUtilities.MeasureStringHeight(graphics, rect, item, cellStyle))
 
         End If
 
@@ -273,7 +273,7 @@ Public Class RiskRankingMatrixValueCell
 
                     End Using
 
-                    AppUtilities.DrawString(graphics, rect, Object_To_FormattedValue(value), cellStyle, Me.Selected)
+                    AppUtilities.DrawToGraphicsStringRect(graphics, rect, Nothing, Object_To_FormattedValue(value), cellStyle, Me.Selected)
 
                 Finally
 
