@@ -154,7 +154,7 @@ Public Class ControlCompanies
             ' nothing is selected.
             Select Case objNode.NodeKind
                 Case NodeItem.NodeType.Company
-                    Dim ctlCompany As ControlCompany = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlCompany", Project.OperationModeOptions.Normal, False, False), ControlCompany)
+                    Dim ctlCompany As ControlCompany = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlCompany", Project.OperationModeOptions.Project, False, False), ControlCompany)
                     ' AddMode is True only while Add is creating the node, so a freshly added
                     ' entry opens its panel in add mode.
                     ctlCompany.AddMode = AddMode
@@ -162,19 +162,19 @@ Public Class ControlCompanies
                     ctlCompany.LoadData(HazopData, objNode.ObjectData)
                     ctlCompany.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Person
-                    Dim ctlPerson As ControlPerson = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlPerson", Project.OperationModeOptions.Normal, False, False), ControlPerson)
+                    Dim ctlPerson As ControlPerson = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlPerson", Project.OperationModeOptions.Project, False, False), ControlPerson)
                     ctlPerson.AddMode = AddMode
                     ctlPerson.NodeName = tvwTree.SelectedNode.Text
                     ctlPerson.LoadData(HazopData, objNode.ObjectData)
                     ctlPerson.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Action
-                    Dim cAction As ControlAction = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlAction", Project.OperationModeOptions.Normal, False, False), ControlAction)
+                    Dim cAction As ControlAction = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlAction", Project.OperationModeOptions.Project, False, False), ControlAction)
                     cAction.DisableResponsiblePerson = True
                     cAction.NodeName = tvwTree.SelectedNode.Text
                     cAction.LoadData(HazopData, objNode.ObjectData)
                     cAction.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 Case NodeItem.NodeType.Task
-                    Dim ctlTask As ControlTask = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlTask", Project.OperationModeOptions.Normal, False, False), ControlTask)
+                    Dim ctlTask As ControlTask = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlTask", Project.OperationModeOptions.Project, False, False), ControlTask)
                     ctlTask.DisableResponsiblePerson = True
                     ctlTask.NodeName = tvwTree.SelectedNode.Text
                     ctlTask.LoadData(HazopData, objNode.ObjectData)
@@ -393,7 +393,7 @@ Public Class ControlCompanies
                         HazopData.Persons.Delete(objCompany.ID)
                         ' Removing the personnel and removing the company are recorded as two
                         ' separate undo steps.
-                        HazopData._undo.Add(Translation.TranslateText("Delete personnel"))
+                        HazopData._undo.method_1(Translation.TranslateText("Delete personnel"))
 
                         ' Keeps the tree in step with the personnel just deleted from the data.
                         tvwTree.SelectedNode.Nodes.Clear()
@@ -403,7 +403,7 @@ Public Class ControlCompanies
                 End If
 
                 HazopData.Companies.Remove(objCompany)
-                HazopData._undo.Add(Translation.TranslateText("Delete company"))
+                HazopData._undo.method_1(Translation.TranslateText("Delete company"))
                 tvwTree.SelectedNode.Remove()
 
                 ' After the removal the tree may select another node. If none remains, the detail
@@ -413,7 +413,7 @@ Public Class ControlCompanies
             ElseIf objNodeItem.NodeKind = NodeItem.NodeType.Person Then
                 Dim objPerson As Person = CType(objNodeItem.ObjectData, Person)
                 HazopData.Persons.Remove(objPerson)
-                HazopData._undo.Add(Translation.TranslateText("Delete person"))
+                HazopData._undo.method_1(Translation.TranslateText("Delete person"))
                 tvwTree.SelectedNode.Remove()
             End If
 
@@ -448,7 +448,7 @@ Public Class ControlCompanies
                 If Mode = NodeItem.NodeType.Company Then
                     Dim objCompany As Company = HazopData.Companies.Unique()
                     HazopData.Companies.Add(objCompany)
-                    HazopData._undo.Add(Translation.TranslateText("Add company"))
+                    HazopData._undo.method_1(Translation.TranslateText("Add company"))
 
                     ' The selection is cleared before the new node is selected. AfterSelect then
                     ' loads the new node's panel while AddMode is still True.
@@ -470,7 +470,7 @@ Public Class ControlCompanies
 
                     Dim objPerson As Person = HazopData.Persons.Unique(objCompany.ID)
                     HazopData.Persons.Add(objPerson)
-                    HazopData._undo.Add(Translation.TranslateText("Add person"))
+                    HazopData._undo.method_1(Translation.TranslateText("Add person"))
 
                     tvwTree.SelectedNode = Nothing
 

@@ -16,7 +16,7 @@ Public Class ControlGuideWord
         controlDataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
         'Load auto complete bindings
-        With ServiceLocator.GetForms().GetMainForm().AutoComplete
+        With My.Forms.FormMain.AutoComplete
             AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, .GuideWordNames))
         End With
 
@@ -44,7 +44,7 @@ Public Class ControlGuideWord
         controlDataBindings.Load(ObjectData)
 
         'Load auto complete bindings.
-        AutoCompleteBindings.LoadAll(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' Focus moves to the name only when a new guide word is being added.
         If AddMode Then NameTextBox.Focus()

@@ -134,7 +134,7 @@ Partial Public Class FormMain
 
                 AddHandler _reportDesigner.UpdateWindowList, AddressOf formReportDesigner_0_UpdateWindowList
                 AddHandler _reportDesigner.SelectApplication, AddressOf formReportDesigner_0_SelectApplication
-                AddHandler _reportDesigner.FormClosed, AddressOf formReportDesigner_0_FormClosed
+                AddHandler _reportDesigner.FormClosed, AddressOf _reportDesigner_FormClosed
                 ' The designer, the print control and the export control all route WriteDatabase
                 ' and DynamicReport to the same handlers on this form.
                 AddHandler _reportDesigner.WriteDatabase, AddressOf Me.controlExport_0_WriteDatabase
@@ -292,6 +292,10 @@ Partial Public Class FormMain
         End Try
     End Sub
 
+    Private Shared Function IsChecked(ByVal item As OutlookBarItem) As Boolean
+        Return item.Checked
+    End Function
+
     ''' <summary>
     ''' Only the first control in pnlControls is examined, because the panel hosts the single data
     ''' control for the current outlook bar item. Nothing happens if the panel is empty or the
@@ -314,8 +318,8 @@ Partial Public Class FormMain
             ' The bindings are refreshed before the mode is applied, so the mode also reaches
             ' controls bound since the last refresh. The mode is read from the settings at call
             ' time, so changes saved in Options take effect here.
-            CType(target, ControlBase).AutoCompleteBindings.UpdateBindings(False)
-            CType(target, ControlBase).AutoCompleteBindings.ApplyMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
+            CType(target, ControlBase).AutoCompleteBindings.ApplyAutoComplete(False)
+            CType(target, ControlBase).AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
         End If
         Return Nothing
     End Function

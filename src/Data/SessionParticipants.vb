@@ -101,7 +101,7 @@ Namespace Data
         '****************************************************************************************************
         'Find the specified object
         '****************************************************************************************************
-        Public Function FindByID(ByVal SessionID As Guid, ByVal PersonID As Guid) As SessionParticipant
+        Public Overloads Function FindByID(ByVal SessionID As Guid, ByVal PersonID As Guid) As SessionParticipant
             ' Returns the first participant matching both session and person, or Nothing if there
             ' is none.
             For Each tmpObject As SessionParticipant In Me
@@ -113,7 +113,7 @@ Namespace Data
         '****************************************************************************************************
         'Return subset of objects that match the specified ID
         '****************************************************************************************************
-        Public Function FindByID(ByVal BySession As Boolean, ByVal ID As Guid) As SessionParticipants
+        Public Overloads Function FindByID(ByVal BySession As Boolean, ByVal ID As Guid) As SessionParticipants
 
             ' Always returns a collection, which is empty when nothing matches.
             Dim tmpSubset As New SessionParticipants
@@ -156,10 +156,10 @@ Namespace Data
             ' must stay in step with the FieldIndex cases in SetDatabaseValue.
             ReportColumns.Clear()
 
-            ReportColumns.Add(New Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
-            ReportColumns.Add(New Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
-            ReportColumns.Add(New Column("PersonID", translation.Translate("Person"), ReportColumnType.Guid, True, "Persons", "ID"))
-            ReportColumns.Add(New Column("Roles", translation.Translate("Roles"), ReportColumnType.Text, False))
+            ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
+            ReportColumns.Add(New Reports.Column("SessionID", translation.Translate("Session"), ReportColumnType.Guid, True, "Sessions", "ID"))
+            ReportColumns.Add(New Reports.Column("PersonID", translation.Translate("Person"), ReportColumnType.Guid, True, "Persons", "ID"))
+            ReportColumns.Add(New Reports.Column("Roles", translation.Translate("Roles"), ReportColumnType.Text, False))
 
             Return ReportColumns
 

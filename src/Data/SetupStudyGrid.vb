@@ -198,6 +198,14 @@ Namespace Data
         End Sub
 
         ''' <summary>
+        ''' Called after a study is read or created. The default formats come from PostCreate and are
+        ''' stored with the study.
+        ''' </summary>
+        Public Sub PostRead()
+            SetInitialDisplayIndices()
+        End Sub
+
+        ''' <summary>
         ''' The list items carry the enum values, so the selected item's value can be assigned to
         ''' ReportLineSpacing.
         ''' </summary>

@@ -73,7 +73,7 @@ Public Class StudyRecordCauses
         Next
     End Sub
 
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal CauseID As Guid) As StudyRecordCause
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal CauseID As Guid) As StudyRecordCause
         For Each link As StudyRecordCause In Me
             If link.StudyRecordID = StudyRecordID And link.CauseID = CauseID Then
                 Return link
@@ -169,7 +169,7 @@ Public Class StudyRecordCauses
         Return result
     End Function
 
-    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Column)
+    Public Overrides Function CreateReportDatabaseColumns(ByVal translation As Translation) As List(Of Reports.Column)
         ReportColumns.Clear()
         ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
         ReportColumns.Add(New Reports.Column("StudyRecordID", translation.Translate("Study Record"), ReportColumnType.Guid, True, "Study Records", "ID"))
@@ -209,7 +209,7 @@ Public Class StudyRecordCauses
         If ParentHazop.Setup.SetupStudyGrid.CauseNumberingMode = SetupStudyGrid.NumberingModeOptions.Deviation Then
             ' The record must be in ParentHazop.StudyRecords, because its node and deviation or
             ' parameter and guide word pick the records that share one sequence.
-            With ParentHazop.StudyRecords.FindByID(StudyRecordID)
+            With CType(ParentHazop.StudyRecords.FindByID(StudyRecordID), StudyRecord)
                 Dim subsetRecords As StudyRecords
                 If ParentHazop.Setup.SetupDeviations.UseParameterGuideWords Then
                     subsetRecords = ParentHazop.StudyRecords.GetSubset(Guid.Empty, .NodeID, .ParameterID, .GuideWordID, StudyRecords.SubsetMode.Normal, Nothing)

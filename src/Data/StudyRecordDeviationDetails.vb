@@ -71,7 +71,7 @@ Public Class StudyRecordDeviationDetails
         Next
     End Sub
     ' find a StudyRecordDeviationDetail by its ID
-    Public Function FindByID(ByVal StudyRecordID As Guid, ByVal DeviationDetailID As Guid) As StudyRecordDeviationDetail
+    Public Overloads Function FindByID(ByVal StudyRecordID As Guid, ByVal DeviationDetailID As Guid) As StudyRecordDeviationDetail
         ' Returns the first link matching both IDs, or Nothing when the pair is not linked.
         For Each FindByIDStudyRecordDeviationDetail As StudyRecordDeviationDetail In Me
             If FindByIDStudyRecordDeviationDetail.StudyRecordID = StudyRecordID And FindByIDStudyRecordDeviationDetail.DeviationDetailID = DeviationDetailID Then
@@ -240,7 +240,7 @@ Public Class StudyRecordDeviationDetails
             Dim SubsetStudyRecords As StudyRecords
             Dim DeviationDetail As StudyRecordDeviationDetail
             'As the deviation is the same for all SubsetStudyRecords, we can take the first.
-            StudyRecord = ParentHazop.StudyRecords.FindByID(StudyRecordID)
+            StudyRecord = CType(ParentHazop.StudyRecords.FindByID(StudyRecordID), StudyRecord)
             If ParentHazop.Setup.SetupDeviations.UseParameterGuideWords Then
                 SubsetStudyRecords = ParentHazop.StudyRecords.GetSubset(Guid.Empty, StudyRecord.NodeID, StudyRecord.ParameterID, StudyRecord.GuideWordID, StudyRecords.SubsetMode.Normal, Nothing)
             Else
