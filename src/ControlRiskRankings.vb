@@ -315,7 +315,7 @@ Public Class ControlRiskRankings
                     RiskRanking = HazopData.RiskRankings.Unique()
                     HazopData.RiskRankings.Add(RiskRanking)
                     ' The undo entry is recorded after the ranking has been added.
-                    HazopData._undo.Add(Translation.TranslateText("Add risk ranking"))
+                    HazopData._undo.method_1(Translation.TranslateText("Add risk ranking"))
                 ElseIf Mode = NodeItem.NodeType.RiskRankingPredefined Then
                     Dim FormSelectPredefinedRiskRanking As New FormSelectPredefinedRiskRanking
 
@@ -324,7 +324,7 @@ Public Class ControlRiskRankings
                     End If
 
                     RiskRanking = RiskRanking.CreatePredefinedType(FormSelectPredefinedRiskRanking.PredefinedType, HazopData)
-                    HazopData._undo.Add(Translation.TranslateText("Add pre-defined risk ranking"))
+                    HazopData._undo.method_1(Translation.TranslateText("Add pre-defined risk ranking"))
                 End If
 
                 ' Clearing the selection first means the later assignment always raises the select
@@ -368,7 +368,7 @@ Public Class ControlRiskRankings
             HazopData.RiskRankings.Remove(RiskRanking)
             ' The undo entry is recorded after the ranking has been removed from the data and
             ' before the node is removed.
-            HazopData._undo.Add(Translation.TranslateText("Delete risk ranking"))
+            HazopData._undo.method_1(Translation.TranslateText("Delete risk ranking"))
             tvwTree.SelectedNode.Remove()
 
             ' If no node is left, the handler is called directly with no selection, which clears
