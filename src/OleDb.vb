@@ -1,8 +1,8 @@
 ' Stands in for System.Data.OleDb's connection, command, reader and schema GUIDs with the Jet/ACE
 ' provider behind them, which Mono does not have. Being in source, these classes are taken before
 ' the ones in System.Data. The database named by "Data Source" in the connection string is read
-' through SQLite (Mono.Data.Sqlite): an Access file here is a SQLite file holding the tables.
-Imports Mono.Data.Sqlite
+' through the report library's DataSource, the same engine as the report database.
+Imports ReportSource = Calbezo.Reporting.DataSource
 
 Namespace Global.System.Data.OleDb
 
@@ -14,72 +14,65 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Implements IDisposable
 
-        Friend ReadOnly Connection As SqliteConnection
-        Friend Reader As OleDbDataReader
+        Friend ReadOnly Source As New ReportSource.Source
+        Friend Connection As ReportSource.Connection
+        Friend Reader As ReportSource.DataReader
 
         Public Sub New(ByVal ConnectionString As String)
             Dim Builder As New Common.DbConnectionStringBuilder
             Builder.ConnectionString = ConnectionString
-            Connection = New SqliteConnection("Data Source=" & CStr(Builder("Data Source")) & ";Version=3;FailIfMissing=True")
+            Source.Mode = ReportSource.Source.ConnectionMode.AccessMDB
+            Source.Database = CStr(Builder("Data Source"))
         End Sub
 
         Public Sub Open()
-            Connection.Open()
+            Connection = New ReportSource.Connection(Source, False)
         End Sub
 
         ''' <summary>
-        ''' Tables: one row per user table (TABLE_NAME, TABLE_TYPE "TABLE"). Columns: one row per
-        ''' column of the table named by the third restriction (COLUMN_NAME, DATA_TYPE as an
-        ''' OleDbType code worked out from the declared type).
+        ''' Tables: one row per table (TABLE_NAME). Columns: one row per column of the table named
+        ''' by the third restriction (COLUMN_NAME, and DATA_TYPE as an OleDbType code).
         ''' </summary>
         Public Function GetOleDbSchemaTable(ByVal Schema As Guid, ByVal Restrictions As Object()) As DataTable
             Dim Table As New DataTable
             If Schema = OleDbSchemaGuid.Tables Then
                 Table.Columns.Add("TABLE_NAME", GetType(String))
-                Table.Columns.Add("TABLE_TYPE", GetType(String))
-                Using Command As New SqliteCommand("SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite_%' ORDER BY name", Connection)
-                    Using Reader = Command.ExecuteReader()
-                        Do While Reader.Read()
-                            Table.Rows.Add(Reader.GetString(0), "TABLE")
-                        Loop
-                    End Using
-                End Using
+                For Each Item In Source.GetTables(Connection)
+                    Table.Rows.Add(Item.TableName)
+                Next
             ElseIf Schema = OleDbSchemaGuid.Columns Then
                 Table.Columns.Add("COLUMN_NAME", GetType(String))
                 Table.Columns.Add("DATA_TYPE", GetType(Integer))
-                Using Command As New SqliteCommand("SELECT name, type FROM pragma_table_info(@table)", Connection)
-                    Command.Parameters.AddWithValue("@table", CStr(Restrictions(2)))
-                    Using Reader = Command.ExecuteReader()
-                        Do While Reader.Read()
-                            Table.Rows.Add(Reader.GetString(0), CInt(OleDbTypeOf(Reader.GetString(1))))
-                        Loop
-                    End Using
-                End Using
+                For Each Item In Source.GetTableColumns(Connection, CStr(Restrictions(2)))
+                    Table.Rows.Add(Item.ColumnName, CInt(OleDbTypeOf(Item.Type)))
+                Next
             End If
             Return Table
         End Function
 
-        Private Shared Function OleDbTypeOf(ByVal Declared As String) As OleDbType
-            Declared = Declared.ToUpperInvariant()
-            If Declared.Contains("BIGINT") Then Return OleDbType.BigInt
-            If Declared.Contains("SMALLINT") OrElse Declared.Contains("SHORT") Then Return OleDbType.SmallInt
-            If Declared.Contains("INT") OrElse Declared.Contains("LONG") AndAlso Not Declared.Contains("LONGTEXT") Then Return OleDbType.Integer
-            If Declared.Contains("BIT") OrElse Declared.Contains("BOOL") OrElse Declared.Contains("YESNO") Then Return OleDbType.Boolean
-            If Declared.Contains("DATE") OrElse Declared.Contains("TIME") Then Return OleDbType.Date
-            If Declared.Contains("REAL") OrElse Declared.Contains("DOUB") OrElse Declared.Contains("FLOA") OrElse Declared.Contains("NUMERIC") OrElse Declared.Contains("DECIMAL") Then Return OleDbType.Double
-            If Declared.Contains("MEMO") OrElse Declared.Contains("LONGTEXT") OrElse Declared.Contains("NOTE") Then Return OleDbType.LongVarWChar
-            If Declared.Contains("BLOB") OrElse Declared.Contains("BINARY") OrElse Declared.Contains("OLE") Then Return OleDbType.LongVarBinary
-            Return OleDbType.VarWChar
+        Private Shared Function OleDbTypeOf(ByVal Type As ReportSource.Column.DataType) As OleDbType
+            Select Case Type
+                Case ReportSource.Column.DataType.LongText, ReportSource.Column.DataType.Memo, ReportSource.Column.DataType.RichText : Return OleDbType.LongVarWChar
+                Case ReportSource.Column.DataType.Bool : Return OleDbType.Boolean
+                Case ReportSource.Column.DataType.DateTime : Return OleDbType.Date
+                Case ReportSource.Column.DataType.Int16 : Return OleDbType.SmallInt
+                Case ReportSource.Column.DataType.Int32, ReportSource.Column.DataType.Integer : Return OleDbType.Integer
+                Case ReportSource.Column.DataType.Int64 : Return OleDbType.BigInt
+                Case ReportSource.Column.DataType.Float, ReportSource.Column.DataType.Double, ReportSource.Column.DataType.Number : Return OleDbType.Double
+                Case ReportSource.Column.DataType.Guid : Return OleDbType.Guid
+                Case Else : Return OleDbType.VarWChar
+            End Select
         End Function
 
         Public Sub Close()
-            If Reader IsNot Nothing Then Reader.Reader.Dispose()
-            Connection.Close()
+            If Reader IsNot Nothing Then Reader.Dispose()
+            If Connection IsNot Nothing Then Connection.Dispose()
+            Reader = Nothing
+            Connection = Nothing
         End Sub
 
         Public Sub Dispose() Implements IDisposable.Dispose
             Close()
-            Connection.Dispose()
         End Sub
     End Class
 
@@ -94,16 +87,16 @@ Namespace Global.System.Data.OleDb
 
         ''' <summary>The reader stays open until the next one, or until the connection closes.</summary>
         Public Function ExecuteReader() As OleDbDataReader
-            If Connection.Reader IsNot Nothing Then Connection.Reader.Reader.Dispose()
-            Connection.Reader = New OleDbDataReader(New SqliteCommand(CommandText, Connection.Connection).ExecuteReader())
-            Return Connection.Reader
+            If Connection.Reader IsNot Nothing Then Connection.Reader.Dispose()
+            Connection.Reader = New ReportSource.DataReader(Connection.Connection, Connection.Source, CommandText)
+            Return New OleDbDataReader(Connection.Reader.DataReader)
         End Function
     End Class
 
     Public Class OleDbDataReader
-        Friend ReadOnly Reader As SqliteDataReader
+        Private ReadOnly Reader As Common.DbDataReader
 
-        Friend Sub New(ByVal Reader As SqliteDataReader)
+        Friend Sub New(ByVal Reader As Common.DbDataReader)
             Me.Reader = Reader
         End Sub
 
