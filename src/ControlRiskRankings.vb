@@ -117,7 +117,7 @@ Public Class ControlRiskRankings
         End If
 
         ' Tidy up study records if necessary
-        HazopData.StudyRecords.UpdateAllRiskRankingValues()
+        HazopData.StudyRecords.ValidateRiskRankings()
 
         Return True
 
