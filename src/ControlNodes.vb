@@ -270,7 +270,7 @@ Public Class ControlNodes
                     ' from AfterSelect.
                     .NodeName = tvwTree.SelectedNode.Text
                     .LoadData(HazopData, nodeItem.ObjectData)
-                    .ctlGeneral.AutoCompleteBindings.SetEnabled(AppUserSettings.InstanceSettings.AutoCompleteMode)
+                    .ctlGeneral.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
                 End With
 
             Else
@@ -311,7 +311,7 @@ Public Class ControlNodes
                     End If
                 Next
 
-                HazopData._undo.Add(Translation.TranslateText("Add library nodes"))
+                HazopData._undo.method_1(Translation.TranslateText("Add library nodes"))
 
                 If errorMessage <> "" Then
                     HazopData._formMain.UpdateStatusText = errorMessage
@@ -384,7 +384,7 @@ Public Class ControlNodes
 
                 HazopData.Nodes.Add(newNode)
 
-                HazopData._undo.Add(Translation.TranslateText("Add node"))
+                HazopData._undo.method_1(Translation.TranslateText("Add node"))
 
                 tvwTree.SelectedNode = Nothing
 
@@ -501,7 +501,7 @@ Public Class ControlNodes
 
                 HazopData.Nodes.Remove(node)
 
-                HazopData._undo.Add(Translation.TranslateText("Delete node"))
+                HazopData._undo.method_1(Translation.TranslateText("Delete node"))
 
                 tvwTree.SelectedNode.Remove()
 
@@ -865,7 +865,7 @@ Public Class ControlNodes
 
         If splSplit.Panel2.Controls.Count > 0 Then
             Dim control As ControlNode = CType(splSplit.Panel2.Controls(0), ControlNode)
-            control.ctlGeneral.AutoCompleteBindings.SetEnabled(AppUserSettings.InstanceSettings.AutoCompleteMode)
+            control.ctlGeneral.AutoCompleteBindings.SetAutoCompleteMode(AppUserSettings.InstanceSettings.AutoCompleteMode)
         End If
 
     End Sub

@@ -11,7 +11,7 @@ Public Class ControlParameter
 
         dataBindings.Add(New DataBinding.DataBinding(New Control() {NameTextBox}, "Name"))
 
-        AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, My.Forms.MainForm.AutoComplete.ParameterNames))
+        AutoCompleteBindings.Add(New AutoCompleteEntry(NameTextBox, My.Forms.FormMain.AutoComplete.ParameterNames))
         ' our dataBindings for custom attributes are added upon LoadData
 
         AddHandler ParameterGuideWordsDataGridView.CellValueNeeded, AddressOf ParameterGuideWordsDataGridView_CellValueNeeded
@@ -27,7 +27,7 @@ Public Class ControlParameter
 
         dataBindings.Load(ObjectData)
 
-        AutoCompleteBindings.DisableAutoComplete(True)
+        AutoCompleteBindings.ApplyAutoComplete(True)
 
         ' must always look it up as forms are reused and not re-initialised
         parameterGuideWords = HazopData.ParameterGuideWords.GetSubset(Data.ParameterGuideWords.Mode.ByParameter, DirectCast(ObjectData, Data.Parameter).ID)

@@ -1,7 +1,8 @@
 ' Stand-in for the data source part of the maker's report library Calbezo.Reporting: a database
-' named by Source, opened by Connection and read by DataReader, with its tables and columns. Every
-' connection mode opens the database file through the ADODB stand-in's engine (a SQLite file), and
-' the Jet SQL given is translated by it.
+' named by Source, opened by Connection and read by DataReader, with its tables and columns. Jet is
+' not to be had under Mono, so every connection mode opens the database file through the ADODB
+' stand-in's engine: an Access file here is a SQLite file holding the tables, and the Jet SQL given
+' is translated by that engine.
 Imports System.Data.Common
 Imports Mono.Data.Sqlite
 
@@ -23,7 +24,7 @@ Namespace Calbezo.Reporting.DataSource
         Public Function GetTables(ByVal connection As Connection) As Tables
             Dim result As New Tables()
             Using cmd As SqliteCommand = connection.Native.CreateCommand()
-                cmd.CommandText = "SELECT name FROM sqlite_master WHERE type = 'table' ORDER BY rowid"
+                cmd.CommandText = "SELECT name FROM sqlite_master WHERE type = 'table' AND name NOT LIKE 'sqlite_%' ORDER BY rowid"
                 Using r As SqliteDataReader = cmd.ExecuteReader()
                     Do While r.Read()
                         result.Add(New Table(r.GetString(0)))
@@ -144,16 +145,18 @@ Namespace Calbezo.Reporting.DataSource
             Me.Type = type
         End Sub
 
-        ''' <summary>The type of a column declared in the database file (see the ADOX stand-in).</summary>
+        ''' <summary>The type of a column declared with an Access or SQLite type name (see also the ADOX stand-in).</summary>
         Friend Shared Function FromDeclaredType(ByVal declared As String) As DataType
-            Dim upper As String = declared.ToUpperInvariant()
-            If upper = "CHAR(38)" Then Return DataType.Guid
-            If upper.Contains("INT") Then Return DataType.Int32
-            If upper.Contains("DOUBLE") OrElse upper.Contains("REAL") OrElse upper.Contains("FLOA") Then Return DataType.Float
-            If upper.Contains("DATE") OrElse upper.Contains("TIME") Then Return DataType.DateTime
-            If upper.Contains("BOOL") OrElse upper = "BIT" Then Return DataType.Bool
-            If upper = "TEXT" OrElse upper.Contains("MEMO") Then Return DataType.LongText
-            If upper.Contains("BLOB") Then Return DataType.Binary
+            declared = declared.ToUpperInvariant()
+            If declared = "CHAR(38)" OrElse declared.Contains("GUID") OrElse declared.Contains("UNIQUEIDENTIFIER") Then Return DataType.Guid
+            If declared.Contains("BIGINT") Then Return DataType.Int64
+            If declared.Contains("SMALLINT") OrElse declared.Contains("SHORT") Then Return DataType.Int16
+            If declared.Contains("INT") OrElse declared = "LONG" OrElse declared = "COUNTER" Then Return DataType.Int32
+            If declared.Contains("BIT") OrElse declared.Contains("BOOL") OrElse declared.Contains("YESNO") Then Return DataType.Bool
+            If declared.Contains("DATE") OrElse declared.Contains("TIME") Then Return DataType.DateTime
+            If declared.Contains("REAL") OrElse declared.Contains("DOUB") OrElse declared.Contains("FLOA") OrElse declared.Contains("NUMERIC") OrElse declared.Contains("DECIMAL") OrElse declared.Contains("CURRENCY") Then Return DataType.Float
+            If declared = "TEXT" OrElse declared.Contains("MEMO") OrElse declared.Contains("LONGTEXT") OrElse declared.Contains("NOTE") Then Return DataType.LongText
+            If declared.Contains("BLOB") Then Return DataType.Binary
             Return DataType.Text
         End Function
     End Class
