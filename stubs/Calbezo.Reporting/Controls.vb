@@ -145,6 +145,18 @@ Namespace Calbezo.Reporting
             Visible = _list.Items.Count > 1
         End Sub
 
+        ''' <summary>Whether the window list shows; the stand-in has no close button, CloseVisible is only kept.</summary>
+        Public Property WindowVisible As Boolean
+            Get
+                Return _list.Visible
+            End Get
+            Set(ByVal value As Boolean)
+                _list.Visible = value
+            End Set
+        End Property
+
+        Public Property CloseVisible As Boolean
+
         Public Sub SelectApplication()
             _updating = True
             If _list.Items.Count > 0 Then _list.SelectedIndex = 0
