@@ -243,6 +243,7 @@ Public Class ControlOutlookBar
         Dim top As Integer = ImageMargin.Top
         Dim imgSize As Size = imgImages.ImageSize
         Dim left As Integer = CInt((pnlImages.Width - imgSize.Width) / 2)
+        Dim textSize As New Size(0, 0)
         For Each Item As OutlookBarItem In Items
             ' selecting left for image to center.
             left = CInt((pnlImages.Width - (imgSize.Width + ImagePadding.Horizontal)) / 2)
@@ -252,11 +253,14 @@ Public Class ControlOutlookBar
 
             top += ImageMargin.Bottom + imgSize.Height + ImagePadding.Vertical
 
-            Dim size As Size = TextRenderer.MeasureText(Item.Text, LabelFont, New Size(imgSize.Width, imgSize.Height),
+            ' Measured as Paint_Control measures it (bounded by the previous caption), so the hit
+            ' boxes stay on the painted images.
+            Dim size As Size = TextRenderer.MeasureText(Item.Text, LabelFont, textSize,
                                       TextFormatFlags.WordBreak _
                                                        Or TextFormatFlags.ExternalLeading _
                                                        Or TextFormatFlags.HorizontalCenter)
 
+            textSize = size
             top += ImageMargin.Top + size.Height + TextMargin.Top + TextMargin.Bottom
         Next
     End Sub
