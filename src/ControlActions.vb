@@ -325,6 +325,7 @@ Public Class ControlActions
                     Me.HazopData.Tasks.Remove(objTask)
                     Me.HazopData._undo.method_1(Translation.TranslateText("Delete task"))
                     Me.tvwTree.SelectedNode.Remove()
+                    If Me.tvwTree.SelectedNode Is Nothing Then Call Me.SetControlAction(Nothing)
 
             End Select
 

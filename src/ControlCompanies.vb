@@ -415,6 +415,7 @@ Public Class ControlCompanies
                 HazopData.Persons.Remove(objPerson)
                 HazopData._undo.method_1(Translation.TranslateText("Delete person"))
                 tvwTree.SelectedNode.Remove()
+                If tvwTree.SelectedNode Is Nothing Then DisplayPanel(Nothing)
             End If
 
             UpdateMenus()

@@ -246,6 +246,7 @@ Public Class ControlLibraryTree
         Try
             ' removing from the list
             tvwTree.SelectedNode.Remove()
+            If tvwTree.SelectedNode Is Nothing Then AdjustRemoveButtonEnabledState()
             HazopData.Modified = True
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

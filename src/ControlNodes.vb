@@ -504,6 +504,7 @@ Public Class ControlNodes
                 HazopData._undo.method_1(Translation.TranslateText("Delete node"))
 
                 tvwTree.SelectedNode.Remove()
+                If tvwTree.SelectedNode Is Nothing Then AppUtilities.ClearSplitPanel2(splSplit) : SetMenu()
 
                 ctlLibrary.UpdateLibraryItems()
             End If

@@ -517,6 +517,7 @@ Partial Public Class ControlParameters
                 'Update the parameter objects.
                 Me.UpdateParameterObjects()
             End If
+            If Me.tvwTree.SelectedNode Is Nothing Then Me.AddPanel(Nothing) : Me.UpdateControls()
 
             'Update the library.
             Me.ctlLibrary.UpdateLibraryItems()

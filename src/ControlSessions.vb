@@ -400,6 +400,7 @@ Public Class ControlSessions
                 Me.HazopData._undo.method_1(Translation.TranslateText("Delete session participant"))
                 ' Delete the current node.
                 Me.tvwTree.SelectedNode.Remove()
+                If Me.tvwTree.SelectedNode Is Nothing Then Me.tvwTree_Select(Nothing)
 
             End If
             ' Runs after either kind of deletion so the links match the new selection.
