@@ -148,11 +148,14 @@ Public Class ControlOutlookBar
     Public Sub Initialise()
         Dim imgSize As Size = imgImages.ImageSize
         Dim top As Integer = ImageMargin.Top + ImagePadding.Top
+        Dim textSize As New Size(0, 0)
 
         For Each Item As OutlookBarItem In Items
+            ' The caption is measured as Paint_Control wraps it, so every item fits the panel.
+            textSize = TextRenderer.MeasureText(Item.Text, LabelFont, textSize, TextFormatFlags.WordBreak Or TextFormatFlags.ExternalLeading Or TextFormatFlags.HorizontalCenter)
             top += ImageMargin.Bottom + imgSize.Height +
                     ImagePadding.Bottom + TextMargin.Top +
-            TextRenderer.MeasureText(Item.Text, LabelFont).Height +
+            textSize.Height +
                         ImageMargin.Top + ImagePadding.Top +
                     TextMargin.Bottom
         Next

@@ -140,7 +140,7 @@ Partial Class ControlSetupStudyNumberingModesDetail
 		Me.TableLayoutPanel2.ColumnCount = 2
 		Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
 		Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
-		Me.TableLayoutPanel2.Controls.Add(Me.rdbConsequenceNumberingStudyRecord, 0, 0)
+		Me.TableLayoutPanel2.Controls.Add(Me.rdbConsequenceNumberingStudyRecord, 1, 0)
 		Me.TableLayoutPanel2.Controls.Add(Me.rdbConsequenceNumberingDeviation, 0, 0)
 		Me.TableLayoutPanel2.Location = New System.Drawing.Point(226, 98)
 		Me.TableLayoutPanel2.Margin = New System.Windows.Forms.Padding(0)
@@ -173,7 +173,7 @@ Partial Class ControlSetupStudyNumberingModesDetail
 		Me.TableLayoutPanel1.ColumnCount = 2
 		Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
 		Me.TableLayoutPanel1.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
-		Me.TableLayoutPanel1.Controls.Add(Me.rdbCauseNumberingStudyRecord, 0, 0)
+		Me.TableLayoutPanel1.Controls.Add(Me.rdbCauseNumberingStudyRecord, 1, 0)
 		Me.TableLayoutPanel1.Controls.Add(Me.rdbCauseNumberingDeviation, 0, 0)
 		Me.TableLayoutPanel1.Location = New System.Drawing.Point(226, 67)
 		Me.TableLayoutPanel1.Margin = New System.Windows.Forms.Padding(0)
@@ -190,7 +190,7 @@ Partial Class ControlSetupStudyNumberingModesDetail
 		Me.TableLayoutPanel4.ColumnCount = 2
 		Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
 		Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50!))
-		Me.TableLayoutPanel4.Controls.Add(Me.rdbDeviationDetailNumberingStudyRecord, 0, 0)
+		Me.TableLayoutPanel4.Controls.Add(Me.rdbDeviationDetailNumberingStudyRecord, 1, 0)
 		Me.TableLayoutPanel4.Controls.Add(Me.rdbDeviationDetailNumberingDeviation, 0, 0)
 		Me.TableLayoutPanel4.Location = New System.Drawing.Point(226, 36)
 		Me.TableLayoutPanel4.Margin = New System.Windows.Forms.Padding(0)
