@@ -10,9 +10,29 @@ Imports Calbezo.Hazop
 ''' </summary>
 Public Class ScreensTests
 
-    Private Shared Sub OnUiThread(ByVal work As Action(Of FormMain, List(Of String)))
+    ''' <summary>
+    ''' One UI thread serves every test: under Mono the X11 clipboard answers only the thread that
+    ''' first opened the display, as in the running program.
+    ''' </summary>
+    Private Shared ReadOnly Work As New Concurrent.BlockingCollection(Of Action)
+
+    Private Shared ReadOnly UiThread As Thread = StartUiThread()
+
+    Private Shared Function StartUiThread() As Thread
+        Dim thread As New Thread(Sub()
+                                     For Each job As Action In Work.GetConsumingEnumerable()
+                                         job()
+                                     Next
+                                 End Sub) With {.IsBackground = True}
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        Return thread
+    End Function
+
+    Private Shared Sub OnUiThread(ByVal test As Action(Of FormMain, List(Of String)))
         Dim failure As Exception = Nothing
-        Dim thread As New Thread(
+        Dim done As New ManualResetEventSlim
+        Work.Add(
             Sub()
                 Dim dialogs As New List(Of String)
                 Dim dismisser As New System.Windows.Forms.Timer With {.Interval = 300}
@@ -24,26 +44,30 @@ Public Class ScreensTests
                     main.Show()
                     Application.DoEvents()
                     main.mnuHazopFileNewProject.PerformClick()
-                    work(main, dialogs)
+                    test(main, dialogs)
                     Assert.DoesNotContain(dialogs, Function(text) text.Contains("Exception"))
                 Catch ex As Exception
-                    failure = ex
+                    failure = New Exception(ex.Message & " | dialogs: " & String.Join(" / ", dialogs), ex)
                 Finally
+                    Answer = Nothing
                     dismisser.Dispose()
                     If main IsNot Nothing AndAlso Not main.IsDisposed Then
                         ActiveStudy(main).Modified = False
                         main.Dispose()
                     End If
+                    done.Set()
                 End Try
             End Sub)
-        thread.SetApartmentState(ApartmentState.STA)
-        thread.Start()
-        thread.Join()
+        done.Wait()
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    ''' <summary>Answers a dialog as a user would; returns False to leave it to the default answer.</summary>
+    <ThreadStatic> Private Shared Answer As Func(Of Form, Boolean)
+
     Private Shared Sub CloseDialogs(ByVal dialogs As List(Of String))
         For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If dialog.Modal AndAlso Answer IsNot Nothing AndAlso Answer(dialog) Then Continue For
             If dialog.Modal OrElse dialog.GetType().Name = "MessageBoxForm" Then
                 Dim texts = From field In dialog.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
                             Where field.FieldType Is GetType(String) Select CStr(field.GetValue(dialog))
@@ -58,20 +82,45 @@ Public Class ScreensTests
         Return CType(GetType(FormMain).GetField("ActiveHazop", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), Data.Hazop)
     End Function
 
-    ''' <summary>Selects an outlook-bar item as a click on it does, and returns the hosted screen.</summary>
+    ''' <summary>Clicks an outlook-bar item as the mouse does, and returns the hosted screen.</summary>
     Private Shared Function Show(Of T As Control)(ByVal main As FormMain, ByVal mode As FormMain.OutlookBarMode) As T
+        Dim bar As ControlOutlookBar = main.olbControl
         Dim index As Integer = 0
-        While CInt(main.olbControl.Items(index).Key) <> mode
+        While CInt(bar.Items(index).Key) <> mode
             index += 1
         End While
-        main.olbControl.SelectedIndex = index
+        Const flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        GetType(ControlOutlookBar).GetMethod("LoadLocations", flags).Invoke(bar, Nothing)
+        Dim hit = CType(GetType(ControlOutlookBar).GetField("_locations", flags).GetValue(bar), List(Of Drawing.Rectangle))(index)
+        GetType(ControlOutlookBar).GetMethod("MouseDown_Event", flags).Invoke(bar, {bar.pnlImages, New MouseEventArgs(MouseButtons.Left, 1, hit.X + 2, hit.Y + 2, 0)})
         Application.DoEvents()
         Return Assert.IsType(Of T)(main.pnlControls.Controls(0))
     End Function
 
-    Private Shared Sub Undo(ByVal main As FormMain)
-        main.mnuHazopEditUndo.PerformClick()
+    ''' <summary>Clicks a link or button as the mouse does.</summary>
+    Private Shared Sub Click(ByVal target As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {EventArgs.Empty})
         Application.DoEvents()
+    End Sub
+
+    Private Shared Function Detail(ByVal panel As Control) As Control
+        Return If(panel.Controls.Cast(Of Control).FirstOrDefault, New Control)
+    End Function
+
+    ''' <summary>Picks an Edit menu item once the main form's timers have brought it up to date.</summary>
+    Private Shared Sub Menu(ByVal main As FormMain, ByVal item As ToolStripMenuItem)
+        Dim waited As Stopwatch = Stopwatch.StartNew
+        While Not item.Enabled AndAlso waited.ElapsedMilliseconds < 3000
+            Application.DoEvents()
+            Thread.Sleep(20)
+        End While
+        Assert.True(item.Enabled, item.Text & " is disabled")
+        item.PerformClick()
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Undo(ByVal main As FormMain)
+        Menu(main, main.mnuHazopEditUndo)
     End Sub
 
     <Fact>
@@ -80,19 +129,215 @@ Public Class ScreensTests
             Sub(main, dialogs)
                 Dim screen = Show(Of ControlCompanies)(main, FormMain.OutlookBarMode.Personnel)
                 Dim study = ActiveStudy(main)
-                main.mnuHazopEditAdd.PerformClick()
-                main.mnuHazopEditAdd2.PerformClick()
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd2)
                 Assert.Equal(1, study.Companies.Count)
                 Assert.Equal(1, study.Persons.Count)
                 Assert.IsType(Of ControlPerson)(screen.splSplit.Panel2.Controls(0))
 
-                main.mnuHazopEditDelete.PerformClick()
+                Menu(main, main.mnuHazopEditDelete)
                 Assert.Equal(0, study.Persons.Count)
-                Console.WriteLine("SEL=" & If(screen.tvwTree.SelectedNode Is Nothing, "nothing", screen.tvwTree.SelectedNode.Text))
-                Assert.IsNotType(Of ControlPerson)(If(screen.splSplit.Panel2.Controls.Cast(Of Control).FirstOrDefault, New Control))
+                Assert.IsNotType(Of ControlPerson)(Detail(screen.splSplit.Panel2))
 
                 Undo(main)
                 Assert.Equal(1, ActiveStudy(main).Persons.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SessionsSelectParticipantsGiveRolesAndUndoTheDelete()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Show(Of ControlCompanies)(main, FormMain.OutlookBarMode.Personnel)
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd2)
+                Dim screen = Show(Of ControlSessions)(main, FormMain.OutlookBarMode.Sessions)
+                Menu(main, main.mnuHazopEditAdd)
+                ' The participant dialog: tick the person and press Select.
+                Answer = Function(dialog)
+                             Dim picker = TryCast(dialog, FormSelectCompany)
+                             If picker Is Nothing Then Return False
+                             picker.ctlCompanies.tvwTree.Nodes(0).Nodes(0).Checked = True
+                             picker.btnSelect.PerformClick()
+                             Return True
+                         End Function
+                Click(screen.lnkSelectParticipants)
+                Assert.Equal(1, study.SessionParticipants.Count)
+
+                screen.tvwTree.SelectedNode = screen.tvwTree.Nodes(0).Nodes(0)
+                Dim participant = Assert.IsType(Of ControlSessionParticipant)(Detail(screen.splSplit.Panel2))
+                Dim chairman = study.Setup.SetupRoles.Cast(Of Data.Role).ToList.FindIndex(Function(role) role.Mode = Data.Role.ModeOptions.Chairman)
+                participant.RolesCheckedListBox.SetItemChecked(chairman, True)
+                participant.RolesCheckedListBox.SetItemChecked(2, True)
+                screen.tvwTree.SelectedNode = screen.tvwTree.Nodes(0)
+                ' Only the plain role is held: the chairman follows the session's chairman.
+                Assert.Equal(1, study.SessionParticipantRoles.Count)
+
+                Menu(main, main.mnuHazopEditDelete)
+                Assert.Equal(0, study.Sessions.Count)
+                Assert.Equal(0, study.SessionParticipantRoles.Count)
+                Undo(main)
+                Assert.Equal(1, ActiveStudy(main).Sessions.Count)
+                Assert.Equal(1, ActiveStudy(main).SessionParticipants.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingsCopyPasteDeleteAndUndo()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlDrawings)(main, FormMain.OutlookBarMode.Drawings)
+                Menu(main, main.mnuHazopEditAdd)
+                Assert.IsType(Of ControlDrawing)(Detail(screen.splSplit.Panel2))
+                Menu(main, main.mnuHazopEditCopy)
+                Menu(main, main.mnuHazopEditPaste)
+                Assert.Equal(2, study.Drawings.Count)
+                Assert.NotEqual(study.Drawings(0).Name, study.Drawings(1).Name)
+
+                Menu(main, main.mnuHazopEditDelete)
+                Assert.Equal(1, study.Drawings.Count)
+                Undo(main)
+                Assert.Equal(2, ActiveStudy(main).Drawings.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NodesAddChildCutPasteToTheTopAndUndo()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlNodes)(main, FormMain.OutlookBarMode.Nodes)
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd2)
+                Dim child As Data.Node = study.Nodes(1)
+                Assert.Equal(study.Nodes(0).ID, child.ParentID)
+
+                Menu(main, main.mnuHazopEditCut)
+                screen.tvwTree.SelectedNode = screen.tvwTree.Nodes(0)
+                Menu(main, main.mnuHazopEditPaste)
+                Assert.Equal(2, study.Nodes.Count)
+                Assert.True(study.Nodes.Cast(Of Data.Node).All(Function(node) node.ParentID = Guid.Empty))
+
+                Undo(main)
+                Assert.Contains(ActiveStudy(main).Nodes.Cast(Of Data.Node), Function(node) node.ParentID <> Guid.Empty)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ParametersTakeNewGuideWordsAndDeletingClearsTheEditor()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Assert.True(study.Setup.SetupDeviations.UseParameterGuideWords)
+                Dim screen = Show(Of ControlParameters)(main, FormMain.OutlookBarMode.Deviations)
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd2)
+                Assert.Equal(1, study.ParameterGuideWords.Count)
+                Assert.IsType(Of ControlGuideWord)(Detail(screen.splSplit.Panel2))
+
+                Menu(main, main.mnuHazopEditDelete)
+                Assert.Equal(0, study.GuideWords.Count)
+                Assert.Equal(0, study.ParameterGuideWords.Count)
+                Assert.IsNotType(Of ControlGuideWord)(Detail(screen.splSplit.Panel2))
+                Undo(main)
+                Assert.Equal(1, ActiveStudy(main).ParameterGuideWords.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ParametersAddedFromALibraryFile()
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".haz-libx")
+        Dim library As New Data.Hazop
+        library.PostRead(Nothing)
+        library.Parameters.Add(New Data.Parameter With {.Name = "Flow"})
+        library.Parameters.Add(New Data.Parameter With {.Name = "Level"})
+        Using writer As New Xml.XmlTextWriter(file, Text.Encoding.UTF8)
+            Call New Xml.Serialization.XmlSerializer(GetType(Data.Hazop)).Serialize(writer, library)
+        End Using
+        Try
+            OnUiThread(
+                Sub(main, dialogs)
+                    Dim study = ActiveStudy(main)
+                    study.Libraries.Add(New Data.Library(False, "Plant", file) With {.Selected = True})
+                    Dim screen = Show(Of ControlParameters)(main, FormMain.OutlookBarMode.Deviations)
+                    Click(screen.ctlLibrary.lnkSelectAllParameters)
+                    Click(screen.ctlLibrary.lnkAddParameter)
+                    Assert.Equal({"Flow", "Level"}, study.Parameters.Cast(Of Data.Parameter).Select(Function(p) p.Name).OrderBy(Function(n) n))
+                    Undo(main)
+                    Assert.Equal(0, ActiveStudy(main).Parameters.Count)
+                End Sub)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeviationsAddDeleteAndUndo()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                study.Setup.SetupDeviations.UseParameterGuideWords = False
+                Dim screen = Show(Of ControlDeviations)(main, FormMain.OutlookBarMode.Deviations)
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd)
+                Assert.Equal(2, study.Deviations.Count)
+                Menu(main, main.mnuHazopEditDelete)
+                Assert.Equal(1, study.Deviations.Count)
+                Undo(main)
+                Assert.Equal(2, ActiveStudy(main).Deviations.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ActionsAddTaskDeleteItAndUndo()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlActions)(main, FormMain.OutlookBarMode.Actions)
+                Menu(main, main.mnuHazopEditAdd)
+                screen.tvwTree.SelectedNode = screen.tvwTree.Nodes(0).Nodes(2)
+                Menu(main, main.mnuHazopEditAdd2)
+                Assert.Equal(1, study.Tasks.Count)
+                Assert.IsType(Of ControlTask)(Detail(screen.splSplit.Panel2))
+                Menu(main, main.mnuHazopEditDelete)
+                Assert.Equal(0, study.Tasks.Count)
+                Assert.IsNotType(Of ControlTask)(Detail(screen.splSplit.Panel2))
+                Undo(main)
+                Assert.Equal(1, ActiveStudy(main).Tasks.Count)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SummaryEditIsKeptWhenLeavingTheScreenAndUndone()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlSummary)(main, FormMain.OutlookBarMode.Summary)
+                screen.ctlDetail.DescriptionTextBox.Text = "Crude unit"
+                Show(Of ControlCompanies)(main, FormMain.OutlookBarMode.Personnel)
+                Assert.Equal("Crude unit", study.Summary.Description)
+                Show(Of ControlSummary)(main, FormMain.OutlookBarMode.Summary)
+                Undo(main)
+                Assert.NotEqual("Crude unit", ActiveStudy(main).Summary.Description)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SetupStudySheetHidesAColumn()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlSetup)(main, FormMain.OutlookBarMode.Setup)
+                Dim tree = screen.Controls.Find("tvwTree", True).Cast(Of TreeView).Single
+                Dim sheet = tree.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text = "Study Sheet")
+                tree.SelectedNode = sheet
+                Dim detail = Assert.IsType(Of ControlSetupStudySheetDetail)(screen.Controls.Find("ControlSetupStudySheetDetail", True).FirstOrDefault)
+                Assert.True(detail.DisplayCauseNumbersCheckBox.Checked)
+                detail.DisplayCauseNumbersCheckBox.Checked = False
+                tree.SelectedNode = sheet.PrevNode
+                Assert.False(study.Setup.SetupStudyGrid.DisplayCauseNumbersInReports)
             End Sub)
     End Sub
 
