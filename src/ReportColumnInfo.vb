@@ -170,9 +170,9 @@ Friend Class ReportColumnInfo
             ' Which hidden ID column is filtered depends on whether the study uses parameter guide
             ' words.
             If hazop.Setup.SetupDeviations.UseParameterGuideWords = True Then
-                ApplyColumnFilter(design, "ParameterID", Calbezo.Reporting.Filter.FilterType.Contains, Guid.Empty)
+                ApplyColumnFilter(design, "ParameterID", Calbezo.Reporting.Filter.FilterType.NotEquals, Guid.Empty)
             Else
-                ApplyColumnFilter(design, "DeviationID", Calbezo.Reporting.Filter.FilterType.Contains, Guid.Empty)
+                ApplyColumnFilter(design, "DeviationID", Calbezo.Reporting.Filter.FilterType.NotEquals, Guid.Empty)
             End If
             ' This runs last so it sees every heading, including the hidden filter column and the
             ' resized Record Number heading.
