@@ -223,7 +223,9 @@ Namespace Calbezo.Reporting
         Public Sub OpenInDesignMode()
             _files.Items.Clear()
             If Directory.Exists(ReportsFolder) Then
-                For Each file As String In Directory.GetFiles(ReportsFolder, "*." & _engine.Definition.ReportExtension, SearchOption.AllDirectories)
+                Dim files() As String = Directory.GetFiles(ReportsFolder, "*." & _engine.Definition.ReportExtension, SearchOption.AllDirectories)
+                Array.Sort(files, StringComparer.OrdinalIgnoreCase)
+                For Each file As String In files
                     _files.Items.Add(file.Substring(ReportsFolder.Length).TrimStart(Path.DirectorySeparatorChar))
                 Next
             End If
