@@ -280,6 +280,8 @@ Partial Public Class ControlStudyCollection
   Private Sub SetGridHeight()
     Dim gridHeight As Integer
 
+    ' Mono's grid raises RowsRemoved while it is disposed, also for an editor never initialised.
+    If Me.m_controlStudyGrid Is Nothing Then Exit Sub
     Try
       gridHeight = 0
       For Each instRow As DataGridViewRow In Me.dtgGrid.Rows

@@ -40,41 +40,41 @@ Public Class UserSettings
 
 #Region "Public Properties"
 
-    Public Property SetupState As ControlState
+    Public Property SetupState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property CompaniesState As ControlState
+    Public Property CompaniesState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property SessionsState As ControlState
+    Public Property SessionsState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property DrawingsState As ControlState
+    Public Property DrawingsState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property DrawingsLibraryState As ControlState
+    Public Property DrawingsLibraryState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property DeviationsState As ControlState
+    Public Property DeviationsState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property ParametersLibraryState As ControlState
+    Public Property ParametersLibraryState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property ParametersState As ControlState
+    Public Property ParametersState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property DeviationsLibraryState As ControlState
+    Public Property DeviationsLibraryState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property NodesState As ControlState
+    Public Property NodesState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property NodesLibraryState As ControlState
+    Public Property NodesLibraryState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property RiskRankingState As ControlState
+    Public Property RiskRankingState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property StudyState As ControlState
+    Public Property StudyState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property StudyFindState As ControlState
+    Public Property StudyFindState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property AnalysisState As ControlState
+    Public Property AnalysisState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property AnalysisLibraryState As ControlState
+    Public Property AnalysisLibraryState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property ActionsState As ControlState
+    Public Property ActionsState As ControlState = New ControlState(-1, -1, False)
 
-    Public Property ActionsLibraryState As ControlState
+    Public Property ActionsLibraryState As ControlState = New ControlState(-1, -1, False)
 
     Public Property RecentProjects As List(Of String)
 
