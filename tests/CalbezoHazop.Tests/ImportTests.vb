@@ -141,6 +141,45 @@ Public Class ImportTests
         Next
     End Sub
 
+    ''' <summary>
+    ''' Steps through File > Import's wizard: source type and file, the first source table to
+    ''' Companies, its two columns to Name and Address1, then Import. Returns the status text.
+    ''' </summary>
+    Private Shared Function RunWizard(ByVal Hazop As Data.Hazop, ByVal SourceType As SourceData.SourceType, ByVal File As String) As String
+        Using Wizard As New FormImport(Hazop)
+            Wizard.Show()
+            Dim Source = DirectCast(Wizard.pnlMain.Controls(0), ControlImportSource)
+            Source.cmbSourceType.SelectedIndex = SourceType
+            Source.txtFilename.Text = File
+            Wizard.btnNext.PerformClick()
+            DirectCast(Wizard.pnlMain.Controls(0), ControlImportTables).ctlTables.Rows(0).Cells(1).Value = "Companies"
+            Wizard.btnNext.PerformClick()
+            Dim Columns = DirectCast(Wizard.pnlMain.Controls(0), ControlImportColumns)
+            Columns.ctlColumns.Rows(0).Cells(2).Value = "Name"
+            Columns.ctlColumns.Rows(1).Cells(2).Value = "Address1"
+            Wizard.btnNext.PerformClick()
+            Wizard.btnImport.PerformClick()
+            Return DirectCast(Wizard.pnlMain.Controls(0), ControlImportValues).txtStatus.Text
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub WizardImportsFromEverySourceKind()
+        Dim Csv = TempFile(".csv")
+        IO.File.WriteAllText(Csv, "Firm,Street" & vbLf & "Acme,1 Road" & vbLf)
+        Dim Xlsx = TempFile(".xlsx")
+        WriteXlsx(Xlsx, "Firms", {New String() {"Firm", "Street"}, New String() {"Acme", "1 Road"}})
+        Dim Create = "CREATE TABLE Firms (Firm TEXT(255), Street MEMO)"
+        Dim Fill = "INSERT INTO Firms VALUES ('Acme', '1 Road')"
+        For Each Pair In {Tuple.Create(SourceData.SourceType.Text, Csv), Tuple.Create(SourceData.SourceType.Excel, Xlsx),
+                          Tuple.Create(SourceData.SourceType.AccessMdb, MakeDatabase(".mdb", Create, Fill)), Tuple.Create(SourceData.SourceType.AccessAccdb, MakeDatabase(".accdb", Create, Fill))}
+            Dim Hazop = NewHazop()
+            Dim Status = RunWizard(Hazop, Pair.Item1, Pair.Item2)
+            Assert.Equal("Acme/1 Road", Names(Hazop))
+            Assert.Contains("Import completed with no errors.", Status)
+        Next
+    End Sub
+
     <Fact>
     Public Sub TextSchemaDetectsColumnTypesFromSample()
         Dim Source = CsvSource("When,Flag,Count,Ratio,Note,Long" & vbLf & "2020-01-02,true,3,1.5,x," & New String("a"c, 300) & vbLf & "2021-05-06,False,4,2,y,b" & vbLf)
