@@ -807,7 +807,7 @@ Friend Class AppUtilities
     Friend Shared Function GetLocaleRootPath() As String
         With My.Computer.FileSystem
             Dim cultureFolder As Object = .CombinePath(GetReportsPath, Globalization.CultureInfo.CurrentCulture.Name.ToLower)
-            If .DirectoryExists(CStr(cultureFolder)) Then
+            If Globalization.CultureInfo.CurrentCulture.Name <> "" AndAlso .DirectoryExists(CStr(cultureFolder)) Then
                 Return CStr(cultureFolder)
             End If
             Return .CombinePath(GetReportsPath, GetLocaleFolderName)
@@ -836,7 +836,7 @@ Friend Class AppUtilities
     Friend Shared Function GetLocaleEnterpriseReportsPath() As String
         With My.Computer.FileSystem
             Dim cultureFolder As Object = .CombinePath(GetEnterpriseReportsPath, Globalization.CultureInfo.CurrentCulture.Name.ToLower)
-            If .DirectoryExists(CStr(cultureFolder)) Then
+            If Globalization.CultureInfo.CurrentCulture.Name <> "" AndAlso .DirectoryExists(CStr(cultureFolder)) Then
                 Return CStr(cultureFolder)
             End If
             Return .CombinePath(GetEnterpriseReportsPath, GetLocaleFolderName)
