@@ -6,7 +6,7 @@
       <p>You are responsible for the following Hazop+ action.</p>
       <table>
         <tr><td>Action:</td><td><xsl:value-of select="Name"/></td></tr>
-        <tr><td>Responsible person:</td><td><xsl:value-of select="ResponsiblePerson/FirstName"/><xsl:text> </xsl:text><xsl:value-of select="ResponsiblePerson/Lastname"/></td></tr>
+        <tr><td>Responsible person:</td><td><xsl:value-of select="concat(ResponsiblePerson/FirstName, ' ', ResponsiblePerson/Lastname)"/></td></tr>
         <tr><td>Status:</td><td><xsl:value-of select="FormattedStatus"/></td></tr>
         <tr><td>Priority:</td><td><xsl:value-of select="FormattedPriority"/></td></tr>
         <tr><td>Completion date:</td><td><xsl:value-of select="FormattedCompletionDate"/></td></tr>

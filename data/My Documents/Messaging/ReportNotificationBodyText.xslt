@@ -4,7 +4,7 @@
   <xsl:template match="/ReportNotification">
     <xsl:text>The following Hazop+ reports are attached.&#10;&#10;</xsl:text>
     <xsl:for-each select="Reports/Report">
-      <xsl:value-of select="Category"/><xsl:text>: </xsl:text><xsl:value-of select="Name"/><xsl:text>&#10;</xsl:text>
+      <xsl:value-of select="Category"/><xsl:text>: </xsl:text><xsl:value-of select="Name"/><xsl:value-of select="'&#10;'"/>
     </xsl:for-each>
   </xsl:template>
 </xsl:stylesheet>

@@ -7,7 +7,7 @@
       <table>
         <tr><td>Task:</td><td><xsl:value-of select="Name"/></td></tr>
         <tr><td>Description:</td><td><xsl:value-of select="Description"/></td></tr>
-        <tr><td>Responsible person:</td><td><xsl:value-of select="ResponsiblePerson/FirstName"/><xsl:text> </xsl:text><xsl:value-of select="ResponsiblePerson/Lastname"/></td></tr>
+        <tr><td>Responsible person:</td><td><xsl:value-of select="concat(ResponsiblePerson/FirstName, ' ', ResponsiblePerson/Lastname)"/></td></tr>
         <tr><td>Status:</td><td><xsl:value-of select="FormattedStatus"/></td></tr>
         <tr><td>Start date:</td><td><xsl:value-of select="FormattedStartDate"/></td></tr>
         <tr><td>Completion date:</td><td><xsl:value-of select="FormattedCompletionDate"/></td></tr>
