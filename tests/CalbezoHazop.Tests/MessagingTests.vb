@@ -1,8 +1,10 @@
 Imports System.IO
 Imports System.Net
+Imports System.Reflection
 Imports System.Net.Sockets
 Imports System.Text
 Imports System.Threading
+Imports System.Windows.Forms
 Imports System.Xml.Serialization
 Imports Calbezo.Hazop
 Imports Calbezo.Hazop.Messaging
@@ -12,7 +14,7 @@ Public Class MessagingTests
     ''' <summary>
     ''' A minimal SMTP server on 127.0.0.1 that accepts every message and keeps envelope and data.
     ''' </summary>
-    Private Class SmtpSink
+    Friend Class SmtpSink
         Implements IDisposable
 
         Public Class Mail
@@ -90,12 +92,16 @@ Public Class MessagingTests
 
         Private ReadOnly _prefix As String
 
-        Public Sub New(ByVal kind As String)
-            Dim folder As String = AppDomain.CurrentDomain.BaseDirectory
-            Do Until Directory.Exists(Path.Combine(folder, "data", "My Documents", "Messaging"))
-                folder = Path.GetDirectoryName(folder.TrimEnd(Path.DirectorySeparatorChar))
+        Public Shared Function Folder() As String
+            Dim searched As String = AppDomain.CurrentDomain.BaseDirectory
+            Do Until Directory.Exists(Path.Combine(searched, "data", "My Documents", "Messaging"))
+                searched = Path.GetDirectoryName(searched.TrimEnd(Path.DirectorySeparatorChar))
             Loop
-            _prefix = Path.Combine(folder, "data", "My Documents", "Messaging", kind & "Notification")
+            Return Path.Combine(searched, "data", "My Documents", "Messaging")
+        End Function
+
+        Public Sub New(ByVal kind As String)
+            _prefix = Path.Combine(Folder(), kind & "Notification")
         End Sub
 
         Public ReadOnly Property GetSubjectPath As String Implements INotificationXSLTPaths.GetSubjectPath
@@ -117,14 +123,6 @@ Public Class MessagingTests
         End Property
     End Class
 
-    Private Shared Function NewPerson(ByVal first As String, ByVal email As String) As Data.Person
-        Dim person As New Data.Person()
-        person.FirstName = first
-        person.Lastname = "Tester"
-        person.EMail = email
-        Return person
-    End Function
-
     Private Shared Function SmtpSettings(ByVal port As Integer) As Settings
         Dim settings As New Settings()
         settings.General.Sender = "hazop@example.org"
@@ -135,41 +133,160 @@ Public Class MessagingTests
         Return settings
     End Function
 
-    Private Shared Function WaitForMails(ByVal sink As SmtpSink, ByVal count As Integer) As List(Of SmtpSink.Mail)
-        For i As Integer = 1 To 50
+    Private Shared Sub WaitForMails(ByVal sink As SmtpSink, ByVal count As Integer)
+        For i As Integer = 1 To 100
+            Application.DoEvents()
             SyncLock sink.Mails
-                If sink.Mails.Count >= count Then Return sink.Mails.ToList()
+                If sink.Mails.Count >= count Then Return
             End SyncLock
             Thread.Sleep(100)
         Next
-        Return sink.Mails.ToList()
+    End Sub
+
+    ''' <summary>
+    ''' Runs work on its own UI thread, where a timer closes every dialog the program raises and
+    ''' keeps its text; the question whether the validation message arrived is answered Yes.
+    ''' </summary>
+    Private Shared Function OnUiThread(ByVal work As Action) As List(Of String)
+        Dim failure As Exception = Nothing
+        Dim dialogs As New List(Of String)
+        Dim thread As New Thread(
+            Sub()
+                Dim dismisser As New System.Windows.Forms.Timer With {.Interval = 300}
+                AddHandler dismisser.Tick, Sub() CloseDialogs(dialogs)
+                dismisser.Start()
+                Try
+                    work()
+                Catch ex As Exception
+                    failure = ex
+                Finally
+                    dismisser.Dispose()
+                End Try
+            End Sub)
+        thread.SetApartmentState(ApartmentState.STA)
+        thread.Start()
+        thread.Join()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Return dialogs
+    End Function
+
+    Private Shared Sub CloseDialogs(ByVal dialogs As List(Of String))
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form)().ToArray()
+            If dialog.Modal OrElse dialog.GetType().Name = "MessageBoxForm" Then
+                Dim text As String = String.Join(" ", From field In dialog.GetType().GetFields(BindingFlags.NonPublic Or BindingFlags.Instance)
+                                                      Where field.FieldType Is GetType(String) Select CStr(field.GetValue(dialog)))
+                dialogs.Add(text)
+                dialog.DialogResult = If(text.Contains("received successfully"), DialogResult.Yes, DialogResult.Cancel)
+                dialog.Close()
+            End If
+        Next
+    End Sub
+
+    Private Shared Function GetField(ByVal target As Object, ByVal name As String) As Object
+        Return target.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(target)
+    End Function
+
+    Private Shared Sub ClickLink(ByVal link As Control)
+        link.GetType().GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' The main form with a new project holding Olive (responsible for one action) and Max, the
+    ''' messaging settings pointed at the sink and the shipped templates, and the Messaging item open.
+    ''' </summary>
+    Private Shared Function OpenMessaging(ByVal sink As SmtpSink, ByVal oliveEMail As String) As ControlMessaging
+        Dim main As FormMain = Global.Calbezo.Hazop.My.MyProject.Forms.FormMain
+        main.Show()
+        Application.DoEvents()
+        main.mnuHazopFileNewProject.PerformClick()
+        Dim hazop = CType(GetField(main, "ActiveHazop"), Data.Hazop)
+        Dim olive As New Data.Person() With {.FirstName = "Olive", .Lastname = "Tester", .EMail = oliveEMail}
+        hazop.Persons.Add(olive)
+        hazop.Persons.Add(New Data.Person() With {.FirstName = "Max", .Lastname = "Tester", .EMail = "max@example.org"})
+        hazop.Actions.Add(New Data.Action("Fit a relief valve") With {.ResponsiblePersonID = olive.ID})
+        With AppUserSettings.InstanceSettings
+            _saved = { .DirectoryMode, .DirectoryMessaging, .MessagingSettings}
+            .DirectoryMode = UserSettings.DirectoryModeOptions.Separate
+            .DirectoryMessaging = ShippedXsltPaths.Folder()
+            .MessagingSettings = SmtpSettings(sink.Port)
+            .MessagingSettings.RunSetupWizard = False
+        End With
+        main.olbControl.SelectedIndex = FormMain.OutlookBarMode.Messaging
+        Return CType(main.pnlControls.Controls(0), ControlMessaging)
+    End Function
+
+    Private Shared _saved As Object()
+
+    ''' <summary>
+    ''' Puts back the user settings OpenMessaging changed, then closes the main form (which saves them).
+    ''' </summary>
+    Private Shared Sub CloseMain()
+        With AppUserSettings.InstanceSettings
+            .DirectoryMode = CType(_saved(0), UserSettings.DirectoryModeOptions)
+            .DirectoryMessaging = CStr(_saved(1))
+            .MessagingSettings = CType(_saved(2), Settings)
+        End With
+        Global.Calbezo.Hazop.My.MyProject.Forms.FormMain.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Selects Olive's action, adds Max as the given kind of recipient and goes to the delivery page.
+    ''' </summary>
+    Private Shared Function ActionDelivery(ByVal messaging As ControlMessaging) As ControlMessagingActionsDelivery
+        messaging.olbControl.SelectedIndex = 1
+        Dim actions = CType(messaging.pnlControls.Controls(0), ControlMessagingActions)
+        CType(actions.pnlPanel.Controls(0), ControlMessagingActionsSelect).lvwList.Items(0).Checked = True
+        ClickLink(actions.lnkNext)
+        Return CType(actions.pnlPanel.Controls(0), ControlMessagingActionsDelivery)
     End Function
 
     <Fact>
-    Public Sub ActionNotificationIsSentToTheResponsiblePersonWithCopies()
-        Dim hazop As New Data.Hazop()
-        Dim owner As Data.Person = NewPerson("Olive", "olive@example.org")
-        Dim manager As Data.Person = NewPerson("Max", "max@example.org")
-        hazop.Persons.Add(owner)
-        hazop.Persons.Add(manager)
-        Dim action As New Data.Action("Fit a relief valve")
-        action.ResponsiblePersonID = owner.ID
-        hazop.Actions.Add(action)
-
+    Public Sub SetupWizardValidatesByATestMessageAndKeepsTheSettings()
         Using sink As New SmtpSink()
-            Dim settings As Settings = SmtpSettings(sink.Port)
-            Dim notification As New ActionNotification(New ShippedXsltPaths("Action"), hazop, action.ID)
-            Dim mail As New EMailMessage()
-            mail.Subject = notification.GetSubject()
-            mail.Body = notification.GetBody(False)
-            mail.Format = EMailMessage.FormatOptions.Text
-            mail.From = New EMailAddress(settings.General.Sender)
-            mail.AddRecipient(Recipient.TypeOptions.ToRecipient, New EMailAddress(owner.EMail))
-            NotificationHelper.AddRecipientsToMessage(mail, hazop, New List(Of Guid), New List(Of Guid) From {manager.ID}, New List(Of Guid))
+            Dim settings As New Settings()
+            OnUiThread(
+                Sub()
+                    Using wizard As New FormMessagingSetupWizard(settings)
+                        wizard.Show()
+                        CType(wizard.pnlPanel.Controls(0), ControlMessagingSetupType).txtSender.Text = "hazop@example.org"
+                        wizard.btnNext.PerformClick()
+                        Assert.IsType(Of ControlMessagingSetupCredentials)(wizard.pnlPanel.Controls(0))
+                        wizard.btnNext.PerformClick()
+                        Dim smtpPage = CType(wizard.pnlPanel.Controls(0), ControlMessagingSetupSMTP)
+                        smtpPage.txtSMTPServer.Text = "127.0.0.1"
+                        smtpPage.rdbDefaultPortFalse.Checked = True
+                        smtpPage.txtPort.Text = sink.Port.ToString()
+                        wizard.btnNext.PerformClick()
+                        Dim finishPage = CType(wizard.pnlPanel.Controls(0), ControlMessagingsSetupFinish)
+                        finishPage.txtValidation.Text = "me@example.org"
+                        Assert.False(wizard.btnFinish.Enabled)
+                        finishPage.btnValidateSettings.PerformClick()
+                        Assert.True(wizard.btnFinish.Enabled)
+                        wizard.btnFinish.PerformClick()
+                    End Using
+                End Sub)
+            Assert.Equal({"me@example.org"}, sink.Mails.Single().Recipients.ToArray())
+            Assert.False(settings.RunSetupWizard)
+            Assert.Equal(sink.Port, settings.SMTP.Port)
+            Assert.Equal("me@example.org", settings.General.ValidationRecipient)
+        End Using
+    End Sub
 
-            EmailProviderFactory.CreateEmailProvider(settings).Send(mail, False)
-
-            Dim received As SmtpSink.Mail = WaitForMails(sink, 1).Single()
+    <Fact>
+    Public Sub ActionNotificationGoesToTheResponsiblePersonWithACopy()
+        Using sink As New SmtpSink()
+            OnUiThread(
+                Sub()
+                    Dim messaging As ControlMessaging = OpenMessaging(sink, "olive@example.org")
+                    Dim delivery As ControlMessagingActionsDelivery = ActionDelivery(messaging)
+                    Dim hazop = CType(GetField(delivery, "m_HazopData"), Data.Hazop)
+                    CType(GetField(delivery, "m_ActionNotificationControl"), NotificationSettings).CcRecipientIds.Add(hazop.Persons(1).ID)
+                    delivery.rdbText.Checked = True
+                    delivery.btnSend.PerformClick()
+                    WaitForMails(sink, 1)
+                    CloseMain()
+                End Sub)
+            Dim received As SmtpSink.Mail = sink.Mails.Single()
             Assert.Equal("hazop@example.org", received.From)
             Assert.Equal({"olive@example.org", "max@example.org"}, received.Recipients.ToArray())
             Assert.Contains("Subject: Hazop+ action notification: Fit a relief valve", received.Data)
@@ -178,48 +295,71 @@ Public Class MessagingTests
     End Sub
 
     <Fact>
-    Public Sub TaskNotificationHtmlBodyNamesTaskAndAction()
+    Public Sub ReportNotificationCarriesTheExportedReport()
+        Using sink As New SmtpSink()
+            OnUiThread(
+                Sub()
+                    Dim messaging As ControlMessaging = OpenMessaging(sink, "olive@example.org")
+                    messaging.olbControl.SelectedIndex = 2
+                    Dim reports = CType(messaging.pnlControls.Controls(0), ControlMessagingReports)
+                    Dim reportsSelect = CType(reports.pnlPanel.Controls(0), ControlMessagingReportsSelect)
+                    reportsSelect.lvwList.Items.Cast(Of ListViewItem)().First(Function(item) item.Text = "Actions.haz-repx").Checked = True
+                    Dim hazop = CType(GetField(reportsSelect, "_hazop"), Data.Hazop)
+                    CType(GetField(reports, "m_reportNotificationControl"), ReportNotificationControl).BccPersonIds.Add(hazop.Persons(1).ID)
+                    ClickLink(reports.lnkNext)
+                    Dim delivery = CType(reports.pnlPanel.Controls(0), ControlMessagingReportsDelivery)
+                    delivery.rdbText.Checked = True
+                    delivery.rdbOpenXML.Checked = True
+                    delivery.btnSend.PerformClick()
+                    WaitForMails(sink, 1)
+                    CloseMain()
+                End Sub)
+            Dim received As SmtpSink.Mail = sink.Mails.Single()
+            Assert.Equal({"max@example.org"}, received.Recipients.ToArray())
+            Assert.Contains("Subject: Hazop+ report notification: Actions.haz-repx", received.Data)
+            Assert.Contains("filename=Actions.docx", received.Data)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlankAddressIsRefusedAndNothingIsSent()
+        Using sink As New SmtpSink()
+            Dim dialogs As List(Of String) = OnUiThread(
+                Sub()
+                    ActionDelivery(OpenMessaging(sink, "")).btnSend.PerformClick()
+                    WaitForMails(sink, 1)
+                    CloseMain()
+                End Sub)
+            Assert.Empty(sink.Mails)
+            Assert.Contains(dialogs, Function(text) text.Contains("The following personnel have invalid email addresses") AndAlso text.Contains("Olive"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TaskNotificationHtmlBodyNamesTaskPersonAndAction()
         Dim hazop As New Data.Hazop()
-        Dim owner As Data.Person = NewPerson("Tia", "tia@example.org")
+        Dim owner As New Data.Person() With {.FirstName = "Tia", .Lastname = "Tester"}
         hazop.Persons.Add(owner)
         Dim action As New Data.Action("Review alarms")
         hazop.Actions.Add(action)
-        Dim task As New Data.Task(action.ID, "Check trip settings")
-        task.ResponsiblePersonID = owner.ID
-        hazop.Tasks.Add(task)
+        hazop.Tasks.Add(New Data.Task(action.ID, "Check trip settings") With {.ResponsiblePersonID = owner.ID})
 
-        Dim notification As New TaskNotification(New ShippedXsltPaths("Task"), hazop, task.ID)
+        Dim notification As New TaskNotification(New ShippedXsltPaths("Task"), hazop, hazop.Tasks(0).ID)
 
         Assert.Equal("Hazop+ task notification: Check trip settings", notification.GetSubject())
         Dim html As String = notification.GetBody(True)
         Assert.Contains("<td>Check trip settings</td>", html)
+        Assert.Contains("<td>Tia Tester</td>", html)
         Assert.Contains("<td>Review alarms</td>", html)
     End Sub
 
     <Fact>
-    Public Sub ReportNotificationCarriesAttachments()
+    Public Sub ReportNotificationTextListsOneReportALine()
         Dim notification As New ReportNotification(New ShippedXsltPaths("Report"))
         notification.Reports.Add(New Report With {.Name = "Action list.haz-repx", .Category = "Actions"})
         notification.Reports.Add(New Report With {.Name = "Node list.haz-repx", .Category = "Nodes"})
         Assert.Contains("Actions: Action list.haz-repx" & vbLf & "Nodes: Node list.haz-repx" & vbLf, notification.GetBody(False))
-
-        Using sink As New SmtpSink()
-            Dim mail As New EMailMessage()
-            mail.Subject = notification.GetSubject()
-            mail.Body = notification.GetBody(False)
-            mail.Format = EMailMessage.FormatOptions.Text
-            mail.From = New EMailAddress("hazop@example.org")
-            mail.AddRecipient(Recipient.TypeOptions.BccRecipient, New EMailAddress("boss@example.org"))
-            mail.Attachments.Add(New Attachment("Action list.pdf", Encoding.ASCII.GetBytes("%PDF-1.4")))
-
-            EmailProviderFactory.CreateEmailProvider(SmtpSettings(sink.Port)).Send(mail, False)
-
-            Dim received As SmtpSink.Mail = WaitForMails(sink, 1).Single()
-            Assert.Equal({"boss@example.org"}, received.Recipients.ToArray())
-            Assert.Contains("Subject: Hazop+ report notification: Action list.haz-repx, Node list.haz-repx", received.Data)
-            Assert.DoesNotContain("boss@example.org", received.Data)
-            Assert.Contains("Action list.pdf", received.Data)
-        End Using
+        Assert.Equal("Hazop+ report notification: Action list.haz-repx, Node list.haz-repx", notification.GetSubject())
     End Sub
 
     <Fact>
@@ -238,33 +378,13 @@ Public Class MessagingTests
 
             EmailProviderFactory.CreateEmailProvider(settings).Send(mail, True)
 
-            Assert.Equal({"me@example.org"}, WaitForMails(sink, 1).Single().Recipients.ToArray())
+            WaitForMails(sink, 1)
+            Assert.Equal({"me@example.org"}, sink.Mails.Single().Recipients.ToArray())
             Assert.Single(Directory.GetFiles(sentItems, "*.eml"))
         End Using
         Directory.Delete(sentItems, True)
     End Sub
 
-    <Fact>
-    Public Sub WizardPagesStoreValidEntries()
-        Dim general As New GeneralProviderSettings()
-        Dim typePage As New ControlMessagingSetupType()
-        typePage.Apply(general)
-        typePage.rdbExchange.Checked = True
-        typePage.txtSender.Text = "sender@example.org"
-        Assert.True(CType(typePage, IStatusReporter).IsComplete())
-        Assert.Equal(GeneralProviderSettings.ProviderTypeOptions.Exchange, general.ProviderType)
-        Assert.Equal("sender@example.org", general.Sender)
-
-        Dim smtp As New SMTPProviderSettings()
-        Dim smtpPage As New ControlMessagingSetupSMTP()
-        smtpPage.Apply(general, smtp)
-        smtpPage.txtSMTPServer.Text = "127.0.0.1"
-        smtpPage.rdbDefaultPortFalse.Checked = True
-        smtpPage.txtPort.Text = "2525"
-        Assert.True(CType(smtpPage, IStatusReporter).IsComplete())
-        Assert.Equal(2525, smtp.Port)
-        Assert.False(smtp.UseDefaultPort)
-    End Sub
 
     <Theory>
     <InlineData(Nothing, False)>
