@@ -35,6 +35,12 @@ Friend Class AppUtilities
 
     Friend Shared DefaultIndex As Object = 8
 
+    ''' <summary>
+    ''' Mono's text box cell puts its own text box in as the grid's editing control when its
+    ''' InitializeEditingControl runs, so the cells with editors of their own skip that call there.
+    ''' </summary>
+    Friend Shared ReadOnly IsMonoRuntime As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
     Private Shared Translations As New Dictionary(Of String, Translation)
 
 #End Region
@@ -675,7 +681,8 @@ Friend Class AppUtilities
     ''' </summary>
     Friend Shared Function MeasureStringHeight(ByVal graphics As Graphics, ByVal rect As Rectangle, ByVal text As String, ByVal cellStyle As DataGridViewCellStyle) As Integer
         If String.IsNullOrEmpty(text) Then text = "^_"
-        Dim width As Integer = Math.Max(1, rect.Width - 2 * Int_TextMarginX)
+        Dim width As Integer = Integer.MaxValue
+        If cellStyle.WrapMode = DataGridViewTriState.True Then width = Math.Max(1, rect.Width - 2 * Int_TextMarginX)
         Dim size As Size = TextRenderer.MeasureText(graphics, text, cellStyle.Font, New Size(width, Integer.MaxValue), GetTextFlags(cellStyle))
         Return size.Height + 2 * Int_TextMarginY
     End Function 'MeasureStringHeight

@@ -18,7 +18,7 @@ Public Class CollectionCell
     Dim Width As Integer
 
     Try
-      MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+      If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
       Editor = _
           CType(Me.DataGridView.EditingControl, ControlStudyCollectionEditor)
       Editor.ProjectCollection = CType(DataGridView.Columns(ColumnIndex), CollectionColumn).ProjectCollection

@@ -30,7 +30,7 @@ Public Class CollectionEditorCell
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
         Try
-            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
             RefreshColumn = False
             Dim ctl As ControlStudyCollectionCellEditor = CType(DataGridView.EditingControl, ControlStudyCollectionCellEditor)
             ctl.Font = dataGridViewCellStyle.Font

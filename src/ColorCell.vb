@@ -14,7 +14,7 @@ Public Class ColorCell
     End Sub
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
-        MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
         ' The cast holds because the grid creates the editing control from the type given by
         ' EditType.
         Dim ctl As ControlColorCellEditor = CType(DataGridView.EditingControl, ControlColorCellEditor)

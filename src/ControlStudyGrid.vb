@@ -545,8 +545,8 @@ Partial Public Class ControlStudyGrid
         If e.RowIndex < mStudyRecords.Count Then
             mStudyRecords.Item(e.RowIndex).RowHeight = e.Height
             ' Autofit and collection-editor resizes set the ignore flag, so only user row resizing
-            ' adds an undo entry.
-            If Not mblnIgnoreColumnWidthChanged Then
+            ' adds an undo entry. Mono also pushes heights while LoadData adds the rows.
+            If Not mblnIgnoreColumnWidthChanged AndAlso Not mblnInitialising Then
                 UpdateMenu()
                 _hazopData._undo.method_1(Translation.TranslateText("Resize row height"))
             End If

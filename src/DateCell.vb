@@ -14,7 +14,7 @@ Public Class DateCell
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
         Try
-            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue,
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue,
                 dataGridViewCellStyle)
             Dim ctl As DataGridDateTimeEditingControl = CType(DataGridView.EditingControl, DataGridDateTimeEditingControl)
             ' An empty cell opens the picker at the current date and time.

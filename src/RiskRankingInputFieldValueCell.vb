@@ -28,7 +28,7 @@ Public Class RiskRankingInputFieldValueCell
         Try
 
             ' Call parent
-            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
             Dim ctl As ControlRiskRankingInputFieldValueEditor
 

@@ -1,0 +1,139 @@
+Imports System.Windows.Forms
+Imports Calbezo.Hazop.Data
+
+Public Class StudyScreensTests
+
+    ' Closes any message box the screens raise and keeps its text, so a test never waits on one.
+    Private Class DialogCloser
+        Implements IDisposable
+        Public ReadOnly Messages As New List(Of String)
+        Private WithEvents _timer As New Timer With {.Interval = 100}
+
+        Public Sub New()
+            _timer.Start()
+        End Sub
+
+        Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles _timer.Tick
+            For Each f As Form In Application.OpenForms.Cast(Of Form).ToList
+                If f.Modal Then
+                    Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Messages.Add(If(field IsNot Nothing, CStr(field.GetValue(f)), String.Join(" | ", AllText(f))))
+                    f.DialogResult = DialogResult.OK
+                    f.Close()
+                End If
+            Next
+        End Sub
+
+        Private Shared Iterator Function AllText(ByVal c As Control) As IEnumerable(Of String)
+            If c.Text <> "" Then Yield c.Text
+            For Each child As Control In c.Controls
+                For Each t In AllText(child)
+                    Yield t
+                Next
+            Next
+        End Function
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            _timer.Dispose()
+        End Sub
+    End Class
+
+    Private Shared Function NewStudy() As Data.Hazop
+        Dim study As New Data.Hazop
+        study.PostRead(Nothing)
+        study.AddDefaultRankingFields()
+        Return study
+    End Function
+
+    ' One node, parameter, guide word and session with one study record.
+    Private Shared Function BuildStudy() As Data.Hazop
+        Dim h = NewStudy()
+        Dim session As New Session("S1", New DateTime(2024, 1, 2, 10, 0, 0), h.Setup.SetupCustomSession) : h.Sessions.Add(session)
+        Dim node As New Node("Node A", h.Setup.SetupCustomNode) : h.Nodes.Add(node)
+        Dim parameter As New Parameter("Flow", h.Setup.SetupCustomParameter) : h.Parameters.Add(parameter)
+        Dim guideWord As New GuideWord("More", h.Setup.SetupCustomGuideWord) : h.GuideWords.Add(guideWord)
+        Dim record As New StudyRecord(h.Setup.SetupStudyGrid.CustomColumns)
+        record.NodeID = node.ID : record.ParameterID = parameter.ID : record.GuideWordID = guideWord.ID : record.SessionID = session.ID
+        h.StudyRecords.Add(record)
+        Dim cause As New Cause("Pump fails", h.Setup.SetupCustomCause) : h.Causes.Add(cause)
+        h.StudyRecordCauses.Add(New StudyRecordCause(record.ID, cause.ID))
+        Return h
+    End Function
+
+    ' Messages the start-up of a main form raises for missing installed data, not for these screens.
+    Private Shared Function ScreenErrors(ByVal closer As DialogCloser) As List(Of String)
+        Return closer.Messages.Where(Function(m) Not m.Contains("reports data directory")).ToList
+    End Function
+
+    Private Shared Function Deepest(ByVal n As TreeNode) As TreeNode
+        While n.Nodes.Count > 0
+            n = n.Nodes(0)
+        End While
+        Return n
+    End Function
+
+    ' The Study screen as the main form hosts it: a study record added on a guide word, deleted
+    ' through the Edit menu's Delete, and brought back by undo.
+    <Fact>
+    Public Sub StudyGridAddsDeletesAndUndoes()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
+            h.PostRead(New FormMain)
+            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
+            form.Show()
+            study.LoadData(h)
+            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
+            Application.DoEvents()
+            Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
+            Assert.Equal(2, grid.Rows.Count)
+            Dim undoSteps = h._undo.Count
+
+            grid.Command(ControlStudyGrid.CommandType.Add)
+            Application.DoEvents()
+            Assert.Equal(2, h.StudyRecords.Count)
+            grid.CurrentCell = grid.Rows(0).Cells(0)
+            grid.ClearSelection()
+            grid.Rows(1).Selected = True
+            study.DeleteClick()
+            Application.DoEvents()
+            Assert.Equal(1, h.StudyRecords.Count)
+            Assert.Equal("Delete study record", h._undo.Item(h._undo.Count - 1).Label)
+
+            h._undo.Undo()
+            Assert.Equal(2, h.StudyRecords.Count)
+            Assert.True(h._undo.Count > undoSteps)
+            Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
+    ' Cells are measured in their style's font, wrapped to the width only when the style wraps.
+    <Fact>
+    Public Sub TextHelperWrapsOnlyWhenTheStyleWraps()
+        Dim text = "pump fails and the tank overflows into the bund"
+        Using bmp As New System.Drawing.Bitmap(10, 10), g = System.Drawing.Graphics.FromImage(bmp)
+            Dim style As New DataGridViewCellStyle With {.Font = New System.Drawing.Font("Arial", 10), .WrapMode = DataGridViewTriState.False}
+            Dim narrow As New System.Drawing.Rectangle(0, 0, 60, 21)
+            Dim oneLine = AppUtilities.MeasureStringHeight(g, narrow, text, style)
+            Assert.Equal(oneLine, AppUtilities.MeasureStringHeight(g, narrow, "", style))
+            style.WrapMode = DataGridViewTriState.True
+            Assert.True(AppUtilities.MeasureStringHeight(g, narrow, text, style) > 2 * (oneLine - 4))
+            Assert.True(AppUtilities.MeasureStringWidth(g, text, style) > AppUtilities.MeasureStringWidth(g, "pump", style))
+        End Using
+    End Sub
+
+    ' The Analysis summary lists the counts of the study it is given.
+    <Fact>
+    Public Sub AnalysisSummaryListsStudyCounts()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser
+            h.PostRead(New FormMain)
+            Using summary As New ControlAnalysisSummaryDetail
+                summary.LoadData(h)
+                Assert.Equal(h.AnalysisSummary.Count, summary.ctlGrid.Rows.Count)
+                Assert.Contains(h.AnalysisSummary.Cast(Of Object), Function(l) CType(l, AnalysisSummaryLine).Value = "1")
+            End Using
+            Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
+End Class
