@@ -95,6 +95,30 @@ Public Class ControlLabel
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Draws the label in the control's font and colour, aligned as set. RotateLeft reads from
+    ''' bottom to top and RotateRight from top to bottom; the alignments then apply to the turned text.
+    ''' </summary>
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+        MyBase.OnPaint(e)
+        Using format As New StringFormat, brush As New SolidBrush(Me.ForeColor)
+            ' Left/Top, Center and Right/Bottom have the values of Near, Center and Far.
+            format.Alignment = CType(Me.m_HorizontalAlignment, StringAlignment)
+            format.LineAlignment = CType(Me.m_VerticalAlignment, StringAlignment)
+            Dim area As New RectangleF(0, 0, Me.Width, Me.Height)
+            If Me.m_Direction = TextDirection.RotateLeft Then
+                e.Graphics.TranslateTransform(0, Me.Height)
+                e.Graphics.RotateTransform(-90)
+                area = New RectangleF(0, 0, Me.Height, Me.Width)
+            ElseIf Me.m_Direction = TextDirection.RotateRight Then
+                e.Graphics.TranslateTransform(Me.Width, 0)
+                e.Graphics.RotateTransform(90)
+                area = New RectangleF(0, 0, Me.Height, Me.Width)
+            End If
+            e.Graphics.DrawString(Me.m_Label, Me.Font, brush, area, format)
+        End Using
+    End Sub
+
 #End Region
 
 End Class

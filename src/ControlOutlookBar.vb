@@ -149,10 +149,13 @@ Public Class ControlOutlookBar
         Dim imgSize As Size = imgImages.ImageSize
         Dim top As Integer = ImageMargin.Top + ImagePadding.Top
 
+        Dim textSize As New Size(0, 0)
         For Each Item As OutlookBarItem In Items
+            ' Measured as Paint_Control measures it (wrapped, bounded by the previous caption).
+            textSize = TextRenderer.MeasureText(Item.Text, LabelFont, textSize, TextFormatFlags.WordBreak Or TextFormatFlags.ExternalLeading Or TextFormatFlags.HorizontalCenter)
             top += ImageMargin.Bottom + imgSize.Height +
                     ImagePadding.Bottom + TextMargin.Top +
-            TextRenderer.MeasureText(Item.Text, LabelFont).Height +
+            textSize.Height +
                         ImageMargin.Top + ImagePadding.Top +
                     TextMargin.Bottom
         Next

@@ -37,6 +37,35 @@ Public Class ControlRiskRanking
 
     End Sub
 
+    Public Overrides Sub LoadData(ByVal HazopData As Data.Hazop, ByVal ObjectData As Data.ObjectBase)
+
+        MyBase.LoadData(HazopData, ObjectData)
+        isLoading = True
+        ' Custom labels are checked against the study grid's standard field names.
+        delegateCheckColumnName = AddressOf HazopData.StudyRecords.ColumnNameExists
+        FillInputFieldComboBox(cmbInput1)
+        FillInputFieldComboBox(cmbInput2)
+        FillOutputFieldComboBox(cmbOutput)
+        dataBindings.Clear(True)
+        Initialise(ObjectData, dataBindings, Nothing)
+        dataBindings.Load(ObjectData)
+
+        Dim riskRanking = CType(ObjectData, Data.RiskRanking)
+        SetInputFieldPictureBoxColor(pctInput1Color, riskRanking.Inputfield1ID)
+        SetInputFieldPictureBoxColor(pctInput2color, riskRanking.InputField2ID)
+        ' The labels are those of the study-grid columns the fields map to (see SaveData).
+        Dim columns = HazopData.Setup.SetupStudyGrid.CustomColumns
+        Dim inputField = GetRiskRankingInputFieldFromCombobox(cmbInput1)
+        txtInputLabel1.Text = If(inputField IsNot Nothing, columns(inputField.CustomFieldIndex).CustomField.Label, "")
+        inputField = GetRiskRankingInputFieldFromCombobox(cmbInput2)
+        txtInputLabel2.Text = If(inputField IsNot Nothing, columns(inputField.CustomFieldIndex).CustomField.Label, "")
+        Dim outputField = GetRiskRankingOutputFieldFromCombobox(cmbOutput)
+        txtOutputLabel.Text = If(outputField IsNot Nothing, columns(outputField.CustomFieldIndex).CustomField.Label, "")
+        EnableControls()
+        isLoading = False
+
+    End Sub
+
     Public Overrides Function ValidateData() As Boolean
 
         If MyBase.ValidateData() Then
@@ -225,6 +254,7 @@ Public Class ControlRiskRanking
 
     Private Sub CheckBox_CheckChanged(sender As Object, e As EventArgs)
         Try
+            If isLoading Then Return
             If chkStudyLocked.Checked = False Then
                 ' Shown only when unchecking. Checking again shows nothing.
                 AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("This will allow you to modify and add values. You will not be able to delete values.") & vbNewLine & vbNewLine & Translation.TranslateText("The modified values will be reflected in the study."))

@@ -34,6 +34,8 @@ Public Class RiskRankingMatrixValueCell
 
             ' Get editor
             ctl = CType(Me.DataGridView.EditingControl, ControlRiskRankingMatrixValueEditor)
+            ' Mono hands the editor its grid only after this call; setting Value below notifies it.
+            ctl.EditingControlDataGridView = Me.DataGridView
 
 
             Dim col As RiskRankingMatrixValueColumn
