@@ -24,6 +24,7 @@ Public Class TextBoxEx
     ''' the list.
     ''' </summary>
     Private m_AutoCompleteIsSelecting As Boolean = False
+    Private m_AutoCompleteShowing As Boolean = False
     Private m_AutoCompleteMode As AutoCompleteModeOptions
     Private m_AutoCompleteSource As Boolean
 #End Region
@@ -194,7 +195,7 @@ Public Class TextBoxEx
 
     Protected Overrides Sub OnLostFocus(ByVal eventArgs As EventArgs)
         ' Keeps the list open when focus has moved into it.
-        If Not (m_AutoCompleteForm.Focused Or m_AutoCompleteListBox.Focused Or Me.Focused) Then
+        If Not (m_AutoCompleteShowing Or m_AutoCompleteForm.Focused Or m_AutoCompleteListBox.Focused Or Me.Focused) Then
             m_AutoCompleteForm.Hide()
         End If
         MyBase.OnLostFocus(eventArgs)
@@ -274,7 +275,11 @@ Public Class TextBoxEx
     ''' </summary>
     Private Sub ValueChanged()
         Position(True)
+        ' Showing the popup may take the focus from this box for a moment (it does under Mono); the
+        ' list is not hidden for that.
+        m_AutoCompleteShowing = True
         m_AutoCompleteForm.Show()
+        m_AutoCompleteShowing = False
         ' Add the matching strings to the ListBox
         m_AutoCompleteListBox.BeginUpdate()
         Try
