@@ -124,7 +124,8 @@ Namespace Calbezo.Reporting
 
         Public Sub New()
             _list.DropDownStyle = ComboBoxStyle.DropDownList
-            _list.Width = 200
+            _list.Dock = DockStyle.Fill
+            _list.DropDownWidth = 300
             Controls.Add(_list)
             AddHandler _list.SelectedIndexChanged, AddressOf ListSelectedIndexChanged
             Visible = False
@@ -143,6 +144,8 @@ Namespace Calbezo.Reporting
             _list.SelectedIndex = 0
             _updating = False
             Visible = _list.Items.Count > 1
+            ' Under Mono an anchored control laid out while hidden can end up outside its host.
+            If Visible AndAlso Parent IsNot Nothing AndAlso Right > Parent.ClientSize.Width Then Left = Math.Max(0, Parent.ClientSize.Width - Width)
         End Sub
 
         ''' <summary>Whether the window list shows; the stand-in has no close button, CloseVisible is only kept.</summary>
@@ -156,6 +159,11 @@ Namespace Calbezo.Reporting
         End Property
 
         Public Property CloseVisible As Boolean
+
+        ''' <summary>The list fills the size the host gives; AutoSize leaves it (and its anchoring) as it is.</summary>
+        Public Overrides Function GetPreferredSize(ByVal proposedSize As Size) As Size
+            Return Size
+        End Function
 
         Public Sub SelectApplication()
             _updating = True

@@ -116,7 +116,8 @@ Namespace Calbezo.Reporting
             RaiseEvent PrintUpdate(Me, New PrinterControllerStatus.PrintStatusEventArgs(PrinterControllerStatus.PrintStatusEventArgs.PrintStatusType.Started, 0, Nothing))
             Dim fileName As String = Nothing
             If Drawing.Printing.PrinterSettings.InstalledPrinters.Count = 0 Then
-                Dim folder As String = If(Directory.Exists(Definition.InitialDirectory), Definition.InitialDirectory, Path.GetTempPath())
+                Dim folder As String = If(String.IsNullOrEmpty(Definition.InitialDirectory), Path.GetTempPath(), Definition.InitialDirectory)
+                Directory.CreateDirectory(folder)
                 fileName = Path.Combine(folder, String.Join("_", output.Title.Split(Path.GetInvalidFileNameChars())) & ".pdf")
                 File.WriteAllBytes(fileName, output.ToPdf())
                 MessageBox.Show(TryCast(parent, IWin32Window), Service.ST("No printer is installed. The report has been written to") & " " & fileName, Definition.ApplicationName)
@@ -191,7 +192,7 @@ Namespace Calbezo.Reporting
         End Property
 
         Private Sub ShowWindow()
-            If Not Visible Then Show(_engine.Definition.ApplicationForm)
+            If Not Visible Then Show()
             If WindowState = FormWindowState.Minimized Then WindowState = FormWindowState.Normal
             Activate()
         End Sub
