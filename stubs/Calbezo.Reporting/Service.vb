@@ -134,7 +134,12 @@ Namespace Calbezo.Reporting
         Public Sub ShowHelp(ByVal owner As Control, ByVal helpName As String, ByVal topic As String)
             Dim file As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Help", helpName, topic.Split("#"c)(0))
             If System.IO.File.Exists(file) Then
-                Help.ShowHelp(owner, file)
+                ' The topic is a web page: the system's viewer for it opens it.
+                Try
+                    System.Diagnostics.Process.Start(New System.Diagnostics.ProcessStartInfo(file) With {.UseShellExecute = True})
+                Catch ex As System.ComponentModel.Win32Exception
+                    MessageBox.Show(owner, ST("No program is set up to show the help topic:") & " " & file, helpName, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                End Try
             Else
                 MessageBox.Show(owner, ST("The help topic is not installed:") & " " & topic, helpName, MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
