@@ -219,6 +219,17 @@ Partial Public Class FormMain
     End Sub
 
     ''' <summary>
+    ''' Mono turns F1 into no help request, so the key asks for the sheet's help here.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.F1 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+            OnHelpRequested(New HelpEventArgs(Cursor.Position))
+            Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
+    ''' <summary>
     ''' Opens the help page for the data sheet that is checked in the outlook bar.
     ''' </summary>
     Protected Overrides Sub OnHelpRequested(hevent As HelpEventArgs)
