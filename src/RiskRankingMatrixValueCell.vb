@@ -28,12 +28,14 @@ Public Class RiskRankingMatrixValueCell
         Try
 
             ' Call parent
-            MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
 
             Dim ctl As ControlRiskRankingMatrixValueEditor
 
             ' Get editor
             ctl = CType(Me.DataGridView.EditingControl, ControlRiskRankingMatrixValueEditor)
+            ' Mono hands the editor its grid only after this call; setting Value below notifies it.
+            ctl.EditingControlDataGridView = Me.DataGridView
 
 
             Dim col As RiskRankingMatrixValueColumn
