@@ -212,13 +212,6 @@ Public Class UserSettings
         DirectoryEnterpriseReports = ""
         AutoCompleteMode = TextBoxEx.AutoCompleteModeOptions.StartsWith
         AutoCompleteMaxListSize = 20
-        ' A splitter never moved yet: -1 lets ApplySplitterState use its fallback distance.
-        SetupState = New ControlState(-1, -1, False) : CompaniesState = New ControlState(-1, -1, False) : SessionsState = New ControlState(-1, -1, False)
-        DrawingsState = New ControlState(-1, -1, False) : DrawingsLibraryState = New ControlState(-1, -1, False) : DeviationsState = New ControlState(-1, -1, False)
-        ParametersLibraryState = New ControlState(-1, -1, False) : ParametersState = New ControlState(-1, -1, False) : DeviationsLibraryState = New ControlState(-1, -1, False)
-        NodesState = New ControlState(-1, -1, False) : NodesLibraryState = New ControlState(-1, -1, False) : RiskRankingState = New ControlState(-1, -1, False)
-        StudyState = New ControlState(-1, -1, False) : StudyFindState = New ControlState(-1, -1, False) : AnalysisState = New ControlState(-1, -1, False)
-        AnalysisLibraryState = New ControlState(-1, -1, False) : ActionsState = New ControlState(-1, -1, False) : ActionsLibraryState = New ControlState(-1, -1, False)
     End Sub
 
 #End Region
