@@ -46,6 +46,8 @@ Partial Public Class ControlAutocompleteMode
         ' Keeps the strip matching the control. This also runs when InitializeComponent sets
         ' BackColor, so the strip ends up DimGray.
         Me.tlsToolStrip.BackColor = Me.BackColor
+        ' Mono's tool strip draws a transparent back colour black, hiding the text.
+        If Me.BackColor = Color.Transparent AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Me.tlsToolStrip.BackColor = SystemColors.Window
     End Sub
 
 #End Region
