@@ -18,7 +18,8 @@ Public Class CollectionCell
     Dim Width As Integer
 
     Try
-      If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+      ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
+      If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
       Editor = _
           CType(Me.DataGridView.EditingControl, ControlStudyCollectionEditor)
       Editor.ProjectCollection = CType(DataGridView.Columns(ColumnIndex), CollectionColumn).ProjectCollection
@@ -208,6 +209,14 @@ Public Class CollectionCell
     End Try
   End Sub
 
+  ''' <summary>
+  ''' The editor keeps its own size and opens at the cell's top left, moved back inside the grid.
+  ''' </summary>
+  Public Overrides Sub PositionEditingControl(ByVal setLocation As Boolean, ByVal setSize As Boolean, ByVal cellBounds As Rectangle, ByVal cellClip As Rectangle, ByVal cellStyle As DataGridViewCellStyle, ByVal singleVerticalBorderAdded As Boolean, ByVal singleHorizontalBorderAdded As Boolean, ByVal isFirstDisplayedColumn As Boolean, ByVal isFirstDisplayedRow As Boolean)
+    _MousePositionAdjust = cellBounds.Location
+    PositionEditor()
+  End Sub
+
   Private Sub PositionEditor()
     Dim DataGridView1 As DataGridView = Me.DataGridView
     Dim Editor As ControlStudyCollectionEditor = _
@@ -269,7 +278,12 @@ Public Class CollectionCell
     Dim RectangleEditor As New Rectangle(Left, Top, WidthEditor + DataGridView1.DefaultCellStyle.Padding.Size.Width, HeightEditor + DataGridView1.DefaultCellStyle.Padding.Size.Height)
     Dim RectangleCell As New Rectangle(Left, Top, WidthEditor + DataGridView1.DefaultCellStyle.Padding.Size.Width, HeightEditor + DataGridView1.DefaultCellStyle.Padding.Size.Height)
 
-    Me.PositionEditingPanel(RectangleEditor, RectangleCell, DataGridView1.DefaultCellStyle, False, False, True, True)
+    ' Mono's grid has no editing panel (PositionEditingPanel throws there); its editor sits on the grid.
+    If AppUtilities.IsMonoRuntime Then
+      Editor.Bounds = RectangleEditor
+    Else
+      Me.PositionEditingPanel(RectangleEditor, RectangleCell, DataGridView1.DefaultCellStyle, False, False, True, True)
+    End If
   End Sub
 
   Private Function GetCollectionType(ByVal Column As Integer) As CollectionColumn.CollectionType

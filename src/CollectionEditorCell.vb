@@ -30,7 +30,8 @@ Public Class CollectionEditorCell
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
         Try
-            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
             RefreshColumn = False
             Dim ctl As ControlStudyCollectionCellEditor = CType(DataGridView.EditingControl, ControlStudyCollectionCellEditor)
             ctl.Font = dataGridViewCellStyle.Font
@@ -229,7 +230,15 @@ Public Class CollectionEditorCell
     ''' <summary>
     ''' Moves the editor so it stays inside the grid.
     ''' </summary>
-    Private Sub PositionEditingControl()
+    ''' <summary>
+    ''' The editor opens at the cell's top left and keeps its own height.
+    ''' </summary>
+    Public Overrides Sub PositionEditingControl(ByVal setLocation As Boolean, ByVal setSize As Boolean, ByVal cellBounds As System.Drawing.Rectangle, ByVal cellClip As System.Drawing.Rectangle, ByVal cellStyle As DataGridViewCellStyle, ByVal singleVerticalBorderAdded As Boolean, ByVal singleHorizontalBorderAdded As Boolean, ByVal isFirstDisplayedColumn As Boolean, ByVal isFirstDisplayedRow As Boolean)
+        EditControlLoc = cellBounds.Location
+        PositionEditingControl()
+    End Sub
+
+    Private Overloads Sub PositionEditingControl()
         If DataGridView.EditingControl Is Nothing Then Exit Sub
         'Sets the width and position of the editing control to fit the associated cell
         Dim ctl As ControlStudyCollectionCellEditor = CType(DataGridView.EditingControl, ControlStudyCollectionCellEditor)
@@ -270,7 +279,12 @@ Public Class CollectionEditorCell
         ' The reported rectangle is one pixel smaller than the editor in each dimension.
         RaiseEvent EditControlMoved(Me, New Rectangle(x, y, ctl.Width - 1, ctl.Height - 1))
         ' Zero padding keeps the panel at exactly the rectangle passed in.
-        PositionEditingPanel(New Rectangle(x, y, ctl.Width - 1, ctl.Height - 1), New Rectangle(x, y, ctl.Width - 1, ctl.Height - 1), sty, False, False, True, True)
+        ' Mono's grid has no editing panel (PositionEditingPanel throws there); its editor sits on the grid.
+        If AppUtilities.IsMonoRuntime Then
+            ctl.Bounds = New Rectangle(x, y, ctl.Width, ctl.Height)
+        Else
+            PositionEditingPanel(New Rectangle(x, y, ctl.Width - 1, ctl.Height - 1), New Rectangle(x, y, ctl.Width - 1, ctl.Height - 1), sty, False, False, True, True)
+        End If
     End Sub
 
 End Class

@@ -14,7 +14,8 @@ Public Class ColorCell
     End Sub
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
-        If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+        ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
+        If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
         ' The cast holds because the grid creates the editing control from the type given by
         ' EditType.
         Dim ctl As ControlColorCellEditor = CType(DataGridView.EditingControl, ControlColorCellEditor)

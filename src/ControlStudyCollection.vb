@@ -299,6 +299,8 @@ Partial Public Class ControlStudyCollection
         Me.dtgGrid.FirstDisplayedScrollingRowIndex = Me.dtgGrid.Rows.Count - 1
 
       End If
+      ' Mono does not grow or shrink an AutoSize user control to its contents.
+      If AppUtilities.IsMonoRuntime Then Me.Height = Me.PreferredSize.Height
     Catch ex As Exception
       AppUtilities.ShowExceptionDialog(ex)
     End Try

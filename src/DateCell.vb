@@ -14,8 +14,9 @@ Public Class DateCell
 
     Public Overrides Sub InitializeEditingControl(rowIndex As Integer, initialFormattedValue As Object, dataGridViewCellStyle As DataGridViewCellStyle)
         Try
+            ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
             If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue,
-                dataGridViewCellStyle)
+                dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
             Dim ctl As DataGridDateTimeEditingControl = CType(DataGridView.EditingControl, DataGridDateTimeEditingControl)
             ' An empty cell opens the picker at the current date and time.
             If Me.Value Is Nothing Then ctl.Value = DateTime.Now Else ctl.Value = CType(Me.Value, DateTime)

@@ -28,7 +28,8 @@ Public Class RiskRankingInputFieldValueCell
         Try
 
             ' Call parent
-            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
 
             Dim ctl As ControlRiskRankingInputFieldValueEditor
 

@@ -28,14 +28,13 @@ Public Class RiskRankingMatrixValueCell
         Try
 
             ' Call parent
-            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle)
+            ' Mono hands the editor its grid only after this call; the editors notify the grid as values are set.
+            If Not AppUtilities.IsMonoRuntime Then MyBase.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
 
             Dim ctl As ControlRiskRankingMatrixValueEditor
 
             ' Get editor
             ctl = CType(Me.DataGridView.EditingControl, ControlRiskRankingMatrixValueEditor)
-            ' Mono hands the editor its grid only after this call; setting Value below notifies it.
-            ctl.EditingControlDataGridView = Me.DataGridView
 
 
             Dim col As RiskRankingMatrixValueColumn
