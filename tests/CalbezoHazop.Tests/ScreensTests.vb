@@ -248,14 +248,7 @@ Public Class ScreensTests
 
     <Fact>
     Public Sub ParametersAddedFromALibraryFile()
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".haz-libx")
-        Dim library As New Data.Hazop
-        library.PostRead(Nothing)
-        library.Parameters.Add(New Data.Parameter With {.Name = "Flow"})
-        library.Parameters.Add(New Data.Parameter With {.Name = "Level"})
-        Using writer As New Xml.XmlTextWriter(file, Text.Encoding.UTF8)
-            Call New Xml.Serialization.XmlSerializer(GetType(Data.Hazop)).Serialize(writer, library)
-        End Using
+        Dim file As String = WriteLibrary("Flow", "Level")
         Try
             OnUiThread(
                 Sub(main, dialogs)
@@ -339,6 +332,47 @@ Public Class ScreensTests
                 tree.SelectedNode = sheet.PrevNode
                 Assert.False(study.Setup.SetupStudyGrid.DisplayCauseNumbersInReports)
             End Sub)
+    End Sub
+
+    ''' <summary>A library file as Project.Save writes one.</summary>
+    Private Shared Function WriteLibrary(ByVal ParamArray parameters As String()) As String
+        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".haz-libx")
+        Dim library As New Data.Hazop
+        library.PostRead(Nothing)
+        For Each name As String In parameters
+            library.Parameters.Add(New Data.Parameter With {.Name = name})
+        Next
+        Using writer As New Xml.XmlTextWriter(file, Text.Encoding.UTF8)
+            Call New Xml.Serialization.XmlSerializer(GetType(Data.Hazop)).Serialize(writer, library)
+        End Using
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub LibraryOpenedFromTheRecentListEditsNodesAndParameters()
+        Dim file As String = WriteLibrary("Flow")
+        Try
+            OnUiThread(
+                Sub(main, dialogs)
+                    ' As the startup dialog's recent list hands a file over.
+                    Dim opened As New ProjectSelectionEventArgs(ProjectSelectionEventArgs.SelectionMode.OpenProject, file, Project.ReadData(main, file))
+                    GetType(FormMain).GetMethod("ProjectSelectionChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(main, {main, opened})
+                    Dim library = ActiveStudy(main)
+                    Assert.Equal(Project.OperationModeOptions.Library, main.OperationMode)
+
+                    Dim parameters = Show(Of ControlParameters)(main, FormMain.OutlookBarMode.Parameters)
+                    Assert.Equal("Flow", parameters.tvwTree.Nodes(0).Nodes(0).Text)
+                    Show(Of ControlNodes)(main, FormMain.OutlookBarMode.Nodes)
+                    Menu(main, main.mnuHazopEditAdd)
+                    Assert.Equal(1, library.Nodes.Count)
+                    Menu(main, main.mnuHazopEditDelete)
+                    Assert.Equal(0, library.Nodes.Count)
+                    Undo(main)
+                    Assert.Equal(1, ActiveStudy(main).Nodes.Count)
+                End Sub)
+        Finally
+            IO.File.Delete(file)
+        End Try
     End Sub
 
 End Class
