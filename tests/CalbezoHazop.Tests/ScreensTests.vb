@@ -375,4 +375,21 @@ Public Class ScreensTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CompaniesMoveUpAndDown()
+        OnUiThread(
+            Sub(main, dialogs)
+                Dim study = ActiveStudy(main)
+                Dim screen = Show(Of ControlCompanies)(main, FormMain.OutlookBarMode.Personnel)
+                Menu(main, main.mnuHazopEditAdd)
+                Menu(main, main.mnuHazopEditAdd)
+                Dim second As Data.Company = study.Companies(1)
+                Menu(main, main.mnuHazopEditRecordUp)
+                Assert.Same(second, study.Companies(0))
+                Assert.Same(second, CType(screen.tvwTree.Nodes(0).Tag, NodeItem).ObjectData)
+                Menu(main, main.mnuHazopEditRecordDown)
+                Assert.Same(second, study.Companies(1))
+            End Sub)
+    End Sub
+
 End Class
