@@ -24,6 +24,19 @@ Partial Public Class ControlDataViewGridEx
 
 #Region " Override Methods "
 
+	''' <summary>
+	''' Mono's grid never raises RowValidating or RowValidated; there they follow RowLeave, as on
+	''' Windows. A cancel cannot keep the current row there.
+	''' </summary>
+	Protected Overrides Sub OnRowLeave(ByVal e As DataGridViewCellEventArgs)
+		MyBase.OnRowLeave(e)
+		If AppUtilities.IsMonoRuntime AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < Me.Rows.Count Then
+			Dim validating As New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex)
+			Me.OnRowValidating(validating)
+			If Not validating.Cancel Then Me.OnRowValidated(e)
+		End If
+	End Sub
+
 	Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
 		Try
 			' Turned off on every paint so the grid's own per-cell error icons never appear; only

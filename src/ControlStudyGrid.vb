@@ -332,7 +332,10 @@ Partial Public Class ControlStudyGrid
 
         If Command = CommandType.Add Then
             CreateNewStudyRecord()
+            ' Mono pushes the new row's height as it is added; that is no user resize.
+            mblnIgnoreColumnWidthChanged = True
             Me.Rows.Add()
+            mblnIgnoreColumnWidthChanged = False
             ' With the new-record row last, the row just added for the new record sits at Count -
             ' 2.
             Me.CurrentCell = Me.Rows(Me.Rows.Count - 2).Cells(0)

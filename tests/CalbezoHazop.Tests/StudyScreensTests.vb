@@ -91,7 +91,9 @@ Public Class StudyScreensTests
             grid.Command(ControlStudyGrid.CommandType.Add)
             Application.DoEvents()
             Assert.Equal(2, h.StudyRecords.Count)
+            ' Leaving the new row records it as one step.
             grid.CurrentCell = grid.Rows(0).Cells(0)
+            Assert.Equal({"Add study record"}, Enumerable.Range(undoSteps, h._undo.Count - undoSteps).Select(Function(i) h._undo.Item(i).Label))
             grid.ClearSelection()
             grid.Rows(1).Selected = True
             study.DeleteClick()
@@ -103,6 +105,51 @@ Public Class StudyScreensTests
             Assert.Equal(2, h.StudyRecords.Count)
             Assert.True(h._undo.Count > undoSteps)
             Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
+    ' The Risk Ranking screen as the main form hosts it: a pre-defined ranking is added and shown
+    ' with its fields, its matrix opens a cell editor, and the study record then gets the default
+    ' inputs and the matching output through FormUpdateStudyRiskRankingValues.
+    <Fact>
+    Public Sub RiskRankingScreenAddsPredefinedRankingAndFillsStudyValues()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
+            h.PostRead(New FormMain)
+            Dim screen = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlRiskRankings"), ControlRiskRankings)
+            form.Show()
+            screen.LoadData(h)
+            screen.Add(NodeItem.NodeType.RiskRankingPredefined)
+            Application.DoEvents()
+            Assert.Equal(1, h.RiskRankings.Count)
+            Dim ranking = CType(screen.splSplit.Panel2.Controls(0), ControlRiskRanking)
+            Assert.Equal("Safety Ranking", ranking.NameTextBox.Text)
+            Assert.Equal("Likelihood", ranking.cmbInput1.Text)
+
+            screen.tvwTree.SelectedNode = screen.tvwTree.Nodes(0).Nodes(0)
+            Application.DoEvents()
+            Dim matrix = CType(screen.splSplit.Panel2.Controls(0), ControlRiskRankingMatrix).ctlRiskMatrix
+            Assert.Equal(4, matrix.Rows.Count)
+            matrix.CurrentCell = matrix.Rows(1).Cells(1)
+            matrix.BeginEdit(False)
+            Assert.IsType(Of ControlRiskRankingMatrixValueEditor)(matrix.EditingControl)
+
+            Using update As New FormUpdateStudyRiskRankingValues(h, h.RiskRankings)
+                update.Show()
+                For i = 0 To update.ctlValues.Rows.Count - 1
+                    ' The first value of each input field: Remote, then Minor.
+                    update.ctlValues.CurrentCell = update.ctlValues.Rows(i).Cells(1)
+                    update.ctlValues.Rows(i).Cells(1).Value = CType(update.ctlValues.Columns(1), RiskRankingInputFieldValueColumn).Values(0).ID
+                Next
+                update.btnOK.PerformClick()
+            End Using
+            Dim cell = CType(h.RiskRankingMatrixValues.FindByID(CType(h.StudyRecords(0).SafetyRanking, Guid)), RiskRankingMatrixValue)
+            Assert.Equal("Low", CType(h.RiskRankingOutputFieldValues.FindByID(cell.OutputFieldValueID), Value).Name)
+            ' Only the prompt about existing study records and the choice of ranking came up.
+            Dim shown = ScreenErrors(closer)
+            Assert.Equal(2, shown.Count)
+            Assert.StartsWith("The project contains", shown(0))
+            Assert.StartsWith("Select Pre-defined Risk Ranking", shown(1))
         End Using
     End Sub
 
