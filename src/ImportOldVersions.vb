@@ -46,6 +46,9 @@ Public Class ImportOldVersions
         Dim source As New Reporting.DataSource.Source()
         source.Mode = CType(1, Reporting.DataSource.Source.ConnectionMode)
         source.Database = Filename
+        ' Fresh flags, so headings of an earlier import in this session do not carry over.
+        _actionHeadingFlags = New ActionHeadingFlags
+        _taskHeadingFlags = New TaskHeadingFlags
         Using connection As New Reporting.DataSource.Connection(source, False)
             ImportVersion2_Personnel(connection, source, data)
             ImportVersion2_Summary(connection, source, data)
