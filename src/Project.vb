@@ -549,6 +549,7 @@ Public Class Project
 				Dim ErrorMessages 	= New List(Of String)
 
 				ImportOldVersions.ImportVersion2(imported, dialog.FileName, ErrorMessages)
+				If ErrorMessages.Count > 0 Then AppUtilities.ShowMessageList(ErrorMessages)
 
 				Return imported
 
