@@ -248,7 +248,10 @@ Public Class ScreensTests
 
     <Fact>
     Public Sub ParametersAddedFromALibraryFile()
-        Dim file As String = WriteLibrary("Flow", "Level")
+        Dim file As String = WriteLibrary(Sub(l)
+                                                   l.Parameters.Add(New Data.Parameter With {.Name = "Flow"})
+                                                   l.Parameters.Add(New Data.Parameter With {.Name = "Level"})
+                                               End Sub)
         Try
             OnUiThread(
                 Sub(main, dialogs)
@@ -335,13 +338,11 @@ Public Class ScreensTests
     End Sub
 
     ''' <summary>A library file as Project.Save writes one.</summary>
-    Private Shared Function WriteLibrary(ByVal ParamArray parameters As String()) As String
+    Private Shared Function WriteLibrary(ByVal fill As Action(Of Data.Hazop)) As String
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid.ToString("N") & ".haz-libx")
         Dim library As New Data.Hazop
         library.PostRead(Nothing)
-        For Each name As String In parameters
-            library.Parameters.Add(New Data.Parameter With {.Name = name})
-        Next
+        fill(library)
         Using writer As New Xml.XmlTextWriter(file, Text.Encoding.UTF8)
             Call New Xml.Serialization.XmlSerializer(GetType(Data.Hazop)).Serialize(writer, library)
         End Using
@@ -350,7 +351,7 @@ Public Class ScreensTests
 
     <Fact>
     Public Sub LibraryOpenedFromTheRecentListEditsNodesAndParameters()
-        Dim file As String = WriteLibrary("Flow")
+        Dim file As String = WriteLibrary(Sub(l) l.Parameters.Add(New Data.Parameter With {.Name = "Flow"}))
         Try
             OnUiThread(
                 Sub(main, dialogs)
@@ -390,6 +391,27 @@ Public Class ScreensTests
                 Menu(main, main.mnuHazopEditRecordDown)
                 Assert.Same(second, study.Companies(1))
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DrawingsAddedFromALibraryFile()
+        Dim file As String = WriteLibrary(Sub(l) l.Drawings.Add(New Data.Drawing With {.Name = "PID-001"}))
+        Try
+            OnUiThread(
+                Sub(main, dialogs)
+                    Dim study = ActiveStudy(main)
+                    study.Libraries.Add(New Data.Library(False, "Plant", file) With {.Selected = True})
+                    Dim screen = Show(Of ControlDrawings)(main, FormMain.OutlookBarMode.Drawings)
+                    Click(screen.ctlLibrary.lnkSelectAll)
+                    Click(screen.ctlLibrary.lnkAddSelection)
+                    Assert.Equal("PID-001", study.Drawings.Cast(Of Data.Drawing).Single.Name)
+                    Assert.Equal("PID-001", screen.tvwTree.Nodes(0).Text)
+                    Undo(main)
+                    Assert.Equal(0, ActiveStudy(main).Drawings.Count)
+                End Sub)
+        Finally
+            IO.File.Delete(file)
+        End Try
     End Sub
 
 End Class
