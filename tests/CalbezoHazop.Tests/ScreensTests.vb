@@ -414,4 +414,29 @@ Public Class ScreensTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub NodesAndActionsAddedFromALibraryFile()
+        Dim file As String = WriteLibrary(Sub(l)
+                                              l.Nodes.Add(New Data.Node("Reactor", l.Setup.SetupCustomNode))
+                                              l.Actions.Add(New Data.Action With {.Name = "Fit a relief valve"})
+                                          End Sub)
+        Try
+            OnUiThread(
+                Sub(main, dialogs)
+                    Dim study = ActiveStudy(main)
+                    study.Libraries.Add(New Data.Library(False, "Plant", file) With {.Selected = True})
+                    Dim nodes = Show(Of ControlNodes)(main, FormMain.OutlookBarMode.Nodes)
+                    Click(nodes.ctlLibrary.lnkSelectAll)
+                    Click(nodes.ctlLibrary.lnkAddSelection)
+                    Assert.Equal("Reactor", study.Nodes.Cast(Of Data.Node).Single.Name)
+                    Dim actions = Show(Of ControlActions)(main, FormMain.OutlookBarMode.Actions)
+                    Click(actions.ctlLibrary.lnkSelectAll)
+                    Click(actions.ctlLibrary.lnkAddSelection)
+                    Assert.Equal("Fit a relief valve", study.Actions.Cast(Of Data.Action).Single.Name)
+                End Sub)
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
