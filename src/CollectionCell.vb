@@ -202,7 +202,14 @@ Public Class CollectionCell
       If Me.DataGridView IsNot Nothing Then
         ' EndEdit commits the editor's value and ends editing, which leads to
         ' DetachEditingControl.
-        Me.DataGridView.EndEdit()
+        If AppUtilities.IsMonoRuntime Then
+          ' Mono disposes the editor as editing ends, while the Close link in it is still
+          ' handling its click; so editing ends once that click is done.
+          Dim grid As DataGridView = Me.DataGridView
+          grid.BeginInvoke(New MethodInvoker(Sub() grid.EndEdit()))
+        Else
+          Me.DataGridView.EndEdit()
+        End If
       End If
     Catch exception As Exception
       AppUtilities.ShowExceptionDialog(exception)
