@@ -21,6 +21,8 @@ Partial Public Class ControlStudyGrid
     ''' instead of the event's index until OnRowValidated resets it to -1.
     ''' </summary>
     Private intRow As Integer
+    ' Set while OnCellBeginEdit raises UserAddedRow for the new-record row on Mono.
+    Private mblnEditingNewRow As Boolean
     Private ReadOnlyMode As Boolean = False
     ''' <summary>
     ''' Point offset added to the default cell and heading font sizes, not a size itself.
@@ -467,6 +469,7 @@ Partial Public Class ControlStudyGrid
         ' e.Row is the fresh new-record row the grid appends after the row the user started typing
         ' in. The record belongs to the row above it: typing in row 5 gives e.Row.Index 6 and
         ' intRow 5.
+        If AppUtilities.IsMonoRuntime AndAlso Not mblnEditingNewRow Then Exit Sub
         Try
             ' when a record is added by the user raise a study update event
             mblnAddingRow = True
@@ -938,6 +941,16 @@ Partial Public Class ControlStudyGrid
         If Not _hazopData._formMain.IsLicensed AndAlso _hazopData.StudyRecords.Count >= 16 Then
             AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("Demonstration limit reached"))
             e.Cancel = True
+        End If
+
+        ' Mono raises UserAddedRow as soon as the new-record row becomes current; the record is
+        ' added when editing starts there instead, as on Windows (see OnUserAddedRow).
+        If AppUtilities.IsMonoRuntime AndAlso Not e.Cancel AndAlso Rows(e.RowIndex).IsNewRow Then
+            mblnEditingNewRow = True
+            OnUserAddedRow(New DataGridViewRowEventArgs(Rows(e.RowIndex)))
+            mblnEditingNewRow = False
+            ' Here e.Row was the row being edited, not the new-record row appended below it.
+            intRow = e.RowIndex
         End If
 
         MyBase.OnCellBeginEdit(e)

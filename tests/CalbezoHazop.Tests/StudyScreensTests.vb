@@ -153,6 +153,33 @@ Public Class StudyScreensTests
         End Using
     End Sub
 
+    ' Copy and paste of a study record on the Study screen brings its cause links along.
+    <Fact>
+    Public Sub StudyGridCopiesAndPastesRecordWithCauses()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
+            h.PostRead(New FormMain)
+            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
+            form.Show()
+            study.LoadData(h)
+            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
+            Application.DoEvents()
+            Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
+            grid.ClearSelection()
+            grid.Rows(0).Selected = True
+            study.CopyClick(Clipboard.CopyMode.Copy)
+            ' Pasted with the new-record row current, which adds no record by itself.
+            grid.CurrentCell = grid.Rows(1).Cells(0)
+            study.PasteClick()
+            Application.DoEvents()
+            Assert.Equal(2, h.StudyRecords.Count)
+            Assert.Equal(2, h.StudyRecordCauses.Count)
+            Assert.Equal(3, grid.Rows.Count)
+            Assert.Equal(1, CType(grid.Rows(1).Cells(0).Value, GuidExs).Count)
+            Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
     ' Cells are measured in their style's font, wrapped to the width only when the style wraps.
     <Fact>
     Public Sub TextHelperWrapsOnlyWhenTheStyleWraps()
