@@ -37,6 +37,20 @@ Partial Public Class ControlDataViewGridEx
 		End If
 	End Sub
 
+	''' <summary>
+	''' On Windows the current row is entered and left again as focus comes to and goes from the
+	''' grid; Mono raises neither.
+	''' </summary>
+	Protected Overrides Sub OnEnter(ByVal e As EventArgs)
+		MyBase.OnEnter(e)
+		If AppUtilities.IsMonoRuntime AndAlso Me.CurrentCell IsNot Nothing Then Me.OnRowEnter(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+	End Sub
+
+	Protected Overrides Sub OnLeave(ByVal e As EventArgs)
+		If AppUtilities.IsMonoRuntime AndAlso Me.CurrentCell IsNot Nothing Then Me.OnRowLeave(New DataGridViewCellEventArgs(Me.CurrentCell.ColumnIndex, Me.CurrentCell.RowIndex))
+		MyBase.OnLeave(e)
+	End Sub
+
 	Protected Overrides Sub OnRowPostPaint(ByVal e As DataGridViewRowPostPaintEventArgs)
 		Try
 			' Turned off on every paint so the grid's own per-cell error icons never appear; only

@@ -86,7 +86,16 @@ Public Class StudyScreensTests
             Application.DoEvents()
             Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
             Assert.Equal(2, grid.Rows.Count)
+
+            ' An edit in the row current since loading is one step once the row is left.
+            grid.Focus()
             Dim undoSteps = h._undo.Count
+            grid.Rows(0).Cells(0).Value = New GuidExs
+            grid.CurrentCell = grid.Rows(1).Cells(0)
+            Assert.Equal("Edit study record", h._undo.Item(h._undo.Count - 1).Label)
+            Assert.Equal(0, h.StudyRecordCauses.Count)
+            Assert.Equal(1, h.StudyRecords.Count)
+            undoSteps = h._undo.Count
 
             grid.Command(ControlStudyGrid.CommandType.Add)
             Application.DoEvents()
