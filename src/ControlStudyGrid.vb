@@ -966,7 +966,9 @@ Partial Public Class ControlStudyGrid
 
             If mblnInitialising Then Exit Sub
 
-            If Not Rows(e.RowIndex).IsNewRow Then
+            ' On Mono the row editing started in stays the new-record row until the edit ends,
+            ' though its record was added (see OnCellBeginEdit).
+            If Not Rows(e.RowIndex).IsNewRow OrElse e.RowIndex < mStudyRecords.Count Then
                 If TypeOf Columns(e.ColumnIndex) Is CollectionColumn Then
                     ' A collection cell being edited is checked by its editor control. Other cells
                     ' go through ValidateCell.

@@ -189,6 +189,45 @@ Public Class StudyScreensTests
         End Using
     End Sub
 
+    ' An action added in the study grid's Actions cell of a new record: the blank entry Add makes
+    ' keeps the cell editing (it is never pushed), and the typed name becomes a new linked action.
+    <Fact>
+    Public Sub StudyGridAddsActionInActionsCell()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
+            h.PostRead(New FormMain)
+            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
+            form.Show()
+            study.LoadData(h)
+            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
+            Application.DoEvents()
+            Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
+            grid.Focus()
+            ' Editing starts in the new-record row, which adds the record.
+            grid.CurrentCell = grid.Rows(1).Cells(grid.Columns("actions").Index)
+            grid.BeginEdit(False)
+            Application.DoEvents()
+            Dim editor = CType(grid.EditingControl, ControlStudyCollectionEditor)
+            editor.lnkAdd.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(editor.lnkAdd, {EventArgs.Empty})
+            Application.DoEvents()
+            grid.EndEdit()
+            Assert.True(grid.IsCurrentCellInEditMode)
+            Assert.Empty(h.StudyRecordActions)
+
+            Dim names = editor.dtgGrid
+            names.CurrentCell = names.Rows(0).Cells(1)
+            names.BeginEdit(False)
+            CType(names.EditingControl, ControlStudyCollectionCellEditor).TextValue = "Check pump"
+            names.EndEdit()
+            grid.EndEdit()
+            Assert.False(grid.IsCurrentCellInEditMode)
+            Dim action = CType(h.Actions.FindByName("Check pump"), Action)
+            Assert.Equal(h.StudyRecords(1).ID, h.StudyRecordActions(0).StudyRecordID)
+            Assert.Equal(action.ID, h.StudyRecordActions(0).ActionID)
+            Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
     ' Cells are measured in their style's font, wrapped to the width only when the style wraps.
     <Fact>
     Public Sub TextHelperWrapsOnlyWhenTheStyleWraps()
