@@ -98,6 +98,8 @@ Friend Class ControlStudyCollectionCellEditor
     Sub PrepareEditingControlForEdit(ByVal selectAll As Boolean) _
         Implements IDataGridViewEditingControl.PrepareEditingControlForEdit
 
+        ' Mono's grid leaves focusing the editing control to the control itself.
+        If AppUtilities.IsMonoRuntime Then Me.txtText.Focus()
         If selectAll Then
             Me.txtText.SelectAll()
         Else

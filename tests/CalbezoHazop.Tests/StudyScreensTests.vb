@@ -228,6 +228,34 @@ Public Class StudyScreensTests
         End Using
     End Sub
 
+    ' The pick list shown as a cause name is edited must leave the keyboard with the name's editor.
+    <Fact>
+    Public Sub StudyGridCauseEditorKeepsKeyboardFromPickList()
+        Dim h = BuildStudy()
+        Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
+            h.PostRead(New FormMain)
+            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
+            form.Show()
+            study.LoadData(h)
+            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
+            Application.DoEvents()
+            Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
+            grid.Focus()
+            grid.CurrentCell = grid.Rows(0).Cells(grid.Columns("causes").Index)
+            grid.BeginEdit(False)
+            Application.DoEvents()
+            Dim names = CType(grid.EditingControl, ControlStudyCollectionEditor).dtgGrid
+            names.Focus()
+            names.CurrentCell = names.Rows(0).Cells(1)
+            names.BeginEdit(False)
+            Application.DoEvents()
+            Assert.True(CType(names.EditingControl, ControlStudyCollectionCellEditor).txtText.Focused)
+            names.CancelEdit()
+            names.EndEdit()
+            Assert.Empty(ScreenErrors(closer))
+        End Using
+    End Sub
+
     ' Cells are measured in their style's font, wrapped to the width only when the style wraps.
     <Fact>
     Public Sub TextHelperWrapsOnlyWhenTheStyleWraps()
