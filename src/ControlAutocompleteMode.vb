@@ -47,7 +47,7 @@ Partial Public Class ControlAutocompleteMode
         ' BackColor, so the strip ends up DimGray.
         Me.tlsToolStrip.BackColor = Me.BackColor
         ' Mono's tool strip draws a transparent back colour black, hiding the text.
-        If Me.BackColor = Color.Transparent AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Me.tlsToolStrip.BackColor = SystemColors.Window
+        If Me.BackColor = Color.Transparent AndAlso AppUtilities.IsMonoRuntime Then Me.tlsToolStrip.BackColor = SystemColors.Window
     End Sub
 
 #End Region

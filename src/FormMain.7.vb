@@ -222,7 +222,7 @@ Partial Public Class FormMain
     ''' Mono turns F1 into no help request, so the key asks for the sheet's help here.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
-        If keyData = Keys.F1 AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then
+        If keyData = Keys.F1 AndAlso AppUtilities.IsMonoRuntime Then
             OnHelpRequested(New HelpEventArgs(Cursor.Position))
             Return True
         End If
