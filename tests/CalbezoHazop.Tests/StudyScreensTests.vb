@@ -72,6 +72,15 @@ Public Class StudyScreensTests
         Return n
     End Function
 
+    ' The Study screen hosted in the form as the main form hosts it, showing the deepest node.
+    Private Shared Function OpenStudyOnDeepestNode(ByVal form As Form, ByVal h As Data.Hazop) As ControlStudy
+        Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
+        form.Show()
+        study.LoadData(h)
+        study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
+        Application.DoEvents()
+        Return study
+    End Function
     ' The Study screen as the main form hosts it: a study record added on a guide word, deleted
     ' through the Edit menu's Delete, and brought back by undo.
     <Fact>
@@ -79,11 +88,7 @@ Public Class StudyScreensTests
         Dim h = BuildStudy()
         Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
             h.PostRead(New FormMain)
-            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
-            form.Show()
-            study.LoadData(h)
-            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
-            Application.DoEvents()
+            Dim study = OpenStudyOnDeepestNode(form, h)
             Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
             Assert.Equal(2, grid.Rows.Count)
 
@@ -168,11 +173,7 @@ Public Class StudyScreensTests
         Dim h = BuildStudy()
         Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
             h.PostRead(New FormMain)
-            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
-            form.Show()
-            study.LoadData(h)
-            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
-            Application.DoEvents()
+            Dim study = OpenStudyOnDeepestNode(form, h)
             Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
             grid.ClearSelection()
             grid.Rows(0).Selected = True
@@ -196,11 +197,7 @@ Public Class StudyScreensTests
         Dim h = BuildStudy()
         Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
             h.PostRead(New FormMain)
-            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
-            form.Show()
-            study.LoadData(h)
-            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
-            Application.DoEvents()
+            Dim study = OpenStudyOnDeepestNode(form, h)
             Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
             grid.Focus()
             ' Editing starts in the new-record row, which adds the record.
@@ -234,11 +231,7 @@ Public Class StudyScreensTests
         Dim h = BuildStudy()
         Using closer As New DialogCloser, form As New Form With {.Width = 1200, .Height = 800}
             h.PostRead(New FormMain)
-            Dim study = CType(AppUtilities.ShowHostedControl(form.Controls, "Hazop.ControlStudy"), ControlStudy)
-            form.Show()
-            study.LoadData(h)
-            study.tvwTree.SelectedNode = Deepest(study.tvwTree.Nodes(0))
-            Application.DoEvents()
+            Dim study = OpenStudyOnDeepestNode(form, h)
             Dim grid = CType(study.splSplit.Panel2.Controls(0), ControlStudyRecords).ctlGrid
             grid.Focus()
             grid.CurrentCell = grid.Rows(0).Cells(grid.Columns("causes").Index)
