@@ -152,9 +152,10 @@ Public Class ControlRiskRankingOutputValueGrid
 
     Protected Overrides Sub OnRowsRemoved(ByVal dataGridViewRowsRemovedEventArgs As System.Windows.Forms.DataGridViewRowsRemovedEventArgs)
         Try
-            ' When the grid is disabled, removed rows are not taken out of either collection, and
-            ' the base handlers are not called.
-            If Not Enabled Then Exit Sub
+            ' When the grid is disabled, or no row was removed (Mono reports the clearing of an
+            ' empty grid in Load as a removal of none), neither collection changes, and the base
+            ' handlers are not called.
+            If Not Enabled OrElse dataGridViewRowsRemovedEventArgs.RowCount = 0 Then Exit Sub
             ' Only the item at the first removed index is dropped. This matches Delete, which
             ' removes one row per call.
             Dim Value As Data.RiskRankingOutputFieldValue = mSubsetValues(dataGridViewRowsRemovedEventArgs.RowIndex)

@@ -62,7 +62,7 @@ Namespace Calbezo.Reporting
 
         Public Sub New(ByVal owner As Control, ByVal color As Color, ByVal fullOpen As Boolean)
             SelectedColor = color
-            If color IsNot Nothing Then _dialog.Color = color.ToColor()
+            _dialog.Color = color.ToColor()
             _dialog.FullOpen = fullOpen
         End Sub
 

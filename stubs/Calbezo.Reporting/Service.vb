@@ -74,7 +74,7 @@ Namespace Calbezo.Reporting
         ''' <summary>Shows the colour in the picture box and keeps it in the Tag.</summary>
         Public Sub SetPictureBoxColor(ByVal pictureBox As PictureBox, ByVal color As Color)
             pictureBox.Tag = color
-            pictureBox.BackColor = If(color Is Nothing, System.Drawing.Color.Empty, color.ToColor())
+            pictureBox.BackColor = color.ToColor()
         End Sub
 
         Public Function ValidateIntegerValue(ByVal text As String, ByVal minimum As Integer, ByVal maximum As Integer, ByVal label As String,

@@ -43,19 +43,26 @@ Namespace Calbezo.Reporting
         End Function
     End Class
 
-    Public Class Color
-        <XmlAttribute()> Public ARGB As Integer = System.Drawing.Color.Black.ToArgb()
-
-        Public Sub New()
-        End Sub
+    ''' <summary>A colour as ARGB. A value type: it always holds a colour, white until one is set.</summary>
+    Public Structure Color
+        Private _argb As Integer?
 
         Public Sub New(ByVal color As System.Drawing.Color)
-            ARGB = color.ToArgb()
+            _argb = color.ToArgb()
         End Sub
 
         Public Sub New(ByVal argb As Integer)
-            Me.ARGB = argb
+            _argb = argb
         End Sub
+
+        <XmlAttribute()> Public Property ARGB As Integer
+            Get
+                Return If(_argb, System.Drawing.Color.White.ToArgb())
+            End Get
+            Set(ByVal value As Integer)
+                _argb = value
+            End Set
+        End Property
 
         Public Function ToColor() As System.Drawing.Color
             Return System.Drawing.Color.FromArgb(ARGB)
@@ -74,14 +81,13 @@ Namespace Calbezo.Reporting
         End Property
 
         Public Overrides Function Equals(ByVal obj As Object) As Boolean
-            Dim other As Color = TryCast(obj, Color)
-            Return other IsNot Nothing AndAlso other.ARGB = ARGB
+            Return TypeOf obj Is Color AndAlso CType(obj, Color).ARGB = ARGB
         End Function
 
         Public Overrides Function GetHashCode() As Integer
             Return ARGB
         End Function
-    End Class
+    End Structure
 
     Public Class Font
         Public Shared ReadOnly PredefinedSizes() As Single = {8, 9, 10, 11, 12, 14, 16, 18, 20, 22, 24, 26, 28, 36, 48, 72}
@@ -89,7 +95,7 @@ Namespace Calbezo.Reporting
         Public FamilyName As String = "Arial"
         Public Size As Single = 10
         Public Style As System.Drawing.FontStyle = System.Drawing.FontStyle.Regular
-        Public Color As New Color()
+        Public Color As Color = Color.Black
 
         Public Sub New()
         End Sub
@@ -183,7 +189,7 @@ Namespace Calbezo.Reporting
 
         Public Mode As BorderMode
         Public Width As Single = 1
-        Public Color As New Color()
+        Public Color As Color = Color.Black
 
         Public Sub New()
         End Sub

@@ -167,6 +167,26 @@ Public Class StudyScreensTests
         End Using
     End Sub
 
+    ' The output field's Values dialog of the Risk Ranking screen, built as the screen builds it,
+    ' keeps every value it shows, paints each swatch, and a value added there paints its own.
+    <Fact>
+    Public Sub OutputValuesDialogKeepsItsValuesAndPaintsTheAddedOne()
+        Dim h = NewStudy()
+        Dim fieldID = h.RiskRankingOutputFields(0).ID
+        h.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(fieldID, "Low", "", New Calbezo.Reporting.Color(System.Drawing.Color.PaleGreen)))
+        Using closer As New DialogCloser, dialog As New FormSelectRiskRankingOutputValues(New Button, h.RiskRankingOutputFieldValues, h.RiskRankingOutputFieldValues.GetSubset(fieldID), fieldID, False)
+            Assert.Equal(1, dialog.ctlGrid.Rows.Count)
+            dialog.ctlGrid.Add()
+            Using picture As New System.Drawing.Bitmap(dialog.ctlGrid.Width, dialog.ctlGrid.Height)
+                dialog.ctlGrid.DrawToBitmap(picture, New System.Drawing.Rectangle(0, 0, picture.Width, picture.Height))
+                Dim swatch = dialog.ctlGrid.GetCellDisplayRectangle(2, 0, False)
+                Assert.Equal(System.Drawing.Color.PaleGreen.ToArgb, picture.GetPixel(swatch.X + swatch.Width \ 2, swatch.Y + swatch.Height \ 2).ToArgb)
+            End Using
+            Assert.Empty(closer.Messages)
+            Assert.Equal(2, h.RiskRankingOutputFieldValues.GetSubset(fieldID).Count)
+        End Using
+    End Sub
+
     ' Copy and paste of a study record on the Study screen brings its cause links along.
     <Fact>
     Public Sub StudyGridCopiesAndPastesRecordWithCauses()
