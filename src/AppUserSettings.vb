@@ -36,7 +36,6 @@ Public Class AppUserSettings
     End Property
 
     <Global.System.Configuration.UserScopedSettingAttribute(), _
-     Global.System.Configuration.SettingsManageability(Global.System.Configuration.SettingsManageability.Roaming), _
      Global.System.Configuration.SettingsSerializeAs(Global.System.Configuration.SettingsSerializeAs.Xml)> _
     Public Property [Settings]() As UserSettings
         Get
@@ -53,7 +52,6 @@ Public Class AppUserSettings
     End Property
 
     <Global.System.Configuration.UserScopedSettingAttribute(), _
-     Global.System.Configuration.SettingsManageability(Global.System.Configuration.SettingsManageability.Roaming), _
      Global.System.Configuration.DefaultSettingValueAttribute("")> _
     Public Property SettingsVersion() As String
         Get

@@ -115,4 +115,21 @@ Public Class LicenceTests
         Assert.True(settings.IsEnterpriseSetup)
     End Sub
 
+    <Fact>
+    Public Sub SavedSettingsAreReadBackAtTheNextStart()
+        Dim saved As New AppUserSettings() With {.SettingsKey = "HazopUser"}
+        saved.Reload()
+        Dim before As Integer = saved.Settings.UndoBufferSize
+        saved.Settings.UndoBufferSize = before + 1
+        saved.Save()
+        Try
+            Dim nextStart As New AppUserSettings() With {.SettingsKey = "HazopUser"}
+            nextStart.Reload()
+            Assert.Equal(before + 1, nextStart.Settings.UndoBufferSize)
+        Finally
+            saved.Settings.UndoBufferSize = before
+            saved.Save()
+        End Try
+    End Sub
+
 End Class
