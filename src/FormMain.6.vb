@@ -653,6 +653,7 @@ Partial Public Class FormMain
 
         If wizard.ShowDialog = Windows.Forms.DialogResult.OK Then
             ActiveHazop = wizard.Data
+            _currentProject.CreateFromTemplate()
             Me.SetOperationMode(Calbezo.Hazop.Project.OperationModeOptions.Project)
         End If
 
