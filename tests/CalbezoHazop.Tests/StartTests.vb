@@ -98,6 +98,32 @@ Public Class StartTests
             End Sub)
     End Sub
 
+    ' File > Project Wizard..., gone through with Next and finished, leaves its new project open
+    ' and untitled, as the title bar shows.
+    <Fact>
+    Public Sub ProjectWizardOpensItsProjectUntitled()
+        OnUiThread(
+            Sub(dialogs)
+                Dim main As FormMain = StartMainForm()
+                Using finisher As New System.Windows.Forms.Timer With {.Interval = 50}
+                    AddHandler finisher.Tick,
+                        Sub()
+                            For Each wizard In Application.OpenForms.OfType(Of FormProjectWizard)().ToArray()
+                                finisher.Stop()
+                                While Not wizard.btnFinish.Enabled
+                                    wizard.btnNext.PerformClick()
+                                End While
+                                wizard.btnFinish.PerformClick()
+                            Next
+                        End Sub
+                    finisher.Start()
+                    main.mnuHazopFileProjectWizard.PerformClick()
+                End Using
+                Assert.StartsWith("Project: Untitled - ", main.Text)
+                main.Close()
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub EnterpriseProjectIsCheckedOutChangedCheckedInAndRefusedToASecondUser()
         OnUiThread(
