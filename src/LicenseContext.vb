@@ -38,12 +38,6 @@ Friend Class LicenseContext
     Private m_LicenseData As LicenseData
     Private m_ChangeNoticeShown As Boolean
 
-    Friend Sub New()
-        If AppUserSettings.InstanceSettings.LicenseConfig IsNot Nothing Then
-            m_LicenseConfig.Copy(AppUserSettings.InstanceSettings.LicenseConfig)
-        End If
-    End Sub
-
     Friend ReadOnly Property Features As LicenseFeatures
         Get
             Return m_Features
@@ -80,12 +74,15 @@ Friend Class LicenseContext
     End Function
 
     ''' <summary>
-    ''' Acquires the licence of the configured type at start. In demonstration mode, or when no licence
-    ''' can be had, the demonstration notice is shown; its License button opens the licence
-    ''' configuration.
+    ''' Acquires the licence of the configured type at start, as the user settings read by then hold
+    ''' it. In demonstration mode, or when no licence can be had, the demonstration notice is shown;
+    ''' its License button opens the licence configuration.
     ''' </summary>
     Friend Sub method_6()
         Dim message As String = ""
+        If AppUserSettings.InstanceSettings.LicenseConfig IsNot Nothing Then
+            m_LicenseConfig.Copy(AppUserSettings.InstanceSettings.LicenseConfig)
+        End If
         If m_LicenseConfig.Type = License.LicenseConfig.TypeOptions.Demo OrElse Not Acquire(message) Then
             Using demoForm As New FormDemoMode
                 If demoForm.ShowDialog() = DialogResult.OK Then

@@ -124,6 +124,35 @@ Public Class StartTests
             End Sub)
     End Sub
 
+    ' A licence configuration saved by an earlier run is the one the start-up check uses (and is
+    ' still refused).
+    <Fact>
+    Public Sub SavedLicenceConfigurationReachesTheStartUpCheck()
+        With AppUserSettings.InstanceSettings.LicenseConfig
+            .Type = License.LicenseConfig.TypeOptions.FlexnetServer
+            .Flexnet.Server = "licsrv.example"
+            .Flexnet.UseDefaultPort = False
+            .Flexnet.Port = 27010
+        End With
+        AppUserSettings.Instance.Save()
+        ' As at a start, the settings in memory hold the defaults until the main form reads them.
+        AppUserSettings.InstanceSettings.LicenseConfig = New License.LicenseConfig
+        Try
+            OnUiThread(
+                Sub(dialogs)
+                    Dim main As FormMain = StartMainForm()
+                    Dim context = CType(GetField(main, "_licenseContext"), LicenseContext)
+                    Assert.Equal("27010@licsrv.example", context.LicenseConfig.LicenseServer)
+                    Assert.Contains(dialogs, Function(text) text.StartsWith("Demonstration Mode"))
+                    Assert.False(main.IsLicensed)
+                    main.Close()
+                End Sub)
+        Finally
+            AppUserSettings.InstanceSettings.LicenseConfig = New License.LicenseConfig
+            AppUserSettings.Instance.Save()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub EnterpriseProjectIsCheckedOutChangedCheckedInAndRefusedToASecondUser()
         OnUiThread(
