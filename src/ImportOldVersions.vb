@@ -968,13 +968,15 @@ Public Class ImportOldVersions
     Private Shared Sub ImportVersion2_Study_RiskRanking(ByVal studyRecord As Data.StudyRecord, ByVal Data As Data.Hazop, ByVal name As String, ByVal value As String)
         Dim StudyValue As Object = Nothing
         ' When the heading is an input of an imported risk ranking, the record stores the ID of
-        ' the input value whose name matches the old text, so the matrix lookup can use it. That
-        ' text must match one of the field's values. Otherwise the raw text is stored.
+        ' the input value whose name matches the old text, so the matrix lookup can use it. A text
+        ' that matches none of the field's values, such as the blank of a record not ranked yet,
+        ' leaves the input empty. Otherwise the raw text is stored.
         Dim inputField As Data.RiskRankingInputField = Data.RiskRankings.IsInputField(name)
         If inputField Is Nothing Then
             StudyValue = value
         Else
-            StudyValue = Data.RiskRankingInputFieldValues.GetSubset(inputField.ID).FindByName(value).ID
+            Dim inputValue As Data.ObjectBase = Data.RiskRankingInputFieldValues.GetSubset(inputField.ID).FindByName(value)
+            If inputValue IsNot Nothing Then StudyValue = inputValue.ID
         End If
 
         ' The name is compared in lower case, and any name other than these three assigns nothing.
@@ -1024,8 +1026,8 @@ Public Class ImportOldVersions
         Dim inputField As Data.RiskRankingInputField = Data.RiskRankings.IsInputField("CustomField" + customField.Index.ToString)
         Dim outputField As Data.RiskRanking = Data.RiskRankings.IsOutputField("CustomField" + customField.Index.ToString)
         ' A column that is neither input nor output is copied according to its type. An input
-        ' column stores the matching value's ID, and an output column is left for
-        ' ImportVersion2_Study_UpdateRiskRanking.
+        ' column stores the matching value's ID (none when no value matches), and an output column
+        ' is left for ImportVersion2_Study_UpdateRiskRanking.
         If inputField Is Nothing And outputField Is Nothing Then
             If customField.Type = Hazop.Data.CustomFieldType.MultiLineText Then
                 studyRecord.CustomField(customField.Index) = AppUtilities.GetStringByName(dataReader.DataReader, customField.Label)
@@ -1051,8 +1053,8 @@ Public Class ImportOldVersions
             End If
 
         ElseIf inputField IsNot Nothing Then
-            Dim Value1 As Guid = Data.RiskRankingInputFieldValues.GetSubset(inputField.ID).FindByName(AppUtilities.GetStringByName(dataReader.DataReader, customField.Label)).ID
-            studyRecord.CustomField(customField.Index) = Value1
+            Dim Value1 As Data.ObjectBase = Data.RiskRankingInputFieldValues.GetSubset(inputField.ID).FindByName(AppUtilities.GetStringByName(dataReader.DataReader, customField.Label))
+            If Value1 IsNot Nothing Then studyRecord.CustomField(customField.Index) = Value1.ID
         End If
     End Sub
 End Class

@@ -110,7 +110,8 @@ Public Class StudyRecordExFind
         End If
         'output fields
         If Not HazopData.RiskRankings.IsOutputField("Safety Ranking") Is Nothing Then
-            If Not SafetyRanking Is Nothing Then
+            ' Guid.Empty, stored when the inputs match no matrix cell, finds no cell and reads as "".
+            If Not SafetyRanking Is Nothing AndAlso HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)) IsNot Nothing Then
                 CustomFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)), RiskRankingMatrixValue)
                 SafetyRanking = HazopData.RiskRankingOutputFieldValues.FindByID(CustomFieldValue.OutputFieldValueID).Name
             Else
@@ -119,7 +120,7 @@ Public Class StudyRecordExFind
         End If
 
         If Not HazopData.RiskRankings.IsOutputField("Cost Ranking") Is Nothing Then
-            If Not CostRanking Is Nothing Then
+            If Not CostRanking Is Nothing AndAlso HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)) IsNot Nothing Then
                 OutputFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)), RiskRankingMatrixValue)
                 CostRanking = HazopData.RiskRankingOutputFieldValues.FindByID(OutputFieldValue.OutputFieldValueID).Name
             Else

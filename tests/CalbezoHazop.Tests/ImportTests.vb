@@ -207,9 +207,8 @@ Public Class ImportTests
         Assert.Equal("Name", Control.Mappings.TableMaps(0).FindSourceColumnMap("Company Name").ApplicationName)
     End Sub
 
-    <Fact>
-    Public Sub Version2ProjectBecomesNewProject()
-        Dim File = MakeDatabase(".haz",
+    ''' <summary>A version 2 project with one study record and one action with its task.</summary>
+    Private Shared ReadOnly Version2Project As String() = {
             "CREATE TABLE Summary ([Hazop Description] TEXT, [Equipment Location] TEXT, Company TEXT, HazopManagerID INTEGER)",
             "INSERT INTO Summary VALUES ('Pump study', 'Plant 1', 'Acme', 1)",
             "CREATE TABLE Personnel (ID INTEGER, Company TEXT, Address1 TEXT, Address2 TEXT, Address3 TEXT, Address4 TEXT, Address5 TEXT, Address6 TEXT, Comments TEXT, [e-mail] TEXT, title TEXT, fax TEXT, [first name] TEXT, [middle initial(s)] TEXT, surname TEXT, [job title] TEXT, phone TEXT, mobile TEXT, department TEXT, qualifications TEXT)",
@@ -237,7 +236,11 @@ Public Class ImportTests
             "CREATE TABLE Study (ID INTEGER, SessionID INTEGER, ParameterID INTEGER, GuideWordID INTEGER, ItemID INTEGER, Cause TEXT, Consequence TEXT, [Safeguards/Checks] TEXT)",
             "INSERT INTO Study VALUES (11, 5, 8, 9, 7, 'Blocked line', 'Overflow', 'Level alarm')",
             "CREATE TABLE Actions (ID INTEGER, StudyID INTEGER, PreviousID INTEGER, Recommendations TEXT)",
-            "INSERT INTO Actions VALUES (20, 11, 0, 'Fit alarm'), (21, 11, 20, 'Order alarm')")
+            "INSERT INTO Actions VALUES (20, 11, 0, 'Fit alarm'), (21, 11, 20, 'Order alarm')"}
+
+    <Fact>
+    Public Sub Version2ProjectBecomesNewProject()
+        Dim File = MakeDatabase(".haz", Version2Project)
         Dim Hazop = ImportOldVersions.ImportVersion2(NewHazop(), File, New List(Of String))
         Assert.Equal("Pump study", Hazop.Summary.Description)
         Assert.Equal(Hazop.Persons(0).ID, Hazop.Summary.HazopManagerID)
@@ -248,6 +251,38 @@ Public Class ImportTests
         Assert.Equal(Hazop.StudyRecords(0).ID, Hazop.StudyRecordCauses(0).StudyRecordID)
         Assert.Equal("Fit alarm", Hazop.Actions(0).Comments)
         Assert.Equal(Hazop.Actions(0).ID, Hazop.Tasks(0).ActionID)
+    End Sub
+
+    ' A safety ranking over severity and likelihood; record 11 is not ranked yet (blank inputs),
+    ' record 12 is ranked S2/L2, which the matrix makes High.
+    <Fact>
+    Public Sub Version2RecordWithBlankRankingInputsImportsUnranked()
+        Dim File = MakeDatabase(".haz", Version2Project.Concat({
+            "INSERT INTO [Study Headings] VALUES (3, 'Severity', 0), (4, 'Likelihood', 0), (5, 'Safety Ranking', 0)",
+            "INSERT INTO [Risk Ranking Dependent Headings] VALUES (1, 5)",
+            "INSERT INTO [Risk Ranking Association] VALUES (1, 1, 1), (2, 1, 2)",
+            "CREATE TABLE [Risk Ranking Independent Headings] (ID INTEGER, StudyHeadingID INTEGER)",
+            "INSERT INTO [Risk Ranking Independent Headings] VALUES (1, 3), (2, 4)",
+            "CREATE TABLE [Risk Ranking Independent Heading Values] (IndependentHeadingID INTEGER, Value TEXT)",
+            "INSERT INTO [Risk Ranking Independent Heading Values] VALUES (1, 'S1'), (1, 'S2'), (2, 'L1'), (2, 'L2')",
+            "CREATE TABLE [Risk Ranking Dependent Heading Values] (DependentHeadingID INTEGER, Value TEXT)",
+            "INSERT INTO [Risk Ranking Dependent Heading Values] VALUES (1, 'Low'), (1, 'High')",
+            "CREATE TABLE [Risk Ranking Values] (DependentHeadingID INTEGER, Severity TEXT, Likelihood TEXT, Value TEXT, Critical BOOLEAN)",
+            "INSERT INTO [Risk Ranking Values] VALUES (1, 'S1', 'L1', 'Low', 0), (1, 'S1', 'L2', 'Low', 0), (1, 'S2', 'L1', 'Low', 0), (1, 'S2', 'L2', 'High', 1)",
+            "ALTER TABLE Study ADD COLUMN Severity TEXT",
+            "ALTER TABLE Study ADD COLUMN Likelihood TEXT",
+            "ALTER TABLE Study ADD COLUMN [Safety Ranking] TEXT",
+            "INSERT INTO Study VALUES (12, 5, 8, 9, 7, 'Blocked line', 'Overflow', 'Level alarm', 'S2', 'L2', 'High')"}).ToArray())
+        Dim Hazop = ImportOldVersions.ImportVersion2(NewHazop(), File, New List(Of String))
+        Assert.Equal(2, Hazop.StudyRecords.Count)
+        Dim Unranked = Hazop.StudyRecords.Cast(Of Data.StudyRecord).Single(Function(r) r.Tag = 11)
+        Assert.Null(Unranked.Severity)
+        Assert.Null(Unranked.Likelihood)
+        Assert.Null(Hazop.RiskRankingMatrixValues.FindByID(CType(Unranked.SafetyRanking, Guid)))
+        Assert.Equal("", New Data.StudyRecordExFind(Hazop, Unranked).SafetyRanking)
+        Dim Ranked = Hazop.StudyRecords.Cast(Of Data.StudyRecord).Single(Function(r) r.Tag = 12)
+        Dim Cell = CType(Hazop.RiskRankingMatrixValues.FindByID(CType(Ranked.SafetyRanking, Guid)), Data.RiskRankingMatrixValue)
+        Assert.Equal("High", Hazop.RiskRankingOutputFieldValues.FindByID(Cell.OutputFieldValueID).Name)
     End Sub
 
     <Fact>
