@@ -105,7 +105,7 @@ Public Class ControlRiskRankingMatrixGrid
                 If dataGridViewCellPaintingEventArgs.RowIndex > -1 Then
                     ' Row header
                     Dim Value As String = CType(Rows(dataGridViewCellPaintingEventArgs.RowIndex).Tag(), data.Value).Name
-                    Dim StringFormat As StringFormat = System.Drawing.StringFormat.GenericDefault
+                    Dim StringFormat As New StringFormat(System.Drawing.StringFormat.GenericDefault)
                     StringFormat.Alignment = StringAlignment.Far
                     StringFormat.LineAlignment = StringAlignment.Center
                     dataGridViewCellPaintingEventArgs.Paint(dataGridViewCellPaintingEventArgs.CellBounds, DataGridViewPaintParts.Background Or DataGridViewPaintParts.Border Or DataGridViewPaintParts.ContentBackground)

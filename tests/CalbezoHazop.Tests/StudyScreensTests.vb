@@ -144,6 +144,9 @@ Public Class StudyScreensTests
             Application.DoEvents()
             Dim matrix = CType(screen.splSplit.Panel2.Controls(0), ControlRiskRankingMatrix).ctlRiskMatrix
             Assert.Equal(4, matrix.Rows.Count)
+            ' Painting the row headers leaves the shared default text format, which reports use, alone.
+            matrix.Refresh()
+            Assert.Equal(System.Drawing.StringAlignment.Near, System.Drawing.StringFormat.GenericDefault.Alignment)
             matrix.CurrentCell = matrix.Rows(1).Cells(1)
             matrix.BeginEdit(False)
             Assert.IsType(Of ControlRiskRankingMatrixValueEditor)(matrix.EditingControl)
