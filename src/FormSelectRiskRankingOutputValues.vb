@@ -76,8 +76,9 @@ Public Class FormSelectRiskRankingOutputValues
     Private Sub FormSelectRiskRankingOutputValues_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' This runs on every close path, not only btnClose; if the focused control fails
-            ' validation, the dialog stays open.
-            If Not Me.Validate Then
+            ' validation, the dialog stays open. Mono does not implement Validate; ending the
+            ' grid's edit runs its checks there.
+            If Not Me.Validate OrElse Not CType(ctlGrid, DataGridView).EndEdit() Then
                 e.Cancel = True
             End If
 

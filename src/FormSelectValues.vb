@@ -47,8 +47,8 @@ Public Class FormSelectValues
     Private Sub FormSelectValues_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
         Try
             ' Runs on every close path, including the title bar, so invalid input keeps the dialog
-            ' open.
-            If Not Me.Validate() Then
+            ' open. Mono does not implement Validate; ending the grid's edit runs its checks there.
+            If Not Me.Validate() OrElse Not CType(ctlValueGrid, DataGridView).EndEdit() Then
                 e.Cancel = True
             End If
         Catch ex As Exception

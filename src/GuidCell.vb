@@ -15,7 +15,22 @@ Public Class GuidCell
         Return MyBase.GetValue(rowIndex)
     End Function
 
+    ''' <summary>
+    ''' A typed name, as ParseFormattedValue hands it on, renames the collection item at the current
+    ''' row's index, and the cell keeps that item's ID. This assumes the grid rows and the collection
+    ''' are in the same order.
+    ''' </summary>
     Protected Overrides Function SetValue(rowIndex As Integer, value As Object) As Boolean
+        If TypeOf value Is String Then
+            Try
+                Dim objectBaseCollection As ObjectBaseCollection = CType(Me.DataGridView.Columns(Me.ColumnIndex), GuidColumn).ProjectCollection
+                objectBaseCollection(Me.DataGridView.CurrentRow.Index).Name = CType(value, String)
+                value = objectBaseCollection(Me.DataGridView.CurrentRow.Index).ID
+            Catch ex As Exception
+                AppUtilities.ShowExceptionDialog(ex)
+                Return False
+            End Try
+        End If
         Return MyBase.SetValue(rowIndex, value)
     End Function
 
@@ -61,19 +76,11 @@ Public Class GuidCell
 
 
     ''' <summary>
-    ''' Editing renames the collection item at the current row's index. This assumes the grid
-    ''' rows and the collection are in the same order.
+    ''' The typed name is handed on as it is, so CellValidating sees it also where the grid parses
+    ''' before it validates (Mono); SetValue renames the item once the name is accepted.
     ''' </summary>
     Public Overrides Function ParseFormattedValue(formattedValue As Object, cellStyle As DataGridViewCellStyle, formattedValueTypeConverter As TypeConverter, valueTypeConverter As TypeConverter) As Object
-        Try
-            Dim objectBaseCollection As ObjectBaseCollection = CType(Me.DataGridView.Columns(Me.ColumnIndex), GuidColumn).ProjectCollection
-            objectBaseCollection(Me.DataGridView.CurrentRow.Index).Name = CType(formattedValue, String)
-            ' The item's ID is returned so the cell value stays the Guid, not the typed text.
-            Return objectBaseCollection(Me.DataGridView.CurrentRow.Index).ID
-        Catch ex As Exception
-            AppUtilities.ShowExceptionDialog(ex)
-            Return Nothing
-        End Try
+        Return formattedValue
     End Function
 
 End Class

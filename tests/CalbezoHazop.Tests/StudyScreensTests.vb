@@ -190,6 +190,39 @@ Public Class StudyScreensTests
         End Using
     End Sub
 
+    ' The input and output Values dialogs refuse a blank or duplicate (other case) name as it is
+    ' typed and do not close with it; a good name then becomes the added value.
+    <Fact>
+    Public Sub ValuesDialogsRefuseBlankAndDuplicateNames()
+        Dim h = NewStudy()
+        Dim inputID = h.RiskRankingInputFields(0).ID
+        h.RiskRankingInputFieldValues.Add(New Value With {.ParentID = inputID, .Name = "Low"})
+        Dim outputID = h.RiskRankingOutputFields(0).ID
+        h.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(outputID, "Low", "", New Calbezo.Reporting.Color(System.Drawing.Color.PaleGreen)))
+        Using closer As New DialogCloser,
+              inputs As New FormSelectValues(New Button, h.RiskRankingInputFieldValues, h.RiskRankingInputFieldValues.GetSubset(inputID), inputID, False),
+              outputs As New FormSelectRiskRankingOutputValues(New Button, h.RiskRankingOutputFieldValues, h.RiskRankingOutputFieldValues.GetSubset(outputID), outputID, False)
+            For Each dialog In New (Form, DataGridView, Button, Button)() {(inputs, inputs.ctlValueGrid, inputs.btnAdd, inputs.btnClose), (outputs, outputs.ctlGrid, outputs.btnAdd, outputs.btnClose)}
+                Dim grid = dialog.Item2
+                dialog.Item1.Show()
+                dialog.Item3.PerformClick()
+                For Each refused In {("", "Value must be non-blank."), ("low", "Value must be unique.")}
+                    grid.EditingControl.Text = refused.Item1
+                    Assert.False(grid.EndEdit())
+                    Assert.Equal(refused.Item2, grid.Rows(1).ErrorText)
+                    dialog.Item4.PerformClick()
+                    Assert.True(dialog.Item1.Visible)
+                Next
+                grid.EditingControl.Text = "High"
+                Assert.True(grid.EndEdit())
+                Assert.Equal({"Low", "High"}, grid.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).FormattedValue))
+                dialog.Item4.PerformClick()
+                Assert.False(dialog.Item1.Visible)
+            Next
+            Assert.Contains(h.RiskRankingOutputFieldValues.Cast(Of Value), Function(v) v.Name = "High")
+        End Using
+    End Sub
+
     ' Copy and paste of a study record on the Study screen brings its cause links along.
     <Fact>
     Public Sub StudyGridCopiesAndPastesRecordWithCauses()
