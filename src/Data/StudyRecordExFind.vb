@@ -111,8 +111,8 @@ Public Class StudyRecordExFind
         'output fields
         If Not HazopData.RiskRankings.IsOutputField("Safety Ranking") Is Nothing Then
             ' Guid.Empty, stored when the inputs match no matrix cell, finds no cell and reads as "".
-            If Not SafetyRanking Is Nothing AndAlso HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)) IsNot Nothing Then
-                CustomFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)), RiskRankingMatrixValue)
+            CustomFieldValue = If(SafetyRanking Is Nothing, Nothing, CType(HazopData.RiskRankingMatrixValues.FindByID(CType(SafetyRanking, Guid)), RiskRankingMatrixValue))
+            If CustomFieldValue IsNot Nothing Then
                 SafetyRanking = HazopData.RiskRankingOutputFieldValues.FindByID(CustomFieldValue.OutputFieldValueID).Name
             Else
                 SafetyRanking = ""
@@ -120,8 +120,8 @@ Public Class StudyRecordExFind
         End If
 
         If Not HazopData.RiskRankings.IsOutputField("Cost Ranking") Is Nothing Then
-            If Not CostRanking Is Nothing AndAlso HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)) IsNot Nothing Then
-                OutputFieldValue = CType(HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)), RiskRankingMatrixValue)
+            OutputFieldValue = If(CostRanking Is Nothing, Nothing, CType(HazopData.RiskRankingMatrixValues.FindByID(CType(CostRanking, Guid)), RiskRankingMatrixValue))
+            If OutputFieldValue IsNot Nothing Then
                 CostRanking = HazopData.RiskRankingOutputFieldValues.FindByID(OutputFieldValue.OutputFieldValueID).Name
             Else
                 CostRanking = ""
