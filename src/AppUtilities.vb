@@ -621,7 +621,8 @@ Friend Class AppUtilities
         rectangle_Text.Height -= borderRectangle.Bottom
         If cellStyle.Padding <> Padding.Empty And paintParts = True Then
             rectangle_Text.Offset(cellStyle.Padding.Left, cellStyle.Padding.Top)
-            rectangle_Text.Inflate(-cellStyle.Padding.Horizontal, -cellStyle.Padding.Vertical)
+            rectangle_Text.Width -= cellStyle.Padding.Horizontal
+            rectangle_Text.Height -= cellStyle.Padding.Vertical
         End If
         Return rectangle_Text
     End Function 'GetPaddedCellBounds
@@ -638,7 +639,8 @@ Friend Class AppUtilities
         rectangle_Text.Height -= borderRectangle.Bottom
         If cellTemplateStyle.Padding <> Padding.Empty Then
             rectangle_Text.Offset(cellTemplateStyle.Padding.Left, cellTemplateStyle.Padding.Top)
-            rectangle_Text.Inflate(-cellTemplateStyle.Padding.Horizontal, -cellTemplateStyle.Padding.Vertical)
+            rectangle_Text.Width -= cellTemplateStyle.Padding.Horizontal
+            rectangle_Text.Height -= cellTemplateStyle.Padding.Vertical
         End If
         ' Moves the text origin 3 right and 2 down. Width and height are left unchanged by this
         ' step.
@@ -1228,8 +1230,8 @@ Friend Class AppUtilities
     End Function
 
     Friend Shared Sub ClearSplitPanel2(ByVal splitContainerValue As SplitContainer)
-        For Each childControl As Control In splitContainerValue.Panel2.Controls
-            childControl.Dispose()
+        For i As Integer = splitContainerValue.Panel2.Controls.Count - 1 To 0 Step -1
+            splitContainerValue.Panel2.Controls(i).Dispose()
         Next
         splitContainerValue.Panel2.Controls.Clear()
     End Sub 'ClearSplitPanel2
