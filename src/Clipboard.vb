@@ -126,7 +126,7 @@ Public Class Clipboard
 		Dim Bytes As Byte()
 		' The buffer is sized from the stream length so the whole serialized document is
 		' copied out.
-		ReDim Bytes(CInt(Stream.Length))
+		ReDim Bytes(CInt(Stream.Length) - 1)
 		Stream.Position = 0
 		Stream.Read(Bytes, 0, CInt(Stream.Length))
 		Stream.Close()
@@ -433,6 +433,7 @@ Public Class Clipboard
 		Companies.DeleteAll(False)
 		Persons.DeleteAll(False)
 		SessionParticipants.DeleteAll(False)
+		SessionParticipantRoles.DeleteAll(False)
 		Sessions.DeleteAll(False)
 		Drawings.DeleteAll(False)
 		Nodes.DeleteAll(False)
