@@ -151,7 +151,7 @@ Public Class CollectionCell
             ' Clipping to the cell keeps drawing out of neighbouring cells. Finally restores the
             ' caller's clip even if drawing throws.
             graphics.SetClip(cellBounds, Drawing2D.CombineMode.Intersect)
-            Column.DrawToGraphics(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(Me.RowIndex), CType(value, Data.GuidExs), cellStyle, RectangleText, Me.Selected)
+            Column.DrawToGraphics(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(rowIndex), CType(value, Data.GuidExs), cellStyle, RectangleText, Me.Selected)
           Finally
             graphics.SetClip(OldClip)
           End Try
@@ -184,9 +184,9 @@ Public Class CollectionCell
       If constraintSize.Width = 0 And constraintSize.Height = 0 Then
         Return New Size(0, 0)
       ElseIf constraintSize.Width = 0 Then
-        Return New Size(Column.GetPreferredWidthEx(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(Me.RowIndex), CType(DataGridView.Rows(rowIndex).Cells(ColumnIndex).Value, Data.GuidExs), cellStyle), constraintSize.Height)
+        Return New Size(Column.GetPreferredWidthEx(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(rowIndex), CType(DataGridView.Rows(rowIndex).Cells(ColumnIndex).Value, Data.GuidExs), cellStyle), constraintSize.Height)
       Else
-        Return New Size(constraintSize.Width, Column.GetPreferredHeight(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(Me.RowIndex), CType(DataGridView.Rows(rowIndex).Cells(ColumnIndex).Value, Data.GuidExs), cellStyle, constraintSize.Width - 1))
+        Return New Size(constraintSize.Width, Column.GetPreferredHeight(graphics, CType(DataGridView, ControlStudyGrid).GetStudyRecord(rowIndex), CType(DataGridView.Rows(rowIndex).Cells(ColumnIndex).Value, Data.GuidExs), cellStyle, constraintSize.Width - 1))
       End If
     Catch exception As Exception
       AppUtilities.ShowExceptionDialog(exception)
