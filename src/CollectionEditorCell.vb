@@ -85,7 +85,7 @@ Public Class CollectionEditorCell
 
     Public Overrides ReadOnly Property DefaultNewRowValue() As Object
         Get
-            Return ""
+            Return Nothing
         End Get
     End Property
 
@@ -268,10 +268,10 @@ Public Class CollectionEditorCell
         If vscrollbar.Visible Then vs = SystemInformation.VerticalScrollBarWidth
         If hscrollbar.Visible Then hs = SystemInformation.HorizontalScrollBarHeight
 
-        ' Example: grid width 500, editor 200, scroll bar 17, x 400 gives 400+200-17=583,
+        ' Example: grid width 500, editor 200, scroll bar 17, x 400 gives 400+200+17=617,
         ' which exceeds 500, so x becomes 500-200-17=283.
-        If x + ctl.Width - vs > DataGridView.Width Then x = DataGridView.Width - ctl.Width - vs
-        If y + ctl.Height - hs > DataGridView.Height Then y = DataGridView.Height - ctl.Height - hs
+        If x + ctl.Width + vs > DataGridView.Width Then x = DataGridView.Width - ctl.Width - vs
+        If y + ctl.Height + hs > DataGridView.Height Then y = DataGridView.Height - ctl.Height - hs
 
         Dim sty As New DataGridViewCellStyle(DataGridView.DefaultCellStyle)
         sty.Padding = New Padding(0)
