@@ -21,7 +21,7 @@ Public Class CollectionEditorColumn
         End Get
         Set(value As DataGridViewCell)
             If (Not (value Is Nothing)) AndAlso Not _
-       value.GetType().IsAssignableFrom(GetType(CollectionEditorCell)) Then
+       GetType(CollectionEditorCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a Collection Editor Cell")
             End If
             MyBase.CellTemplate = value
