@@ -113,12 +113,14 @@ Public Class ColorCell
                 Dim saveClipRect As RectangleF = graphics.ClipBounds
                 Try
                     graphics.SetClip(cellBounds, Drawing2D.CombineMode.Intersect)
-                    ' A value that is not a Color throws here and ends in the exception
-                    ' dialog, with the swatch left unpainted.
-                    Dim color As Color = CType(value, Color)
-                    Using brsh As New SolidBrush(color.ToColor)
-                        graphics.FillRectangle(brsh, valBounds)
-                    End Using
+                    ' A value that is not a Color, such as an empty or null field, leaves
+                    ' the swatch unpainted.
+                    If TypeOf value Is Color Then
+                        Dim color As Color = CType(value, Color)
+                        Using brsh As New SolidBrush(color.ToColor)
+                            graphics.FillRectangle(brsh, valBounds)
+                        End Using
+                    End If
                 Finally
                     graphics.SetClip(saveClipRect)
                 End Try
