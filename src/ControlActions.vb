@@ -226,7 +226,7 @@ Public Class ControlActions
                     Me.tvwTree.SelectedNode = objNode
                     objNode.Expand()
 
-                ElseIf Mode = NodeItem.NodeType.Task Then
+                ElseIf Mode = NodeItem.NodeType.Task AndAlso Me.tvwTree.SelectedNode IsNot Nothing Then
 
                     ' Get parent action node
                     objNodeItem = CType(Me.tvwTree.SelectedNode.Tag, NodeItem)
@@ -235,6 +235,9 @@ Public Class ControlActions
                     If objNodeItem.NodeKind = NodeItem.NodeType.Tasks Then
                         objActionParent = CType(CType(Me.tvwTree.SelectedNode.Parent.Tag, NodeItem).ObjectData, Data.Action)
                         objNodeParent = Me.tvwTree.SelectedNode
+                    ElseIf objNodeItem.NodeKind = NodeItem.NodeType.Action Then
+                        objActionParent = CType(objNodeItem.ObjectData, Data.Action)
+                        objNodeParent = Me.tvwTree.SelectedNode.Nodes(2)
                     Else
                         objActionParent = CType(CType(Me.tvwTree.SelectedNode.Parent.Parent.Tag, NodeItem).ObjectData, Data.Action)
                         objNodeParent = Me.tvwTree.SelectedNode.Parent
