@@ -467,6 +467,7 @@ Public Class ControlBase
                             Case CustomFieldType.FloatNumber, CustomFieldType.IntegerNumber
                                 Dim TextboxErr As New TextboxErr
                                 Control = TextboxErr
+                                AddHandler TextboxErr.Validating, AddressOf ValidateTextboxErrValue
 
                             Case CustomFieldType.Personnel
                                 CustomControl = New ControlPersonSelect
