@@ -80,8 +80,10 @@ Public Class ControlCollection
 				Return Translation.TranslateText("Edit consequence")
 			ElseIf TypeOf (Me.ObjectData) Is Data.Safeguard Then
 				Return Translation.TranslateText("Edit safeguard")
+			ElseIf TypeOf (Me.ObjectData) Is Data.DeviationDetail Then
+				Return Translation.TranslateText("Edit deviation detail")
 			Else
-				' Deviation details and any other type fall through to an empty undo label.
+				' Any other type falls through to an empty undo label.
 				Return ""
 			End If
 		End Get
