@@ -923,7 +923,7 @@ Public Class ControlCollections
         Dim CustomFields As List(Of CustomField)
 
         'What mode ?
-        CustomFields = Nothing
+        CustomFields = New List(Of CustomField)
         Label = ""
 
         If CurrentMode = ControlCollections.CollectionMode.Cause Then
