@@ -161,7 +161,7 @@ Partial Class ControlCompanies
         Me.lnkAddPerson.Size = New System.Drawing.Size(62, 13)
         Me.lnkAddPerson.TabIndex = 1
         Me.lnkAddPerson.TabStop = True
-        Me.lnkAddPerson.Text = "&Add Person"
+        Me.lnkAddPerson.Text = "Add &Person"
         Me.lnkAddPerson.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'lnkDelete
