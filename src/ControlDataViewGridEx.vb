@@ -119,6 +119,7 @@ Partial Public Class ControlDataViewGridEx
     Protected Overrides Sub OnCellEnter(e As DataGridViewCellEventArgs)
         Try
             If Not Me.Enabled Then
+                MyBase.OnCellEnter(e)
                 Return
             End If
             ' IsEndEdit stops the cell change caused by EndEdit from starting a new edit straight
