@@ -589,7 +589,7 @@ Public Partial Class ControlDeviations
 
     Public Overrides ReadOnly Property UndoLabel() As String
         Get
-            Return Translation.TranslateText("sessions")
+            Return Translation.TranslateText("deviations")
         End Get
     End Property
 
