@@ -102,6 +102,8 @@ Public Class ControlDrawing
             If Not AppUtilities.ValidateIntegerRange(RevisionNumberTextBox.Text, 0, Int32.MaxValue, Translation.TranslateText("Revision number"), Msg, value) Then
                 RevisionNumberTextBox.SetError(Msg)
                 IsValidData = False
+            Else
+                RevisionNumberTextBox.ClearError()
             End If
 
             '-Check that the drawing name isn't already in use
@@ -114,7 +116,7 @@ Public Class ControlDrawing
                 IsValidData = False
             End If
 
-            ' Error marks are cleared only when every check passed. Otherwise the marks from this
+            ' The name mark is cleared here only when every check passed. Otherwise the marks from this
             ' pass stay visible.
             If IsValidData Then
                 'Mark validation errors (should be no problems - but just incase)
@@ -154,7 +156,7 @@ Public Class ControlDrawing
 
         Try
             If sender Is btnSelect Then
-                Dim openFileDialog As New OpenFileDialog
+                Using openFileDialog As New OpenFileDialog
                 With openFileDialog
                     .Title = Translation.TranslateText("Select Image File")
                     .Filter = "Adobe PDF Files (*.pdf)|*.pdf|Microsoft Word Files (*.doc)|*.doc|Vision Files (*.vsd)|*.vsd|AutoCAD Files (*.dwg)|*.dwg|Image Files (*.jpg,*.jpeg,*.bmp,*.gif,*.tiff,*.png)|*.jpg;*.jpeg;*.bmp;*.gif;*.tiff;*.png|Windows Metafiles (*.wmf,*.emf)|*.wmf;*.emf|All Files (*.*)|*.*"
@@ -172,6 +174,7 @@ Public Class ControlDrawing
                         Exit Sub
                     End If
                 End With
+                End Using
             Else
                 ' Opens the file with its associated program. A missing file or missing
                 ' association raises Win32Exception, which is shown as a plain message.
@@ -266,7 +269,7 @@ Public Class ControlDrawing
 
                 If AppUtilities.ConfirmYesNoOwned(Me, Translation.TranslateText("The specified drawing file does not exist. Do you wish to search for it?")) = MsgBoxResult.Yes Then
 
-                    Dim openFileDialog As New OpenFileDialog
+                    Using openFileDialog As New OpenFileDialog
                     With openFileDialog
                         .Title = Translation.TranslateText("Select Image File")
                         ' Pre-filled with the stale path so the dialog starts from the old name.
@@ -279,6 +282,7 @@ Public Class ControlDrawing
                             LoadPictureBox()
                         End If
                     End With
+                    End Using
                 End If
             End If
         End With
