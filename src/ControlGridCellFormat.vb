@@ -183,8 +183,10 @@ Public Class ControlGridCellFormat
         If (sender Is Me.cmbSize) Then
             Dim msg As String = ""
             Dim Size As Integer
+            Dim fSize As Single
             ' Font size is accepted only from 1 to 72; on failure focus stays on the box.
-            If (Not Reporting.Service.ValidateIntegerValue(Me.cmbSize.Text, 1, 72, Translation.TranslateText("Size"), msg, Size)) Then
+            If (Not (Single.TryParse(Me.cmbSize.Text, fSize) AndAlso fSize >= 1 AndAlso fSize <= 72) AndAlso _
+                Not Reporting.Service.ValidateIntegerValue(Me.cmbSize.Text, 1, 72, Translation.TranslateText("Size"), msg, Size)) Then
                 Me.errFontSize.SetError(Me.cmbSize, msg)
                 e.Cancel = True
             Else
@@ -294,6 +296,7 @@ Public Class ControlGridCellFormat
             Me.chkUnderline.Enabled = False
             Me.chkUnderline.Checked = False
         End If
+        family.Dispose()
     End Sub
     Private Sub ButtonClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
@@ -325,16 +328,18 @@ Public Class ControlGridCellFormat
 
             ElseIf (sender Is Me.btnForegroundColor) Then
                 ' Foreground Colour
-                Dim d As New Reporting.FormSelectColor(Me.btnForegroundColor, Me.pctForegroundColor.Tag, True)
+                Using d As New Reporting.FormSelectColor(Me.btnForegroundColor, Me.pctForegroundColor.Tag, True)
                 If (d.ShowDialog() = DialogResult.OK) Then
                     Reporting.Service.SetPictureBoxColor(Me.pctForegroundColor, d.SelectedColor)
                 End If
+                End Using
             ElseIf (sender Is Me.btnBackgroundColor) Then
                 ' Background Colour
-                Dim d As New Reporting.FormSelectColor(Me.btnBackgroundColor, Me.pctBackgroundColor.Tag, True)
+                Using d As New Reporting.FormSelectColor(Me.btnBackgroundColor, Me.pctBackgroundColor.Tag, True)
                 If (d.ShowDialog() = DialogResult.OK) Then
                     Reporting.Service.SetPictureBoxColor(Me.pctBackgroundColor, d.SelectedColor)
                 End If
+                End Using
             End If
 
         Catch ex As System.Exception
