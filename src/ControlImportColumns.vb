@@ -170,8 +170,8 @@ Public Class ControlImportColumns
                 Dim sourceColumnName = sourceTable.Columns(e.RowIndex).Name
                 Dim colMap As ColumnMap = _tableMap.FindSourceColumnMap(sourceColumnName)
                 If colMap IsNot Nothing Then
-                    ' Nothing removes the mapping.
-                    If e.Value IsNot Nothing Then
+                    ' A blank choice removes the mapping.
+                    If e.Value IsNot Nothing AndAlso Not IsDBNull(e.Value) AndAlso e.Value.ToString <> "" Then
                         colMap.ApplicationName = e.Value
                     Else
                         _tableMap.ColumnMaps.Remove(colMap)
