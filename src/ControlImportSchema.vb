@@ -36,6 +36,7 @@ Public Class ControlImportSchema
             ' schema is read.
             AddHandler .Message, AddressOf SourceDataMessage
 
+            Try
             If .GetSchema() Then
                 Call LoadTables(.Tables)
             End If
@@ -43,7 +44,9 @@ Public Class ControlImportSchema
             ' A Clear message is sent whether or not GetSchema succeeded.
             RaiseEvent Message(Me, New MessageEventArgs(MessageEventArgs.MessageMode.Clear, "", 0))
 
+            Finally
             RemoveHandler .Message, AddressOf SourceDataMessage
+            End Try
         End With
 
     End Sub
