@@ -265,10 +265,10 @@ Public Class ControlImportSource
                         OpenFileDialog.DefaultExt = "mdb"
                     Case Import.SourceData.SourceType.AccessAccdb
                         OpenFileDialog.Filter = "Microsoft Access Files (*.accdb)|*.accdb|All Files (*.*)|*.*"
-                        OpenFileDialog.DefaultExt = "mdb"
+                        OpenFileDialog.DefaultExt = "accdb"
                     Case Import.SourceData.SourceType.Excel
                         OpenFileDialog.Filter = "Microsoft Excel Files (*.xls,*.xlsx)|*.xls;*.xlsx|All Files (*.*)|*.*"
-                        OpenFileDialog.DefaultExt = "mdb"
+                        OpenFileDialog.DefaultExt = "xlsx"
                     Case Import.SourceData.SourceType.Text
                         OpenFileDialog.Filter = "Text Files (*.csv, *.tab, *.txt)|*.csv;*.tab;*.txt|All Files (*.*)|*.*"
                         OpenFileDialog.DefaultExt = "txt"
