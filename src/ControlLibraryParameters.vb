@@ -162,11 +162,11 @@ Partial Public Class ControlLibraryParameters
 
     Private Overloads Sub LoadLibrary(ByVal libraries As Libraries)
         ' If opening a library throws, the cursor stays busy here. The SelectionChanged handler
-        ' resets it.
+        ' and UpdateLibraryItems reset it.
         Me.Cursor = Cursors.WaitCursor
         '
-        Me.lvwParameters.Items.Clear()
-        Me.lvwGuideWords.Items.Clear()
+        ClearListItems(Me.lvwParameters)
+        ClearListItems(Me.lvwGuideWords)
         '
         Dim localHazopData As Hazop.Data.Hazop
         For Each Library As Library In libraries
@@ -214,10 +214,26 @@ Partial Public Class ControlLibraryParameters
         Me.Cursor = Cursors.Default
     End Sub
 
+    Private Sub ClearListItems(ByVal lvw As ListView)
+        ' Rows without a Tag carry their own italic font, released once the rows are gone.
+        Dim fonts As New System.Collections.Generic.List(Of System.Drawing.Font)
+        For Each lvwItem As ListViewItem In lvw.Items
+            If lvwItem.Tag Is Nothing Then fonts.Add(lvwItem.Font)
+        Next
+        lvw.Items.Clear()
+        For Each fnt As System.Drawing.Font In fonts
+            fnt.Dispose()
+        Next
+    End Sub
+
     Public Sub UpdateLibraryItems()
         ' Rebuilds both lists from the libraries chosen in the tree, dropping all check marks.
         ' Status is recomputed against the current project.
-        Call LoadLibrary(ctlLibraryTree.Libraries)
+        Try
+            Call LoadLibrary(ctlLibraryTree.Libraries)
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
     End Sub
 
     Private Sub lnkHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs)
