@@ -371,7 +371,7 @@ Public Class ControlMessagingActionsDelivery
                                       ' Here '.' still refers to the sending task, not to the
                                       ' continuation. Its Exception is an AggregateException, so
                                       ' the individual failures are taken from InnerExceptions.
-                                      If .IsFaulted Then AppUtilities.ShowExceptionList(Me, .Exception.InnerExceptions.ToList)
+                                      If .IsFaulted Then AppUtilities.ShowExceptionList(m_HazopData._formMain, .Exception.InnerExceptions.ToList)
                                   End Sub,
                                   TaskScheduler.FromCurrentSynchronizationContext)
                     ' A task built with New is not scheduled until Start is called.
