@@ -68,8 +68,8 @@ Public Class ControlMessagingActionsDelivery
             rdbText.Checked = True
         End If
         chkSaveInSentItems.Checked = m_Settings.EMailMessage.SaveInSentItems
-        chkRequestADeliveryReceipt.Checked = CBool(m_Settings.EMailMessage.RequestReadReceipt)
-        chkRequestAReadReceipt.Checked = CBool(m_Settings.EMailMessage.RequestDeliveryReceipt)
+        chkRequestADeliveryReceipt.Checked = CBool(m_Settings.EMailMessage.RequestDeliveryReceipt)
+        chkRequestAReadReceipt.Checked = CBool(m_Settings.EMailMessage.RequestReadReceipt)
 
         ' clear items in preview subject and body nodes
         tvwPreviewTree.Nodes.Clear()
@@ -108,8 +108,8 @@ Public Class ControlMessagingActionsDelivery
             m_Settings.EMailMessage.MailFormat = Messaging.EMailMessageSettings.MailFormatOptions.Text
         End If
         m_Settings.EMailMessage.SaveInSentItems = chkSaveInSentItems.Checked
-        m_Settings.EMailMessage.RequestReadReceipt = chkRequestADeliveryReceipt.Checked
-        m_Settings.EMailMessage.RequestDeliveryReceipt = chkRequestAReadReceipt.Checked
+        m_Settings.EMailMessage.RequestReadReceipt = chkRequestAReadReceipt.Checked
+        m_Settings.EMailMessage.RequestDeliveryReceipt = chkRequestADeliveryReceipt.Checked
 
         ' success
         Return True
