@@ -232,7 +232,7 @@ Public Class ControlMessagingReportsDelivery
                                       If sendTask.IsFaulted Then
                                           ' Flatten unwraps the nested AggregateException thrown
                                           ' above, so the inner error text is what gets listed.
-                                          AppUtilities.ShowExceptionList(Me, sendTask.Exception.Flatten.InnerExceptions.ToList)
+                                          AppUtilities.ShowExceptionList(Me._hazop._formMain, sendTask.Exception.Flatten.InnerExceptions.ToList)
                                       Else
                                           Me._hazop._formMain.UpdateStatusText = Translation.TranslateText("Send email complete")
                                       End If
