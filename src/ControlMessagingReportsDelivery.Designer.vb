@@ -310,7 +310,7 @@ Partial Class ControlMessagingReportsDelivery
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel2.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel2.Controls.Add(Me.rdbOpenXML, 0, 0)
+        Me.TableLayoutPanel2.Controls.Add(Me.rdbOpenXML, 1, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.PdfFormatRadioButton, 0, 0)
         Me.TableLayoutPanel2.Controls.Add(Me.RtfFormatRadioButton, 2, 0)
         Me.TableLayoutPanel2.Dock = System.Windows.Forms.DockStyle.Fill
