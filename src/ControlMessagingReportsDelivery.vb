@@ -68,8 +68,8 @@ Public Class ControlMessagingReportsDelivery
 
         ' These checkbox-to-setting pairings must match the ones in ApplySettings so the values
         ' round-trip unchanged.
-        chkRequestADeliveryReceipt.Checked = CBool(_settings.EMailMessage.RequestReadReceipt)
-        chkRequestAReadReceipt.Checked = CBool(_settings.EMailMessage.RequestDeliveryReceipt)
+        chkRequestADeliveryReceipt.Checked = CBool(_settings.EMailMessage.RequestDeliveryReceipt)
+        chkRequestAReadReceipt.Checked = CBool(_settings.EMailMessage.RequestReadReceipt)
 
         Me.RefreshLists()
 
@@ -362,8 +362,8 @@ Public Class ControlMessagingReportsDelivery
 
         Me._settings.EMailMessage.SaveInSentItems = chkSaveInSentItems.Checked
 
-        Me._settings.EMailMessage.RequestReadReceipt = chkRequestADeliveryReceipt.Checked
-        Me._settings.EMailMessage.RequestDeliveryReceipt = chkRequestAReadReceipt.Checked
+        Me._settings.EMailMessage.RequestReadReceipt = chkRequestAReadReceipt.Checked
+        Me._settings.EMailMessage.RequestDeliveryReceipt = chkRequestADeliveryReceipt.Checked
 
         Return True
     End Function
