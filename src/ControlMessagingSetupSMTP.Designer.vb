@@ -72,7 +72,7 @@ Partial Class ControlMessagingSetupSMTP
         Me.TableLayoutPanel3.ColumnCount = 2
         Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel3.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel3.Controls.Add(Me.txtPort, 0, 3)
+        Me.TableLayoutPanel3.Controls.Add(Me.txtPort, 1, 3)
         Me.TableLayoutPanel3.Controls.Add(Me.TableLayoutPanel7, 1, 5)
         Me.TableLayoutPanel3.Controls.Add(Me.Label1, 0, 5)
         Me.TableLayoutPanel3.Controls.Add(Me.txtSMTPServer, 1, 1)
