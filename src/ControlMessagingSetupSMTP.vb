@@ -67,7 +67,7 @@ Public Class ControlMessagingSetupSMTP
         ' The port is only checked and stored when the default port is off. Otherwise Port keeps
         ' its earlier value.
         If Not smtpproviderSettings.UseDefaultPort Then _
-           If Not AppUtilities.ValidateIntegerRange(txtPort.Text, 0, Int32.MaxValue, Translation.TranslateText("Port"), Help, smtpproviderSettings.Port) Then GoTo PageError
+           If Not AppUtilities.ValidateIntegerRange(txtPort.Text, 1, 65535, Translation.TranslateText("Port"), Help, smtpproviderSettings.Port) Then GoTo PageError
 
         ' The accepted range starts at 0, so a timeout of 0 passes.
         If Not AppUtilities.ValidateIntegerRange(txtTimeout.Text, 0, Int32.MaxValue, Translation.TranslateText("Timeout"), Help, smtpproviderSettings.Timeout) Then GoTo PageError
