@@ -31,11 +31,12 @@ Public Class ControlMinimiser
     Protected Overrides Sub OnControlAdded(ByVal controlEventArgs_0 As System.Windows.Forms.ControlEventArgs)
         ' Only one child is allowed besides the bar, so adding another throws.
         If (Me.Controls.Count = 3) Then
-            Me.Controls.RemoveAt(1)
+            Me.Controls.RemoveAt(2)
             Throw New System.ApplicationException("Minimise control only allows one child control")
         End If
         If (Me.Controls.Count = 2) Then
             If (Not TypeOf (Me.Controls(1)) Is System.Windows.Forms.UserControl) Then
+                Me.Controls.RemoveAt(1)
                 Throw New System.ApplicationException("Minimise control only allows child user controls")
             End If
 
