@@ -405,6 +405,8 @@ Public Class ControlMinimiserBar
     ''' <summary>Raises the OnKeyDown event.</summary>
     Protected Overrides Sub OnKeyDown(ByVal keyEventArgs As Windows.Forms.KeyEventArgs)
         Try
+            MyBase.OnKeyDown(keyEventArgs)
+
             'Fire Selected event on enter key.
             If keyEventArgs.KeyCode = Windows.Forms.Keys.Enter Then
                 RaiseEvent Selected(Me, New EventArgs)
