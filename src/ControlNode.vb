@@ -62,23 +62,26 @@ Public Class ControlNode
     End Function
     Public Overrides Property IsModified() As Boolean
         Get
-            ' Ignores MyBase.IsModified. The setter does not reset the children, so this can stay
-            ' True after IsModified = False.
-            If ctlGeneral.IsModified Or _
+            ' The setter passes the value on to the children, so this reads back what was set.
+            If MyBase.IsModified Or _
+               ctlGeneral.IsModified Or _
                ctlParameters.IsModified Then
                 Return True
             End If
         End Get
         Set(ByVal Value As Boolean)
             MyBase.IsModified = Value
+            ctlGeneral.IsModified = Value
+            ctlParameters.IsModified = Value
         End Set
     End Property
     Private Sub tbcTab_Deselecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs)
         Try
             ' A failed save cancels the tab switch and keeps the user's edits on screen. If
-            ' SaveData throws, Cancel stays False and the switch still goes ahead.
+            ' SaveData throws, the switch is cancelled as well.
             e.Cancel = Not SaveData()
         Catch ex As Exception
+            e.Cancel = True
             AppUtilities.ShowExceptionDialog(ex)
         End Try
     End Sub
