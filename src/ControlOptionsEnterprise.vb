@@ -60,7 +60,7 @@ Public Class ControlOptionsEnterprise
 
             Dim port As Int32
 
-            If Not Me.txtServerPort.ValidateInt32Value(1, 65536, Translation.TranslateText("Server port"), errorMessage, port) Then
+            If Not Me.txtServerPort.ValidateInt32Value(1, 65535, Translation.TranslateText("Server port"), errorMessage, port) Then
                 Return False
             End If
 
@@ -89,7 +89,7 @@ Public Class ControlOptionsEnterprise
 
             Dim differencingPort As Int32
 
-            If Not Me.txtDifferencingPort.ValidateInt32Value(1, 65536, Translation.TranslateText("Differencing port"), errorMessage, differencingPort) Then
+            If Not Me.txtDifferencingPort.ValidateInt32Value(1, 65535, Translation.TranslateText("Differencing port"), errorMessage, differencingPort) Then
                 Return False
             End If
 
@@ -146,7 +146,7 @@ Public Class ControlOptionsEnterprise
 
             Dim serverPort As Int32
 
-            If Me.txtServerPort.ValidateInt32Value(1, 65536, Translation.TranslateText("Server port"), errorMessage, serverPort) Then
+            If Me.txtServerPort.ValidateInt32Value(1, 65535, Translation.TranslateText("Server port"), errorMessage, serverPort) Then
                 ProjectLibraryClient.Connection.ServerConfiguration.Port = serverPort
             Else
                 AppUtilities.ShowOwnedMessage(Me, errorMessage)
@@ -176,7 +176,7 @@ Public Class ControlOptionsEnterprise
             'check the port but should be done on the server
             Dim differencingPort As Int32
 
-            If Me.txtDifferencingPort.ValidateInt32Value(1, 65536, Translation.TranslateText("Differencing port"), errorMessage, differencingPort) Then
+            If Me.txtDifferencingPort.ValidateInt32Value(1, 65535, Translation.TranslateText("Differencing port"), errorMessage, differencingPort) Then
                 ProjectLibraryClient.Connection.DifferencingConfiguration.Port = differencingPort
             Else
                 AppUtilities.ShowOwnedMessage(Me, errorMessage)
