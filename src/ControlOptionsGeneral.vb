@@ -33,9 +33,9 @@ Public Class ControlOptionsGeneral : Inherits ControlBase
       cmbTimeFormat.Items.Add(New ListItem(Translation.TranslateText("24 hour clock"), UserSettings.TimeFormatType.Hour24))
       ComboBoxSelectByValue(cmbTimeFormat, .TimeFormat, 0)
 
-      chkUpdateMyDocuments.Checked = AppUserSettings.InstanceSettings.UpdateMyDocumentsOnStartUp
-      chkPlaySound.Checked = AppUserSettings.InstanceSettings.PlaySound
-      chkShowProjectSelectionAtStartup.Checked = AppUserSettings.InstanceSettings.ShowProjectSelectionDialog
+      chkUpdateMyDocuments.Checked = .UpdateMyDocumentsOnStartUp
+      chkPlaySound.Checked = .PlaySound
+      chkShowProjectSelectionAtStartup.Checked = .ShowProjectSelectionDialog
 
       ' Setting Checked raises CheckedChanged, which sets the enabled states through
       ' UpdateControlStates. The designer leaves every radio button unchecked, so the first load
