@@ -149,6 +149,7 @@ Public Class ControlPerson
             End If
 
             ' An empty email is allowed. Only non-empty text goes through the address check.
+            Me.EMailTextBox.ClearError()
             If Me.EMailTextBox.Text <> String.Empty Then
 
                 If Not Hazop.Messaging.EMailAddress.IsValidEmailAddress(Me.EMailTextBox.Text) Then
