@@ -57,7 +57,7 @@ Public Class ControlPersonValue
 
     Private Sub OnSelect(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            Dim f As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, mrData, Nothing)
+            Using f As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, mrData, Nothing)
             ' Only OK commits. Cancelling leaves the ID and the text unchanged and raises no
             ' change.
             If f.ShowDialog(Me) = DialogResult.OK Then
@@ -66,6 +66,7 @@ Public Class ControlPersonValue
                 txtText.Text = mrData.Persons.FindByID(f.ID).Label(mrData)
                 Me.OnValueChanged(Me, New EventArgs)
             End If
+            End Using
 
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
