@@ -40,7 +40,9 @@ Public Class ControlRiskRankingInputFieldValue
 
     Private Sub OnValueSelected(ByVal sender As Object, ByVal e As EventArgs)
         Try
-            ' Every item is expected to be a ListItem holding a Guid, as Initialise adds them.
+            ' Every item is expected to be a ListItem holding a Guid, as Initialise adds them. A
+            ' cleared selection (index -1) has no item and changes nothing.
+            If cmbInputFields.SelectedItem Is Nothing Then Exit Sub
             msrInputFieldID = CType(CType(cmbInputFields.SelectedItem, Global.Calbezo.Reporting.ListItem).Value, Guid)
             Me.OnValueChanged(Me, New EventArgs)
         Catch ex As Exception

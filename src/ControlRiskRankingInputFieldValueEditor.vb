@@ -23,10 +23,12 @@ Public Class ControlRiskRankingInputFieldValueEditor
             Return Value
         End Get
         Set(ByVal Value As Object)
-            ' A value that is not a Guid, such as DBNull in a new row, is ignored and the previous
-            ' Value is kept.
+            ' A value that is not a Guid, such as DBNull in a new row, clears the value and the
+            ' selection so that nothing from a previous row is shown or kept.
             If TypeOf Value Is Guid Then
                 Me.Value = CType(Value, Guid)
+            Else
+                Me.Value = Guid.Empty
             End If
         End Set
     End Property
