@@ -54,8 +54,11 @@ Public Class ControlRiskRankingMatrix
         labXAxis.Width = ctlRiskMatrix.Width
         labYAxis.Height = ctlRiskMatrix.Height
 
-        ' Setting Checked can raise CheckedChanged, which reapplies the editable state below.
+        ' The handler is detached while Checked is set, so loading raises no warning; the editable
+        ' state is applied below.
+        RemoveHandler chkStudyLocked.CheckedChanged, AddressOf chkStudyLocked_CheckedChanged
         chkStudyLocked.Checked = RiskRanking.Locked
+        AddHandler chkStudyLocked.CheckedChanged, AddressOf chkStudyLocked_CheckedChanged
 
         MakeDataEditable()
 
@@ -99,6 +102,7 @@ Public Class ControlRiskRankingMatrix
         ' A locked record with the box ticked disables the matrix. An unlocked record disables the
         ' checkbox, so it cannot be locked from here.
         If RiskRanking.Locked = True Then
+            chkStudyLocked.Enabled = True
             If chkStudyLocked.Checked = True Then
                 DataIsEditable = False
             End If
