@@ -48,7 +48,7 @@ Public Class ControlRiskRankingMatrixValue
         Try
 
             ' Only the field of the control that fired is copied back.
-            If sender Is cmbOutputs Then
+            If sender Is cmbOutputs AndAlso cmbOutputs.SelectedItem IsNot Nothing Then
                 dataRiskRankingMatrixValue.OutputFieldValueID = DirectCast(cmbOutputs.SelectedItem, Reporting.ListItem).Value
             ElseIf sender Is chkCritical Then
                 dataRiskRankingMatrixValue.Critical = chkCritical.Checked
