@@ -317,13 +317,14 @@ Public Class ControlRiskRankings
                     ' The undo entry is recorded after the ranking has been added.
                     HazopData._undo.method_1(Translation.TranslateText("Add risk ranking"))
                 ElseIf Mode = NodeItem.NodeType.RiskRankingPredefined Then
-                    Dim FormSelectPredefinedRiskRanking As New FormSelectPredefinedRiskRanking
+                    Using FormSelectPredefinedRiskRanking As New FormSelectPredefinedRiskRanking
 
                     If FormSelectPredefinedRiskRanking.ShowDialog = DialogResult.Cancel Then
                         Exit Sub
                     End If
 
                     RiskRanking = RiskRanking.CreatePredefinedType(FormSelectPredefinedRiskRanking.PredefinedType, HazopData)
+                    End Using
                     HazopData._undo.method_1(Translation.TranslateText("Add pre-defined risk ranking"))
                 End If
 
