@@ -174,7 +174,7 @@ Partial Class ControlSessions
         Me.lnkSelectParticipants.Size = New System.Drawing.Size(95, 13)
         Me.lnkSelectParticipants.TabIndex = 5
         Me.lnkSelectParticipants.TabStop = True
-        Me.lnkSelectParticipants.Text = "&Select Participants"
+        Me.lnkSelectParticipants.Text = "Select &Participants"
         Me.lnkSelectParticipants.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
         '
         'lnkDelete
