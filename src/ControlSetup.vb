@@ -655,7 +655,7 @@ Public Class ControlSetup
 
         Dim CustomField As Data.CustomField = GetCustomField(node)
 
-        If EnumSelectedObject.TreeNodeType = TreeNodeData.TreeItemKind.CustomColumns Then
+        If EnumSelectedObject.ListItem = TreeNodeData.TreeItemKind.CustomColumns Then
 
             ' On the CustomColumns branch, a field used as a risk ranking input or output counts
             ' as visible even with Visible off. The key is "customfield" plus the field's Index,
