@@ -78,6 +78,23 @@ Public Class ControlSetupCustomFields
             End If
         End If
 
+        cfEditingDatasheet = CustomFieldOriginal
+        cfOriginalDatasheet.Copy(CustomFieldOriginal)
+        Me.SetupCustomFieldsBase = SetupCustomFieldsBase
+        SetTypeComboBox(Database, Me.TypeComboBox)
+
+        ctlDropdownValues.Load(Nothing, cfOriginalDatasheet.DropdownValues, Guid.Empty)
+
+        PopulateDefaultValueCombo()
+        ' Initialise the DataBindings
+        CreateCustomControls(Hazop, Nothing, dbs, Nothing, Nothing)
+
+        ' Need to call clear on the databindings list and then initialise
+        ' So that all the previous bindings are removed between calls to this method
+        dbs.Clear(True)
+        Initialise(cfOriginalDatasheet, dbs, Nothing)
+        dbs.Load(cfOriginalDatasheet)
+
         ' Disable all the controls if the field is being used as a risk ranking field
         Dim i As Integer
         For i = 0 To Me.Controls.Count - 1
@@ -92,23 +109,7 @@ Public Class ControlSetupCustomFields
             Me.lblRiskRanking.Visible = True
             Me.lblRiskRanking.Enabled = True
         Else
-            cfEditingDatasheet = CustomFieldOriginal
-            cfOriginalDatasheet.Copy(CustomFieldOriginal)
-            Me.SetupCustomFieldsBase = SetupCustomFieldsBase
             Me.lblRiskRanking.Visible = False
-            SetTypeComboBox(Database, Me.TypeComboBox)
-
-            ctlDropdownValues.Load(Nothing, cfOriginalDatasheet.DropdownValues, Guid.Empty)
-
-            PopulateDefaultValueCombo()
-            ' Initialise the DataBindings
-            CreateCustomControls(Hazop, Nothing, dbs, Nothing, Nothing)
-
-            ' Need to call clear on the databindings list and then initialise
-            ' So that all the previous bindings are removed between calls to this method
-            dbs.Clear(True)
-            Initialise(cfOriginalDatasheet, dbs, Nothing)
-            dbs.Load(cfOriginalDatasheet)
 
             UpdateVisibility()
 
