@@ -183,6 +183,7 @@ Public Class ControlSetupRolesDetail
                 ' role or the index would point at the next row.
                 Me.dtgGrid.Rows.RemoveAt(Me.dtgGrid.SelectedRows(0).Index)
             End If
+            Me.IsModified = True
         Catch ex As ApplicationException
             ' An ApplicationException is shown as a plain message rather than an error dialog.
             AppUtilities.ShowMessage(ex.Message)
