@@ -1028,7 +1028,9 @@ Partial Public Class ControlStudyCollection
 
       ElseIf AppUtilities.HasKeyFlag(keyData, Keys.Control Or Keys.V) Then
         ' And we can paste from the Clipboard into cause, consequences, deviation details etc...
-        Clipboard.CopyFromClipboard(AddressOf Me.OnPaste)
+        If Me.ClipboardMatchesType() Then
+          Clipboard.CopyFromClipboard(AddressOf Me.OnPaste)
+        End If
 
         Return True
       End If
@@ -1038,6 +1040,22 @@ Partial Public Class ControlStudyCollection
     Catch ex As Exception
       AppUtilities.ShowExceptionDialog(ex)
     End Try
+  End Function
+
+  Private Function ClipboardMatchesType() As Boolean
+    Select Case Clipboard.CurrentDataMode()
+      Case Clipboard.DataMode.StudyRecordCause
+        Return Me.Type = CollectionColumn.CollectionType.Causes
+      Case Clipboard.DataMode.StudyRecordConsequence
+        Return Me.Type = CollectionColumn.CollectionType.Consequences
+      Case Clipboard.DataMode.StudyRecordDeviationDetail
+        Return Me.Type = CollectionColumn.CollectionType.DeviationDetails
+      Case Clipboard.DataMode.StudyRecordSafeguard
+        Return Me.Type = CollectionColumn.CollectionType.Safeguards
+      Case Clipboard.DataMode.StudyRecordAction
+        Return Me.Type = CollectionColumn.CollectionType.Actions
+    End Select
+    Return False
   End Function
 
   ''' <summary>
