@@ -41,6 +41,9 @@ Friend Class ControlStudyCollectionCellEditor
     Property EditingControlFormattedValue() As Object Implements  _
     IDataGridViewEditingControl.EditingControlFormattedValue
         Get
+            If Me.m_GuidEx Is Nothing OrElse Me.m_GuidEx.ID = System.Guid.Empty Then
+                Return ""
+            End If
             Return Me.ObjectBases.FindByID(Me.m_GuidEx.ID).Name
         End Get
         Set(ByVal value As Object)
