@@ -15,7 +15,7 @@ Friend Class ControlStudyCollectionEditor
         End Get
         Set(ByVal value As Object)
 
-            If TypeOf value Is Calbezo.Hazop.Data.Causes Then
+            If TypeOf value Is Calbezo.Hazop.Data.GuidExs Then
                 CollectionGuids = CType(value, Calbezo.Hazop.Data.GuidExs)
             End If
 
