@@ -202,24 +202,26 @@ Partial Public Class ControlStudyRecords
                 'Show the Format dialog with the column mode
                 'Tell the grid to refresh if required
                 If ValidateChildren() Then
-                    Dim Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.ColumnHeading, HazopData)
+                    Using Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.ColumnHeading, HazopData)
 
                     ' The grid is reloaded only when the dialog returns OK, so a cancelled dialog
                     ' leaves the rows as they are.
                     If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.ctlGrid.Reload()
                     End If
+                    End Using
                 End If
 
             ElseIf e.Mode = StudyPopupEventArgs.PopupMode.Cell Then
                 'Show the Format dialog with the cell mode
                 'Tell the grid to refresh if required
                 If ValidateChildren() Then
-                    Dim Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.Cell, HazopData)
+                    Using Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.Cell, HazopData)
 
                     If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
                         Me.ctlGrid.Reload()
                     End If
+                    End Using
                 End If
 
             End If
