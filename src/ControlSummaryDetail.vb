@@ -96,6 +96,7 @@ Public Class ControlSummaryDetail
         selectDialog = New FormSelectCompany(ControlCompanies.DisplayMode.SelectCompany, _
                                             Me.HazopData, Nothing)
 
+        Using selectDialog
         If selectDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
           'Shows the select dialogue box
 
@@ -104,10 +105,11 @@ Public Class ControlSummaryDetail
                       CType(Me.CompanyIDTextbox.Tag, Guid))
 
         End If
+        End Using
 
       Else
 
-        Dim selectCompanyDialog As _
+        Using selectCompanyDialog As _
             New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, _
                                   Me.HazopData, Nothing)
         If selectCompanyDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -115,6 +117,7 @@ Public Class ControlSummaryDetail
           AppUtilities.SetPersonText(Me.HazopManagerIDTextBox, _
                 Me.HazopData, CType(Me.HazopManagerIDTextBox.Tag, Guid))
         End If
+        End Using
       End If
 
     Catch ex As Exception
