@@ -131,7 +131,7 @@ Public Class ControlTreeviewBase
 
                 If Control1.SaveData = False Then
                     SaveData = False
-                Else
+                ElseIf Control1.NodeName IsNot Nothing Then
                     'node name has changed, if no errors during save
                     If Control1.NodeName <> Treeview.SelectedNode.Text Then
                         Treeview.SelectedNode.Text = Control1.NodeName
@@ -577,7 +577,9 @@ Public Class ControlTreeviewBase
         'don't traverse if this node found
         If Not Me.Invoke(TraverseDelegate, TreeNode, Data) Then
             'traverse down for child nodes
-            For Each TreeNode1 As TreeNode In TreeNode.Nodes
+            Dim ChildNodes(TreeNode.Nodes.Count - 1) As TreeNode
+            TreeNode.Nodes.CopyTo(ChildNodes, 0)
+            For Each TreeNode1 As TreeNode In ChildNodes
                 TraverseNext(TreeNode1, TraverseDelegate, Data)
             Next
         End If
@@ -676,7 +678,9 @@ Public Class ControlTreeviewBase
         If CopyMode = Clipboard.CopyMode.Cut Then UpdateCutState()
     End Sub
     Public Overrides Sub RemoveCutNodes(ByVal Clipboard As Clipboard)
-        For Each treeNode1 As TreeNode In Me.treeview1.Nodes
+        Dim RootNodes(Me.treeview1.Nodes.Count - 1) As TreeNode
+        Me.treeview1.Nodes.CopyTo(RootNodes, 0)
+        For Each treeNode1 As TreeNode In RootNodes
             TraverseNode(TraverseDirection.Down, treeNode1, AddressOf TraverseTreeViewRemoveCutNodes, Clipboard)
         Next
     End Sub
@@ -719,7 +723,7 @@ Public Class ControlTreeviewBase
             Dim NodeItem1 As NodeItem = CType(treeNode1.Tag, NodeItem)
             If NodeItem1.Selected Then
                 treeNode1.NodeFont = Me.treeview1.Font
-            Else
+            ElseIf treeNode1.NodeFont Is Nothing OrElse treeNode1.NodeFont.Style <> FontStyle.Italic Then
                 treeNode1.NodeFont = New Font(Me.treeview1.Font, FontStyle.Italic)
             End If
         End If
@@ -731,7 +735,7 @@ Public Class ControlTreeviewBase
     ''' </summary>
     Private Function TraverseTreeViewRemoveCutNodes(ByVal treeNode1 As TreeNode, ByVal objectData As Object) As Boolean
         If IsCut(treeNode1, CType(objectData, Clipboard)) Then
-            Me.treeview1.Nodes.Remove(treeNode1)
+            treeNode1.Remove()
         End If
         'continue to search for any other cut nodes
         Return False
@@ -870,6 +874,7 @@ Public Class ControlTreeviewBase
             'show the add menu items that apply and set their text
             Me.mnuPopAdd.Visible = addState.Add
             Me.mnuPopAdd2.Visible = addState.Add2
+            Me.mnuPopSepAdd.Visible = True
             Me.mnuPopAdd.Text = addState.AddText
             Me.mnuPopAdd2.Text = addState.Add2Text
         End If
