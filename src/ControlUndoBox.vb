@@ -216,6 +216,8 @@ Public Class ControlUndoBox
 
                 End If
 
+                iCurrentItem = iIndex
+
                 If bIsUndo Then
                     lblState.Text = Translation.TranslateText("Undo last") & " " & (iIndex + 1).ToString & " " & Translation.TranslateText("actions")
                 Else
