@@ -106,7 +106,7 @@ Public Class ControlValueGrid
         Next
 
         For i = Me.Rows.Count - 1 To 0 Step -1
-            If aSelect(i) = True Then
+            If aSelect(i) = True AndAlso Not Me.Rows(i).IsNewRow Then
                 Me.Rows.RemoveAt(i)
             End If
         Next
