@@ -61,7 +61,7 @@ Class CustomFieldColumnsProvider
 
                 For Each field As CustomField In parameterField
                     If field.Visible Then
-                        ColumnFactory.AddColumnHeading(design, field.Type, "node." & field.Label, field.Label)
+                        ColumnFactory.AddColumnHeading(design, field.Type, "nodes." & field.Label, field.Label)
                     End If
                 Next
 
