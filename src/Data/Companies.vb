@@ -240,7 +240,7 @@ Namespace Data
                             Company.FAX = DefaultCompany.FAX
                         End If
 
-                    Case "postcode"
+                    Case "postcode", "post code"
                         If ColumnValue.Value IsNot Nothing Then
                             Company.PostCode = ColumnValue.Value.ToString
                         Else
