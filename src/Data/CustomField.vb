@@ -140,7 +140,9 @@ Namespace Data
                         Case CustomFieldType.DateTime : Return translation.Translate("Current Date")
                         ' DefaultValue of a dropdown field is read as the Guid of one of its
                         ' entries.
-                        Case CustomFieldType.DropdownList : Return DropdownValues.FindByID(CType(DefaultValue, Guid)).Name
+                        Case CustomFieldType.DropdownList
+                            If TypeOf DefaultValue Is Guid AndAlso Not DropdownValues.FindByID(CType(DefaultValue, Guid)) Is Nothing Then Return DropdownValues.FindByID(CType(DefaultValue, Guid)).Name
+                            Return ""
                         Case CustomFieldType.Personnel : Return ""
                         Case Else : Return DefaultValue
                     End Select
