@@ -89,7 +89,8 @@ Public Class GridCellFormats
   End Sub
 
   Public Function Unique() As GridCellFormat
-    Unique = New GridCellFormat(CType(Me.MakeUniqueName(Translation.TranslateText("New Format")), GridCellFormat.FormatType))
+    Unique = New GridCellFormat(GridCellFormat.FormatType.Other)
+    Unique.Name = Me.MakeUniqueName(Translation.TranslateText("New Format"))
   End Function
 
   ''' <summary>
