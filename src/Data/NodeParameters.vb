@@ -190,8 +190,8 @@ Public Class NodeParameters
 		' The order here sets the FieldIndex used by SetDatabaseValue: 0 ID, 1 NodeID, 2
 		' ParameterID, 3 Selected.
 		ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), Reports.ReportColumnType.Guid, True))
-		ReportColumns.Add(New Reports.Column("NodeID", translation.Translate("Node"), Reports.ReportColumnType.Int, True, "Nodes", "ID"))
-		ReportColumns.Add(New Reports.Column("ParameterID", translation.Translate("Parameter"), Reports.ReportColumnType.Int, True, "Parameters", "ID"))
+		ReportColumns.Add(New Reports.Column("NodeID", translation.Translate("Node"), Reports.ReportColumnType.Guid, True, "Nodes", "ID"))
+		ReportColumns.Add(New Reports.Column("ParameterID", translation.Translate("Parameter"), Reports.ReportColumnType.Guid, True, "Parameters", "ID"))
 		ReportColumns.Add(New Reports.Column("Selected", translation.Translate("Selected"), Reports.ReportColumnType.Bool, False))
 
 		Return ReportColumns
