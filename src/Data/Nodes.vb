@@ -66,11 +66,19 @@ Public Class Nodes
 			ParentHazop.NodeDeviations.Delete(NodeDeviations.Mode.ByNode, ThisNode.ID)
 			ParentHazop.NodeDrawings.Delete(NodeDrawings.Mode.ByNode, ThisNode.ID)
 
-			UpdateNumbers(Guid.Empty, 1)
-
 		End If
 
 		MyBase.OnRemove(index, value)
+
+	End Sub
+
+	Protected Overrides Sub OnRemoveComplete(index As Integer, value As Object)
+
+		If Not ParentHazop Is Nothing Then
+			UpdateNumbers(Guid.Empty, 1)
+		End If
+
+		MyBase.OnRemoveComplete(index, value)
 
 	End Sub
 
@@ -156,7 +164,7 @@ Public Class Nodes
 
 		ReportColumns.Clear()
 		ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), Reports.ReportColumnType.Guid, True))
-		ReportColumns.Add(New Reports.Column("ParentID", translation.Translate("Parent"), Reports.ReportColumnType.Int, True, "Nodes", "ID"))
+		ReportColumns.Add(New Reports.Column("ParentID", translation.Translate("Parent"), Reports.ReportColumnType.Guid, True, "Nodes", "ID"))
 		ReportColumns.Add(New Reports.Column("Name", translation.Translate("Name"), Reports.ReportColumnType.Text, False))
 		ReportColumns.Add(New Reports.Column("Description", translation.Translate("Description"), Reports.ReportColumnType.Memo, False))
 		ReportColumns.Add(New Reports.Column("Design Intent", translation.Translate("Design Intent"), Reports.ReportColumnType.Memo, False))
@@ -307,12 +315,12 @@ Public Class Nodes
 		InnerList.Remove(Item)
 		Dim NewIndex As Integer = Me.Count()
 
-		' Remove shifts later items down one, so the search starts one past the gap. The item goes
-		' in before the first sibling found, or at the end. Example: siblings A, B, C with A moved
+		' Remove shifts later items down one, so the search starts at the gap. The item goes
+		' in after the first sibling found, or at the end. Example: siblings A, B, C with A moved
 		' give B, A, C.
-		For Index As Integer = (OriginalIndex + 1) To (Me.Count - 1)
+		For Index As Integer = OriginalIndex To (Me.Count - 1)
 			If ThisItem.ParentID = Me(Index).ParentID Then
-				NewIndex = Index
+				NewIndex = Index + 1
 				Exit For
 			End If
 		Next
