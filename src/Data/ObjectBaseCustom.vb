@@ -169,7 +169,7 @@ Namespace Data
             If Not customfield Is Nothing Then
 
                 If customfield.Type = CustomFieldType.DropdownList Then
-                    Return customfield.DropdownValues.FindByID(CustomFieldValue).Name
+                    Return If(customfield.DropdownValues.FindByID(CustomFieldValue)?.Name, "")
                 ElseIf customfield.Type = CustomFieldType.RiskRankingInput Then
                     Return hazopdata.RiskRankingInputFieldValues.GetName(CustomFieldValue)
                 ElseIf customfield.Type = CustomFieldType.RiskRankingOutput Then
