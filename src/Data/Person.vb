@@ -270,10 +270,9 @@ Public Class Person
 
     Public Overrides Function Label(ByVal HazopData As Hazop) As String
         Dim companyName As String = ""
-        ' CompanyID must name a company in HazopData, as the Name is read from the lookup result
-        ' directly.
+        ' If CompanyID names no company in HazopData, the company name is left as "".
         Dim company As Company = HazopData.Companies.FindByID(Me.CompanyID)
-        companyName = company.Name
+        If company IsNot Nothing Then companyName = company.Name
         ' Uses the overload without arguments, so company "North Plant" and label "Mr A B" give
         ' "North Plant - Mr A B".
         Return companyName + " - " + Me.Label
