@@ -309,7 +309,7 @@ Public Class Persons
                     If Not ColumnValue.Value Is Nothing Then
                         Value.Lastname = ColumnValue.Value.ToString
                     Else
-                        Value.Lastname = Defaults.FirstName
+                        Value.Lastname = Defaults.Lastname
                     End If
                 Case "initials"
                     If Not ColumnValue.Value Is Nothing Then
