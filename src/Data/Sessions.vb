@@ -59,7 +59,7 @@ Namespace Data
                 Next
 
                 If ParentHazop.SessionParticipants.GetSubset(Session.ID).Count > 0 Then
-                    ErrorText = Translation.TranslateText("Cannot delete session, in use by Session Participants.") + vbCrLf
+                    ErrorText = AppUtilities.AppendSummaryLine(ErrorText, Translation.TranslateText("Cannot delete session, in use by Session Participants."), ErrorCount)
                 End If
 
                 ' The check runs after all records are scanned, so a single exception lists every
