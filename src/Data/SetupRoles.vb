@@ -101,7 +101,7 @@ Namespace Data
         ''' Returns a new role that is not yet added. MakeUniqueName supplies the name.
         ''' </summary>
         Public Overloads Function Unique() As Role
-            Return New Role(MakeUniqueName(Translation.TranslateText("New Role")), Role.ModeOptions.Chairman)
+            Return New Role(MakeUniqueName(Translation.TranslateText("New Role")), Role.ModeOptions.Custom)
         End Function
 
         ''' <summary>
