@@ -180,7 +180,7 @@ Public Class StudyRecordConsequences
         ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), ReportColumnType.Guid, True))
         ReportColumns.Add(New Reports.Column("StudyRecordID", translation.Translate("Study Record"), ReportColumnType.Guid, True, _
                                 "Study Records", "ID"))
-        ReportColumns.Add(New Reports.Column("ConsequenceID", translation.Translate("Cause"), ReportColumnType.Guid, True, _
+        ReportColumns.Add(New Reports.Column("ConsequenceID", translation.Translate("Consequence"), ReportColumnType.Guid, True, _
                                 "Consequences", "ID"))
         ReportColumns.Add(New Reports.Column("Number", translation.Translate("Number"), ReportColumnType.Int, False))
         Return ReportColumns
