@@ -116,12 +116,12 @@ Public Class Tasks
 
         ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), Reports.ReportColumnType.Guid, True))
         ReportColumns.Add(New Reports.Column("Name", translation.Translate("Name"), Reports.ReportColumnType.Text, False))
-        ReportColumns.Add(New Reports.Column("ActionID", translation.Translate("Action"), Reports.ReportColumnType.Integer, True, "Actions", "ID"))
+        ReportColumns.Add(New Reports.Column("ActionID", translation.Translate("Action"), Reports.ReportColumnType.Guid, True, "Actions", "ID"))
         ReportColumns.Add(New Reports.Column("Description", translation.Translate("Description"), Reports.ReportColumnType.Memo, False))
         ReportColumns.Add(New Reports.Column("Start Date", translation.Translate("Start Date"), Reports.ReportColumnType.DateTime, False))
         ReportColumns.Add(New Reports.Column("Completion Date", translation.Translate("Completion Date"), Reports.ReportColumnType.DateTime, False))
         ReportColumns.Add(New Reports.Column("Status", translation.Translate("Status"), Reports.ReportColumnType.Text, False))
-        ReportColumns.Add(New Reports.Column("ResponsiblePersonID", translation.Translate("Responsible Person"), Reports.ReportColumnType.Integer, False, "Persons", "ID"))
+        ReportColumns.Add(New Reports.Column("ResponsiblePersonID", translation.Translate("Responsible Person"), Reports.ReportColumnType.Guid, False, "Persons", "ID"))
 
         Return ReportColumns
     End Function
@@ -327,9 +327,9 @@ Public Class Tasks
         ' found. Example: [A1, A2] moving A1 gives [A2, A1].
         Dim ParentIndex As Integer = Count
 
-        For Index = TaskIndex + 1 To Count - 1
+        For Index = TaskIndex To Count - 1
             If Task.ActionID = Me(Index).ActionID Then
-                ParentIndex = Index
+                ParentIndex = Index + 1
                 Exit For
             End If
         Next
