@@ -71,7 +71,7 @@ Public Class Values
 		'Define the database table columns
 
 		ReportColumns.Add(New Reports.Column("ID", translation.Translate("ID"), Reports.ReportColumnType.Guid, True))
-		ReportColumns.Add(New Reports.Column("ParentID", translation.Translate("Parent"), Reports.ReportColumnType.Integer, True, "Risk Ranking Input Fields", "ID"))
+		ReportColumns.Add(New Reports.Column("ParentID", translation.Translate("Parent"), Reports.ReportColumnType.Guid, True, "Risk Ranking Input Fields", "ID"))
 		ReportColumns.Add(New Reports.Column("Name", translation.Translate("Name"), Reports.ReportColumnType.Text, False))
 
 		Return ReportColumns
