@@ -90,7 +90,7 @@ Public Class DataBinding
         Me.PropertyName = propertyName
         Me.Custom = False
         Me.ControlType = ControlTypeOptions.TextValue
-        Me.ValueType = Type.GetType("Object")
+        Me.ValueType = GetType(Object)
 
         ValidateControlType()
     End Sub
@@ -104,7 +104,7 @@ Public Class DataBinding
         Me.PropertyName = propertyName
         Me.ControlType = controlType
         Me.Custom = custom
-        Me.ValueType = Type.GetType("Object")
+        Me.ValueType = GetType(Object)
 
         ValidateControlType()
     End Sub
@@ -117,7 +117,7 @@ Public Class DataBinding
         Me.PropertyName = propertyName
         Me.ControlType = controlType
         Me.Custom = custom
-        Me.ValueType = Type.GetType("Object")
+        Me.ValueType = GetType(Object)
         _ControlValues = controlValues
 
         ValidateControlType()
