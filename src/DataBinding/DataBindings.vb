@@ -102,7 +102,7 @@ Namespace DataBinding
                         ' selected. Save then writes that text back as a string.
                         If Not found Then
                             ctr.SelectedItem = Nothing
-                            ctr.Text = value.ToString
+                            ctr.Text = If(value Is Nothing, "", value.ToString)
                         End If
                     Case DataBinding.ControlTypeOptions.ListEnums
                         Dim listValue As Integer
