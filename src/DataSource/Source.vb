@@ -73,7 +73,7 @@ Public Class Source
         End If
         ' With Persist Security Info false, the password is not given back by the connection
         ' string once the connection is open.
-        strDatabase = "Persist Security Info=false" & strDatabase & ";Database=" & Me.Database
+        strDatabase = "Provider=SQLOLEDB;Persist Security Info=false" & strDatabase & ";Database=" & Me.Database
         If IntegratedSecurity = False Then
           strDatabase &= ";User Id=" & Me.UserName & ";Password=" & Me.Password
         Else
