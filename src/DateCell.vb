@@ -19,7 +19,7 @@ Public Class DateCell
                 dataGridViewCellStyle) Else CType(Me.DataGridView.EditingControl, IDataGridViewEditingControl).EditingControlDataGridView = Me.DataGridView
             Dim ctl As DataGridDateTimeEditingControl = CType(DataGridView.EditingControl, DataGridDateTimeEditingControl)
             ' An empty cell opens the picker at the current date and time.
-            If Me.Value Is Nothing Then ctl.Value = DateTime.Now Else ctl.Value = CType(Me.Value, DateTime)
+            If Me.Value Is Nothing OrElse IsDBNull(Me.Value) Then ctl.Value = DateTime.Now Else ctl.Value = CType(Me.Value, DateTime)
             ' The picker format follows the user's date setting, not the cell style.
             ctl.Format = AppUserSettings.InstanceSettings.DateFormatAsDatePickerFormat
         Catch ex As Exception
