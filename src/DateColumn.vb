@@ -11,10 +11,10 @@ Public Class DateColumn
             Return MyBase.CellTemplate
         End Get
         Set(value As DataGridViewCell)
-            ' Nothing is accepted. Any other template passes only if its type is assignable
-            ' from DateCell, or InvalidCastException is thrown.
+            ' Nothing is accepted. Any other template passes only if DateCell is assignable
+            ' from its type, or InvalidCastException is thrown.
             If (Not (value Is Nothing)) AndAlso Not _
-       value.GetType().IsAssignableFrom(GetType(DateCell)) Then
+       GetType(DateCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a DateCell")
             End If
             MyBase.CellTemplate = value
