@@ -385,7 +385,7 @@ Partial Public Class FormMain
                     'Get the name of the file..
                     If Hazop.Project.SelectFile(Project.OperationModeOptions.Template, templateFile) = True Then
                         ' Display the create form...
-                        Dim templateForm As FormSelectTemplateData = New FormSelectTemplateData(Me, templateFile)
+                        Using templateForm As FormSelectTemplateData = New FormSelectTemplateData(Me, templateFile)
 
                         ' If the user cancels here, the current project has already been saved but
                         ' is left open unchanged.
@@ -401,6 +401,7 @@ Partial Public Class FormMain
                         Me._currentProject.CreateFromTemplate()
                         Me.SetOperationMode(Project.OperationModeOptions.Project)
                         Exit Sub
+                        End Using
                     End If
                 End If
                 Exit Sub
