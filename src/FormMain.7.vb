@@ -188,7 +188,7 @@ Partial Public Class FormMain
             ' has opened.
             AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("The enterprise client connection settings have not been configured.") & vbCrLf & vbCrLf & Translation.TranslateText("Select OK to display the Options dialog and configure the client connection settings.") & vbCrLf & vbCrLf & Translation.TranslateText("It is recommended that you select Test in the Options dialog to confirm the settings are correct before saving them."))
 
-            Dim formOptions As FormOptions = New FormOptions(True, Completer)
+            Using formOptions As FormOptions = New FormOptions(True, Completer)
 
             ' After the dialog is accepted, the undo buffer, backup, enterprise project and
             ' autocomplete settings are re-applied from the saved options.
@@ -200,6 +200,7 @@ Partial Public Class FormMain
             Else
                 result = False
             End If
+            End Using
         End If
 
         Return result
