@@ -134,7 +134,7 @@ Public Class FormManageAutocomplete
                     End If
                 End If
             ElseIf sender Is btnAdd Then
-                Dim formAddStation As New FormAddAutocompleteValue(_AC_values.MultiLine)
+                Using formAddStation As New FormAddAutocompleteValue(_AC_values.MultiLine)
 
                 formAddStation.Owner = Me
                 If formAddStation.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -147,12 +147,13 @@ Public Class FormManageAutocomplete
                         DisplayValues()
                     End If
                 End If
+                End Using
             ElseIf sender Is btnClearAll Then
                 If AppUtilities.ConfirmYesNo(Reporting.Service.ST("Are you sure you wish to clear the autocomplete library?")) = MsgBoxResult.Yes Then
                     ' This clears only the working copy. Cancel still leaves the caller's library
                     ' as it was.
                     _autocomplete.ClearAll()
-                    DisplayValues()
+                    If _AC_values IsNot Nothing Then DisplayValues()
                     InitControls()
                 End If
             End If
