@@ -72,6 +72,7 @@ Public Class FormMessagingSetupWizard
                 ' Going back also requires the current page to report complete.
                 If obj.IsComplete() Then
                     If Me.currentStep = WizardStep.ValidationStep Then
+                        Me.emailValidated = False
                         If Me.workingSettings.General.ProviderType = GeneralProviderSettings.ProviderTypeOptions.Exchange Then
                             Me.currentStep = WizardStep.ExchangeStep
                         Else
@@ -126,7 +127,12 @@ Public Class FormMessagingSetupWizard
         ' page. If the step is unchanged, the page and its entries are kept.
         If t <> Me.currentStep Then
             ' Each visit builds a new page control loaded from workingSettings.
+            Dim oldPages(Me.pnlPanel.Controls.Count - 1) As System.Windows.Forms.Control
+            Me.pnlPanel.Controls.CopyTo(oldPages, 0)
             Me.pnlPanel.Controls.Clear()
+            For Each oldPage As System.Windows.Forms.Control In oldPages
+                oldPage.Dispose()
+            Next
             If Me.currentStep = WizardStep.TypeSelection Then
                 Dim ui As New ControlMessagingSetupType
                 ui.Dock = System.Windows.Forms.DockStyle.Fill
