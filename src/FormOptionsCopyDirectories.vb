@@ -64,7 +64,7 @@ Public Class FormOptionsCopyDirectories
                 End If
             Else
                 ' Get the directory
-                Dim browser As New System.Windows.Forms.FolderBrowserDialog()
+                Using browser As New System.Windows.Forms.FolderBrowserDialog()
                 browser.ShowNewFolderButton = True
                 ' With an empty box the browser opens at its own default folder.
                 If txtSource.Text <> "" Then
@@ -75,6 +75,7 @@ Public Class FormOptionsCopyDirectories
                     ' Set the source text
                     txtSource.Text = browser.SelectedPath
                 End If
+                End Using
             End If
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
