@@ -419,7 +419,12 @@ Public Class FormReport
             ' The extension is added after combining, so ReportInfo.Name must not already end in
             ' ".haz-repx".
             path = path & ".haz-repx"
-            .CopyFile(path, tempFile, True)
+            Try
+                .CopyFile(path, tempFile, True)
+            Catch
+                .DeleteFile(tempFile)
+                Throw
+            End Try
             ' m_TempFile is assigned only after the copy succeeds; the reports are then opened
             ' from this copy, never from the file at info.Path.
             m_TempFile = tempFile
