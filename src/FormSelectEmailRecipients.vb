@@ -126,19 +126,19 @@ Public Class FormSelectEmailRecipients
                     Dim personName As String
                     Dim persons As List(Of Data.Person)
 
-                    ' With nothing selected, every recipient's address contains the empty string,
-                    ' so Delete removes the first recipient by first name.
+                    ' With nothing selected, no recipient is removed.
                     personName = textBox.SelectedText.ToLower
+                    If personName = "" Then Exit Sub
                     If textBox Is Me.txtTo Then
-                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower.Contains(personName) And Me.ToPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
-                        ' Only the first match by first name is removed, even if the selected text
-                        ' appears in several addresses.
+                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower = personName And Me.ToPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
+                        ' Only the first match by first name is removed, even if several recipients
+                        ' share the selected address.
                         RemoveRecipient(textBox, Me.ToPersonIds, persons)
                     ElseIf textBox Is Me.txtCc Then
-                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower.Contains(personName) And Me.CcPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
+                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower = personName And Me.CcPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
                         RemoveRecipient(textBox, Me.CcPersonIds, persons)
                     ElseIf textBox Is Me.txtBcc Then
-                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower.Contains(personName) And Me.BccPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
+                        persons = (From c In (From c2 As Data.Person In Me.hazop.Persons Where c2.EMail.ToLower = personName And Me.BccPersonIds.Contains(c2.ID)) Order By c.FirstName).ToList
                         RemoveRecipient(textBox, Me.BccPersonIds, persons)
                     End If
                 End If
