@@ -35,9 +35,9 @@ Partial Public Class FormSelectTemplateData
         Next
 
         If hazop_0.Setup.SetupDeviations.UseParameterGuideWords = True Then
-            chkDeviations.Text = Translation.TranslateText("Deviations")
-        Else
             chkDeviations.Text = Translation.TranslateText("Parameters & guide words")
+        Else
+            chkDeviations.Text = Translation.TranslateText("Deviations")
         End If
     End Sub
 
