@@ -73,7 +73,7 @@ Public Class FormSelectValues
                 tipTooltip.Show(e.ErrorText, ctlValueGrid, e.Location)
                 Return
             End If
-            tipTooltip.Hide(Me)
+            tipTooltip.Hide(ctlValueGrid)
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
         End Try
