@@ -116,6 +116,7 @@ Public Class FormUpdateStudyRiskRankingValues
         For i As Integer = 0 To Me.inputValueIds.Count - 1
             Dim guidEx As Hazop.Data.GuidEx = Me.inputValueIds(i)
             If Not guidEx.ID = Guid.Empty Then
+                Me.ctlValues.Rows(i).ErrorText = String.Empty
             Else
                 Me.ctlValues.Rows(i).ErrorText = Translation.TranslateText("You must select an input value.")
                 flag = False
