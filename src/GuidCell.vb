@@ -63,9 +63,15 @@ Public Class GuidCell
             If Me.DataGridView.Rows(rowIndex).Cells(Me.ColumnIndex).Value Is Nothing Then
                 Return ""
             End If
-            ' The column must be a GuidColumn with ProjectCollection set. Any failure shows
-            ' the exception dialog and displays blank.
+            ' The column must be a GuidColumn. An unset ProjectCollection or a Guid with no
+            ' matching item displays blank; any other failure shows the exception dialog.
             Dim objectBaseCollection As ObjectBaseCollection = CType(Me.DataGridView.Columns(Me.ColumnIndex), GuidColumn).ProjectCollection
+            If objectBaseCollection Is Nothing Then
+                Return ""
+            End If
+            If objectBaseCollection.FindByID(CType(Me.DataGridView.Rows(rowIndex).Cells(Me.ColumnIndex).Value, Guid)) Is Nothing Then
+                Return ""
+            End If
             Return objectBaseCollection.FindByID(CType(Me.DataGridView.Rows(rowIndex).Cells(Me.ColumnIndex).Value, Guid)).Name
 
         Catch ex As Exception
