@@ -161,9 +161,11 @@ Public Class ExcelSourceData : Inherits SourceData
     ''' </summary>
     Public Overrides Function RecordCount(ByVal TableName As String) As Integer
         Dim Application As New Excel.Application
+        Dim Workbook As Excel.Workbook = Nothing
+        Dim Worksheet As Excel.Worksheet = Nothing
         Try
-            Dim Workbook = Application.Workbooks.Open(Filename)
-            Dim Worksheet As Excel.Worksheet = GetWorksheet(Application, TableName)
+            Workbook = Application.Workbooks.Open(Filename)
+            Worksheet = GetWorksheet(Application, TableName)
             If Worksheet IsNot Nothing Then
                 Dim RowIterator As Integer = 1
                 If FirstRowAsColumnNames Then
@@ -180,8 +182,8 @@ Public Class ExcelSourceData : Inherits SourceData
                     If IsBlankRow(Worksheet, UBound, Table.Columns.Count) Then
                         If UBound <= RowIterator Then Return RowIterator - 1
                         LBound = UBound
-                        ' CInt rounds half to even, so (2 + 5) / 2 = 3.5 becomes 4.
-                        UBound = CInt((RowIterator + UBound) / 2)
+                        ' Integer division rounds down, so (2 + 5) \ 2 gives 3.
+                        UBound = (RowIterator + UBound) \ 2
                     Else
                         RowIterator = UBound
                         UBound = LBound
@@ -193,6 +195,12 @@ Public Class ExcelSourceData : Inherits SourceData
                 Throw New ApplicationException(Translation.TranslateText("The following worksheet cannot be found") & ": " & TableName & ".")
             End If
         Finally
+            If Worksheet IsNot Nothing Then
+                ReleaseObject(Worksheet)
+            End If
+            If Workbook IsNot Nothing Then
+                ReleaseObject(Workbook)
+            End If
             ReleaseObject(Application)
         End Try
     End Function
