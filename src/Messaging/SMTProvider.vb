@@ -47,13 +47,15 @@ Namespace Messaging
 
             ' There is atleast one error from here 
             ' Record the details of the error
-            If sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateChainErrors Then
+            If (sslPolicyErrors And System.Net.Security.SslPolicyErrors.RemoteCertificateChainErrors) <> SslPolicyErrors.None Then
                 For Each myChainStatus As X509ChainStatus In chain.ChainStatus
                     _certificateErrors &= myChainStatus.StatusInformation
                 Next
-            ElseIf sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateNameMismatch Then
+            End If
+            If (sslPolicyErrors And System.Net.Security.SslPolicyErrors.RemoteCertificateNameMismatch) <> SslPolicyErrors.None Then
                 _certificateErrors &= Translation.TranslateText("Remote certificate name mismatch.") & vbCrLf
-            ElseIf sslPolicyErrors = System.Net.Security.SslPolicyErrors.RemoteCertificateNotAvailable Then
+            End If
+            If (sslPolicyErrors And System.Net.Security.SslPolicyErrors.RemoteCertificateNotAvailable) <> SslPolicyErrors.None Then
                 _certificateErrors &= Translation.TranslateText("Remote certificate not available.") & vbCrLf
             End If
 
@@ -157,6 +159,8 @@ Namespace Messaging
 
                 client.Send(message)
             Finally
+                message.Dispose()
+                client.Dispose()
                 For i = 0 To memoryStreams.GetUpperBound(0)
                     ' An entry is still Nothing if an exception stopped the loop before that
                     ' attachment was created.
