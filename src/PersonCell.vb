@@ -191,9 +191,9 @@ Public Class PersonCell
 
             Dim item As String
 
-            If Me.RowIndex > -1 Then
+            If rowIndex > -1 Then
 
-                item = Object_To_FormattedValue(Me.Value)
+                item = Object_To_FormattedValue(Me.GetValue(rowIndex))
 
             Else
 
@@ -209,8 +209,9 @@ Public Class PersonCell
 
             If constraintSize.Width = 0 And constraintSize.Height = 0 Then
 
-                ' rect is never set on this path, so a call with no constraint gets a 0 x 0 size.
-                Return New Size(rect.Width, rect.Height)
+                ' Nothing is fixed, so the width is measured first and the height for that width.
+                rect = New Rectangle(0, 0, AppUtilities.MeasureStringWidth(graphics, item, cellStyle) - 1, 21)
+                Return New Size(rect.Width + 1, AppUtilities.MeasureStringHeight(graphics, rect, item, cellStyle))
 
             ElseIf constraintSize.Width = 0 Then
 
