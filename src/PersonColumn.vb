@@ -41,7 +41,7 @@ Public Class PersonColumn
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
 
             ' Ensure that the cell used for the template is a PersonCell.
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(PersonCell)) Then
+            If value IsNot Nothing AndAlso Not GetType(PersonCell).IsAssignableFrom(value.[GetType]()) Then
 
                 Throw New InvalidCastException("Must be a PersonCell")
 
