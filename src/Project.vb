@@ -396,10 +396,11 @@ Public Class Project
 
 			Catch ex As InvalidOperationException
 				AppUtilities.ShowMessage(ex.Message)
+				Return False
 
 			End Try
 
-			' Also reached after an InvalidOperationException has been shown.
+			' Reached only when the local operations save completed.
 			Data.Modified = False
 
 		End If
