@@ -258,7 +258,7 @@ Friend Class ReportColumnInfo
             End If
 
             If (.DeviationDetails.Visible = True) And (.DeviationDetails.DisplayIndex = displayIndex) Then
-                tempColumn = New ReportColumnInfo("Deviation Details", Calbezo.Hazop.Translation.TranslateText("Deviation Details"), New Calbezo.Hazop.Data.StudyColumn(.DeviationDetails), New Calbezo.Hazop.ControlStudyGrid.ColumnTag(Calbezo.Hazop.ControlStudyGrid.ColumnTag.ColumnKind.Collection, Nothing, Nothing, .Causes))
+                tempColumn = New ReportColumnInfo("Deviation Details", Calbezo.Hazop.Translation.TranslateText("Deviation Details"), New Calbezo.Hazop.Data.StudyColumn(.DeviationDetails), New Calbezo.Hazop.ControlStudyGrid.ColumnTag(Calbezo.Hazop.ControlStudyGrid.ColumnTag.ColumnKind.Collection, Nothing, Nothing, .DeviationDetails))
                 If tempColumn IsNot Nothing Then
                     Return tempColumn
                 End If
