@@ -381,7 +381,7 @@ Public Class ReportLists
 
                             ri.Name = reportName
                             ri.Path = folderList.Path
-                            ri.Title = reportName.Substring(0, reportName.IndexOf(".haz-repx"))
+                            ri.Title = reportName.Substring(0, reportName.IndexOf(".haz-repx", StringComparison.OrdinalIgnoreCase))
                             ri.Parent = folderList
 
                             folderList.Reports.Add(ri)
