@@ -72,6 +72,19 @@ Public Class RiskRankingInputFieldValueCell
 
     End Sub
 
+    Public Overrides Sub DetachEditingControl()
+
+        If Me.DataGridView IsNot Nothing Then
+            Dim ctl As ControlRiskRankingInputFieldValueEditor = TryCast(Me.DataGridView.EditingControl, ControlRiskRankingInputFieldValueEditor)
+            If ctl IsNot Nothing Then
+                RemoveHandler ctl.DropdownClosed, AddressOf Editor_DropdownClosed
+            End If
+        End If
+
+        MyBase.DetachEditingControl()
+
+    End Sub
+
     ''' <summary>
     ''' Paints straight onto the grid window in the default selection colour, over the visible part
     ''' of the cell. This drawing is not kept, and the next grid paint replaces it. The check skips
@@ -134,9 +147,9 @@ Public Class RiskRankingInputFieldValueCell
 
         Dim item As String
 
-        If Me.RowIndex > -1 Then
+        If rowIndex > -1 Then
 
-            item = Object_To_FormattedValue(Me.Value)
+            item = Object_To_FormattedValue(Me.GetValue(rowIndex))
 
         Else
 
