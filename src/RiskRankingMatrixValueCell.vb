@@ -19,8 +19,8 @@ Public Class RiskRankingMatrixValueCell
     End Sub
 
     ''' <summary>
-    ''' The editor lists the output field values. The current matrix value is found by converting
-    ''' Me.Value straight to a Guid, so it must hold a Guid here. Any failure is reported through
+    ''' The editor lists the output field values. The current matrix value is found from Me.Value
+    ''' when it holds a Guid; otherwise the editor's value is not set. Any failure is reported through
     ''' the exception dialog.
     ''' </summary>
     Public Overrides Sub InitializeEditingControl(ByVal rowIndex As Integer, ByVal initialFormattedValue As Object, ByVal dataGridViewCellStyle As System.Windows.Forms.DataGridViewCellStyle)
@@ -45,7 +45,9 @@ Public Class RiskRankingMatrixValueCell
             ctl.Initialise(col.OutputFieldValues)
 
 
-            ctl.Value = CType(col.MatrixValues.FindByID(CType(Me.Value, Guid)), RiskRankingMatrixValue)
+            If TypeOf Me.Value Is Guid Then
+                ctl.Value = CType(col.MatrixValues.FindByID(CType(Me.Value, Guid)), RiskRankingMatrixValue)
+            End If
 
             ' The editor uses the plain control colour, not the output colour that the cell
             ' paints.
@@ -141,9 +143,9 @@ Public Class RiskRankingMatrixValueCell
 
         Dim item As String
 
-        If Me.RowIndex > -1 Then
+        If rowIndex > -1 Then
 
-            item = Object_To_FormattedValue(Me.Value)
+            item = Object_To_FormattedValue(Me.GetValue(rowIndex))
 
         Else
 
