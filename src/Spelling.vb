@@ -72,6 +72,8 @@ Public Class Spelling
 
         m_SessionHandle = SpellInterop.SSCE_OpenSession()
 
+        Try
+
         Dim path As String
         Dim ret As Short
 
@@ -125,6 +127,10 @@ Public Class Spelling
         If ret < 0 Then
             Throw New InvalidOperationException("SSCE_SetUserLexFiles: " & ret.ToString)
         End If
+        Catch
+            SpellInterop.SSCE_CloseSession(m_SessionHandle)
+            Throw
+        End Try
     End Sub
 
 #End Region
