@@ -191,6 +191,7 @@ Public Class TextBoxEx
             m_AutoCompleteListBox.Select()
             m_AutoCompleteListBox.Focus()
         End If
+        MyBase.OnKeyUp(keyEventArgs)
     End Sub
 
     Protected Overrides Sub OnLostFocus(ByVal eventArgs As EventArgs)
@@ -249,7 +250,8 @@ Public Class TextBoxEx
                 m_AutoCompleteForm.Hide()
                 If Not m_Form Is Nothing Then
                     ' Tab applies the entry and then moves on to the next tab stop on the form.
-                    getNextControl.Focus()
+                    Dim nextControl As Control = getNextControl()
+                    If nextControl IsNot Nothing Then nextControl.Focus()
                 End If
             End If
         Catch ex As Exception
@@ -343,7 +345,8 @@ Public Class TextBoxEx
         Dim c As Control
 
         c = m_Form.GetNextControl(Me, True)
-        Do Until c.TabStop = True
+        If c Is Nothing Then c = m_Form.GetNextControl(Nothing, True)
+        Do Until c Is Nothing OrElse c.TabStop = True
             c = m_Form.GetNextControl(c, True)
         Loop
 
@@ -354,6 +357,9 @@ Public Class TextBoxEx
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             ' Dispose the auto complete form if the TextBox is disposing
+            If m_Form IsNot Nothing Then
+                RemoveHandler m_Form.Move, AddressOf form_Move
+            End If
             m_AutoCompleteForm.Dispose()
         End If
         MyBase.Dispose(disposing)
