@@ -62,7 +62,7 @@ Partial Class ControlMessagingActions
         Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
         Me.TableLayoutPanel4.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
-        Me.TableLayoutPanel4.Controls.Add(Me.lnkNext, 0, 0)
+        Me.TableLayoutPanel4.Controls.Add(Me.lnkNext, 1, 0)
         Me.TableLayoutPanel4.Controls.Add(Me.lnkPrevious, 0, 0)
         Me.TableLayoutPanel4.Dock = System.Windows.Forms.DockStyle.Fill
         Me.TableLayoutPanel4.Location = New System.Drawing.Point(4, 31)
