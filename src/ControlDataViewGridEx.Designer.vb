@@ -2,6 +2,16 @@ Partial Class ControlDataViewGridEx
 
 #Region " Windows Form Designer generated code "
 
+	Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+		Try
+			If disposing AndAlso components IsNot Nothing Then
+				components.Dispose()
+			End If
+		Finally
+			MyBase.Dispose(disposing)
+		End Try
+	End Sub
+
 	'Required by the Windows Form Designer
 	Private components As System.ComponentModel.IContainer
 
