@@ -117,16 +117,17 @@ Public Class ControlSession
 
                 ' The same selection form serves companies and people; only the display mode
                 ' differs.
-                Dim frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectCompany, HazopData, Nothing)
+                Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectCompany, HazopData, Nothing)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ' A location is a company, so choosing one adds no participant.
                     LocationIDTextBox.Tag = frm.ID
                     AppUtilities.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
                 End If
+                End Using
 
             ElseIf sender Is Me.btnSelectChairman Then
 
-                Dim frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
+                Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     ChairmanIDTextBox.Tag = frm.ID
                     AppUtilities.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
@@ -140,10 +141,11 @@ Public Class ControlSession
                     SaveData()
                     RaiseEvent UpdateParticipants(Me, New EventArgs)
                 End If
+                End Using
 
             Else
 
-                Dim frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
+                Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
                     SecretaryIDTextBox.Tag = frm.ID
                     AppUtilities.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
@@ -153,6 +155,7 @@ Public Class ControlSession
                     SaveData()
                     RaiseEvent UpdateParticipants(Me, New EventArgs)
                 End If
+                End Using
 
             End If
 

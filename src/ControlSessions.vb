@@ -165,7 +165,7 @@ Public Class ControlSessions
         Try
             Dim session As Session = CType(CType(Me.tvwTree.SelectedNode.Tag, NodeItem).ObjectData, Session)
 
-            Dim formSelectCompany As New FormSelectCompany(ControlCompanies.DisplayMode.SelectParticipant, Me.HazopData, session.ID)
+            Using formSelectCompany As New FormSelectCompany(ControlCompanies.DisplayMode.SelectParticipant, Me.HazopData, session.ID)
             If formSelectCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
 
                 ' Get the participants in the session at the moment.
@@ -215,6 +215,7 @@ Public Class ControlSessions
                 Me.AddSessionParticipants(Me.tvwTree.SelectedNode, session.ID)
 
             End If
+            End Using
 
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
