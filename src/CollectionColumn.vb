@@ -68,7 +68,7 @@ Public Class CollectionColumn
         End Get
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
             If Not value Is Nothing AndAlso _
-               Not value.GetType.IsAssignableFrom(GetType(CollectionCell)) Then Throw New InvalidCastException("Must be a Collection Cell")
+               Not GetType(CollectionCell).IsAssignableFrom(value.GetType) Then Throw New InvalidCastException("Must be a Collection Cell")
             MyBase.CellTemplate = value
         End Set
     End Property

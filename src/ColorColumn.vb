@@ -11,10 +11,10 @@ Public Class ColorColumn
             Return MyBase.CellTemplate
         End Get
         Set(value As DataGridViewCell)
-            ' Nothing is accepted. Any other template passes only if its type is assignable
-            ' from ColorCell, or InvalidCastException is thrown.
+            ' Nothing is accepted. Any other template passes only if it is a ColorCell or derives
+            ' from it, or InvalidCastException is thrown.
             If (Not (value Is Nothing)) AndAlso Not _
-       value.GetType().IsAssignableFrom(GetType(ColorCell)) Then
+       GetType(ColorCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a Color Cell")
             End If
             MyBase.CellTemplate = value

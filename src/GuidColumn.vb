@@ -17,10 +17,10 @@ Public Class GuidColumn
             Return MyBase.CellTemplate
         End Get
         Set(value As DataGridViewCell)
-            ' Nothing is accepted. Any other template passes only if its type is assignable
-            ' from GuidCell.
+            ' Nothing is accepted. Any other template passes only if it is a GuidCell or derives
+            ' from it.
             If (Not (value Is Nothing)) AndAlso Not _
-       value.GetType().IsAssignableFrom(GetType(GuidCell)) Then
+       GetType(GuidCell).IsAssignableFrom(value.GetType()) Then
                 Throw New InvalidCastException("Must be a Guid Cell")
             End If
             MyBase.CellTemplate = value

@@ -30,7 +30,7 @@ Public Class RiskRankingInputFieldValueColumn
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
 
             ' Ensure that the cell used for the template is a RiskRankingInputFieldValueCell
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(RiskRankingInputFieldValueCell)) Then
+            If value IsNot Nothing AndAlso Not GetType(RiskRankingInputFieldValueCell).IsAssignableFrom(value.[GetType]()) Then
 
                 Throw New InvalidCastException("Must be a Risk Ranking Input Field Value Cell")
 

@@ -24,7 +24,7 @@ Public Class RiskRankingMatrixValueColumn
         Set(ByVal value As System.Windows.Forms.DataGridViewCell)
 
             ' Ensure that the cell used for the template is a RiskRankingMatrixValueCell
-            If value IsNot Nothing AndAlso Not value.[GetType]().IsAssignableFrom(GetType(RiskRankingMatrixValueCell)) Then
+            If value IsNot Nothing AndAlso Not GetType(RiskRankingMatrixValueCell).IsAssignableFrom(value.[GetType]()) Then
 
                 Throw New InvalidCastException("Must be a Risk Ranking Matrix Value Cell")
 
