@@ -183,7 +183,7 @@ Partial Class ControlActions
         Me.lnkAddTask.Size = New System.Drawing.Size(53, 13)
         Me.lnkAddTask.TabIndex = 1
         Me.lnkAddTask.TabStop = True
-        Me.lnkAddTask.Text = "&Add Task"
+        Me.lnkAddTask.Text = "Add &Task"
         Me.lnkAddTask.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lnkSpelling

@@ -174,7 +174,7 @@ Partial Class ControlLibraryParameters
         Me.lnkAddGuideWord.Size = New System.Drawing.Size(86, 13)
         Me.lnkAddGuideWord.TabIndex = 0
         Me.lnkAddGuideWord.TabStop = True
-        Me.lnkAddGuideWord.Text = "&Add Guide Word"
+        Me.lnkAddGuideWord.Text = "Add &Guide Word"
         Me.lnkAddGuideWord.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'TableLayoutPanel2

@@ -183,7 +183,7 @@ Partial Class ControlNodes
         Me.lnkAddChildNode.Size = New System.Drawing.Size(81, 13)
         Me.lnkAddChildNode.TabIndex = 1
         Me.lnkAddChildNode.TabStop = True
-        Me.lnkAddChildNode.Text = "&Add Child Node"
+        Me.lnkAddChildNode.Text = "Add &Child Node"
         Me.lnkAddChildNode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lnkSpelling

@@ -199,7 +199,7 @@ Partial Class ControlParameters
         Me.lnkAddGuideWord.Size = New System.Drawing.Size(86, 13)
         Me.lnkAddGuideWord.TabIndex = 1
         Me.lnkAddGuideWord.TabStop = True
-        Me.lnkAddGuideWord.Text = "&Add Guide Word"
+        Me.lnkAddGuideWord.Text = "Add &Guide Word"
         Me.lnkAddGuideWord.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lnkSpelling

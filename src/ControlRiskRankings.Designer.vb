@@ -158,7 +158,7 @@ Partial Class ControlRiskRankings
         Me.lnkAddEmptyRiskRanking.Size = New System.Drawing.Size(156, 13)
         Me.lnkAddEmptyRiskRanking.TabIndex = 1
         Me.lnkAddEmptyRiskRanking.TabStop = True
-        Me.lnkAddEmptyRiskRanking.Text = "&Add Empty Risk Ranking Matrix"
+        Me.lnkAddEmptyRiskRanking.Text = "Add &Empty Risk Ranking Matrix"
         Me.lnkAddEmptyRiskRanking.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'lnkHelp
