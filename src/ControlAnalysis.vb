@@ -179,6 +179,7 @@ Partial Public Class ControlAnalysis
             ' unsaved edits.
             e.Cancel = Not Me.SaveData()
         Catch exception As System.Exception
+            e.Cancel = True
             AppUtilities.ShowExceptionDialog(exception)
         End Try
     End Sub
