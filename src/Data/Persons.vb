@@ -458,8 +458,8 @@ Public Class Persons
         ' Count is already one less after the removal. If no later person shares the company, the
         ' person goes to the end of the whole list.
         Dim TargetIndex As Integer = Count
-        For i As Integer = SourceIndex + 1 To Count - 1
-            If Person.CompanyID = Me(i).CompanyID Then TargetIndex = i : Exit For
+        For i As Integer = SourceIndex To Count - 1
+            If Person.CompanyID = Me(i).CompanyID Then TargetIndex = i + 1 : Exit For
         Next
         InnerList.Insert(TargetIndex, Item)
         Return GetSubset(Person.CompanyID).IndexOf(Person)
