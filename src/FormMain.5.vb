@@ -198,7 +198,7 @@ Partial Public Class FormMain
         Me.IsDirty = True
         Try
             If sender Is mnuHazopToolsOptions Then
-                Dim optionsForm As FormOptions = New FormOptions(False, Completer)
+                Using optionsForm As FormOptions = New FormOptions(False, Completer)
                 ' Any result other than Cancel re-applies every option group, because the dialog
                 ' does not report which ones changed.
                 If (optionsForm.ShowDialog <> DialogResult.Cancel) Then
@@ -208,6 +208,7 @@ Partial Public Class FormMain
                     Me.ApplyAutoCompleteSettings()
                     Me.Refresh()
                 End If
+                End Using
 
             ElseIf sender Is mnuHazopToolsResetOptions Then
                 Dim result As MsgBoxResult = AppUtilities.ConfirmYesNoOwned(Me, Translation.TranslateText("This will reset all your user settings to their default values. Do you wish to continue?"))
