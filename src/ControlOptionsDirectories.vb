@@ -135,7 +135,7 @@ Public Class ControlOptionsDirectories
                 txtBox = Me.txtEnterpriseReports
             End If
 
-            Dim dlg As New FolderBrowserDialog
+            Using dlg As New FolderBrowserDialog
             ' Lets the user create a folder here, since folders must already exist when saving.
             dlg.ShowNewFolderButton = True
             If folder <> "" Then dlg.SelectedPath = folder
@@ -144,6 +144,7 @@ Public Class ControlOptionsDirectories
                 folder = dlg.SelectedPath
                 txtBox.Text = dlg.SelectedPath
             End If
+            End Using
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)
         End Try
