@@ -130,7 +130,11 @@ Public Class DataTests
     <Fact>
     Public Sub NodesAndCausesAreNumbered()
         Dim h = BuildStudy()
-        h.Nodes.Add(New Node("Node B", h.Setup.SetupCustomNode))
+        Dim nodeB As New Node("Node B", h.Setup.SetupCustomNode)
+        h.Nodes.Add(nodeB)
+        Assert.Equal({1, 2}, h.Nodes.Cast(Of Node).Select(Function(n) n.Number).ToArray)
+        h.Nodes.Add(New Node("Node C", h.Setup.SetupCustomNode))
+        h.Nodes.Remove(nodeB)
         Assert.Equal({1, 2}, h.Nodes.Cast(Of Node).Select(Function(n) n.Number).ToArray)
         Dim record = CType(h.StudyRecords(0), StudyRecord)
         Dim second As New Cause("Valve shut", h.Setup.SetupCustomCause) : h.Causes.Add(second)

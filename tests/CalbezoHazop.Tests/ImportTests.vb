@@ -49,9 +49,10 @@ Public Class ImportTests
     <Fact>
     Public Sub TextImportReplaceAndAppendAddsRowsAndReportsBadRow()
         Dim Hazop = NewHazop()
-        Dim Source = CsvSource("Name,Address1" & vbLf & "Acme,1 Road" & vbLf & ",Nowhere" & vbLf)
+        Dim Source = CsvSource("Name,Address1,Post Code" & vbLf & "Acme,1 Road,AB1 2CD" & vbLf & ",Nowhere," & vbLf)
         Dim Status = RunImport(Hazop, Source, Path.GetFileName(Source.Filename), ImportControl.ImportMode.ReplaceAndAppend)
         Assert.Equal("Acme/1 Road", Names(Hazop))
+        Assert.Equal("AB1 2CD", CType(Hazop.Companies(0), Data.Company).PostCode)
         Assert.Contains("Row number 2:", Status)
         Assert.Contains("Import completed with errors.", Status)
     End Sub
@@ -110,6 +111,13 @@ Public Class ImportTests
         Dim Status = RunImport(Hazop, New ExcelSourceData With {.Filename = File}, "Firms", ImportControl.ImportMode.ReplaceAndAppend)
         Assert.Equal("Acme/1 Road,Beta/7", Names(Hazop))
         Assert.Contains("Import completed with no errors.", Status)
+        File = TempFile(".xlsx")
+        WriteXlsx(File, "Firms", {New String() {"Acme", "1 Road"}})
+        Dim Headless As New ExcelSourceData With {.Filename = File, .FirstRowAsColumnNames = False}
+        Assert.True(Headless.GetSchema())
+        Dim Count = Task.Run(Function() Headless.RecordCount("Firms"))
+        Assert.True(Count.Wait(TimeSpan.FromSeconds(30)))
+        Assert.Equal(1, Count.Result)
     End Sub
 
     ''' <summary>An Access file here is a SQLite file holding the tables.</summary>

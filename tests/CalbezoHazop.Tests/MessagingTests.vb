@@ -278,7 +278,10 @@ Public Class MessagingTests
             OnUiThread(
                 Sub()
                     Dim messaging As ControlMessaging = OpenMessaging(sink, "olive@example.org")
+                    AppUserSettings.InstanceSettings.MessagingSettings.EMailMessage.RequestReadReceipt = True
                     Dim delivery As ControlMessagingActionsDelivery = ActionDelivery(messaging)
+                    Assert.True(delivery.chkRequestAReadReceipt.Checked)
+                    Assert.False(delivery.chkRequestADeliveryReceipt.Checked)
                     Dim hazop = CType(GetField(delivery, "m_HazopData"), Data.Hazop)
                     CType(GetField(delivery, "m_ActionNotificationControl"), NotificationSettings).CcRecipientIds.Add(hazop.Persons(1).ID)
                     delivery.rdbText.Checked = True
