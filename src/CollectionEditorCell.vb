@@ -137,28 +137,28 @@ Public Class CollectionEditorCell
                     Dim dd As New DeviationDetail(sName)
                     Dim dds As DeviationDetails = CType(projectcollection, DeviationDetails)
                     dds.Add(dd)
-                    dds.ParentHazop._undo.method_1(Translation.TranslateText("Add deviation detail"))
+                    dds.ParentHazop._undo.AddStep(Translation.TranslateText("Add deviation detail"))
                     Return New GuidEx(dd.ID)
                 End If
                 If TypeOf projectcollection Is Causes Then
                     Dim c As New Cause(sName)
                     Dim cs As Causes = CType(projectcollection, Causes)
                     cs.Add(c)
-                    cs.ParentHazop._undo.method_1(Translation.TranslateText("Add cause"))
+                    cs.ParentHazop._undo.AddStep(Translation.TranslateText("Add cause"))
                     Return New GuidEx(c.ID)
                 End If
                 If TypeOf projectcollection Is Consequences Then
                     Dim c As New Consequence(sName)
                     Dim cs As Consequences = CType(projectcollection, Consequences)
                     cs.Add(c)
-                    cs.ParentHazop._undo.method_1(Translation.TranslateText("Add consequence"))
+                    cs.ParentHazop._undo.AddStep(Translation.TranslateText("Add consequence"))
                     Return New GuidEx(c.ID)
                 End If
                 If TypeOf projectcollection Is Safeguards Then
                     Dim s As New Safeguard(sName)
                     Dim ss As Safeguards = CType(projectcollection, Safeguards)
                     ss.Add(s)
-                    ss.ParentHazop._undo.method_1(Translation.TranslateText("Add safeguard"))
+                    ss.ParentHazop._undo.AddStep(Translation.TranslateText("Add safeguard"))
                     Return New GuidEx(s.ID)
                 End If
                 If TypeOf projectcollection Is Actions Then
@@ -175,7 +175,7 @@ Public Class CollectionEditorCell
                         ac.Add(a)
                         ' The column event fires before the undo state is saved.
                         CType(Me.DataGridView.Columns(Me.ColumnIndex), CollectionEditorColumn).RaiseCollectionItemAdded(a)
-                        ac.ParentHazop._undo.method_1(Translation.TranslateText("Add action"))
+                        ac.ParentHazop._undo.AddStep(Translation.TranslateText("Add action"))
                         Return New GuidEx(a.ID)
                     Else
                         ' Every action with that ID is renamed. No undo state is saved for a

@@ -218,7 +218,7 @@ Public Class ControlActions
                     ' Add to collection
                     Call Me.HazopData.Actions.Add(objAction)
                     ' The undo step is taken after the action is added to the collection.
-                    Me.HazopData._undo.method_1(Translation.TranslateText("Add action"))
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Add action"))
 
                     ' Create node
                     Me.tvwTree.SelectedNode = Nothing
@@ -248,7 +248,7 @@ Public Class ControlActions
                     ' The task belongs to its action only through ActionID.
                     objTask.ActionID = objActionParent.ID
                     Call Me.HazopData.Tasks.Add(objTask)
-                    Me.HazopData._undo.method_1(Translation.TranslateText("Add task"))
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Add task"))
 
                     Me.tvwTree.SelectedNode = Nothing
                     objTaskNode = Me.CreateNode(Me.tvwTree, objNodeParent, objTask, objTask.Label, NodeItem.NodeType.Task, -1, True)
@@ -308,7 +308,7 @@ Public Class ControlActions
                     objAction = CType(objNodeItem.ObjectData, Data.Action)
                     ' Each delete records its own undo step after the collection changes.
                     Me.HazopData.Actions.Remove(objAction)
-                    Me.HazopData._undo.method_1(Translation.TranslateText("Delete action"))
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Delete action"))
                     ' The node is removed after the data, so the renumbering below never meets the
                     ' removed action. Otherwise IndexOf would return -1 and the node would read
                     ' "0: name".
@@ -326,7 +326,7 @@ Public Class ControlActions
                 Case NodeItem.NodeType.Task
                     objTask = CType(objNodeItem.ObjectData, Data.Task)
                     Me.HazopData.Tasks.Remove(objTask)
-                    Me.HazopData._undo.method_1(Translation.TranslateText("Delete task"))
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Delete task"))
                     Me.tvwTree.SelectedNode.Remove()
                     If Me.tvwTree.SelectedNode Is Nothing Then Call Me.SetControlAction(Nothing)
 
@@ -381,7 +381,7 @@ Public Class ControlActions
                 Next
 
                 ' The whole library import is recorded as one undo step.
-                Me.HazopData._undo.method_1(Translation.TranslateText("Add library actions"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Add library actions"))
 
                 If strAddMessage <> "" Then
                     Me.HazopData._formMain.UpdateStatusText = strAddMessage

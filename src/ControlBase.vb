@@ -223,7 +223,7 @@ Public Class ControlBase
     Public Overridable Sub UpdateUndo()
 
         ' The text passed is UndoLabel, which is empty unless a derived class overrides it.
-        HazopData._undo.method_1(UndoLabel)
+        HazopData._undo.AddStep(UndoLabel)
 
     End Sub
 
@@ -653,7 +653,7 @@ Public Class ControlBase
                         Modified = True
 
                         ' Only modify undo if update occurs
-                        HazopData._undo.method_1(Clipboard.UndoCutAndPasteLabel)
+                        HazopData._undo.AddStep(Clipboard.UndoCutAndPasteLabel)
 
                     Else
                         ' False - Not cut & past, cut & delete required
@@ -667,7 +667,7 @@ Public Class ControlBase
                         ' The real implentation of the copy paste when a cut
                         ' comes in off the clipboard is via cut and paste where possible
                         ' and cut and delete with paste when not possible.
-                        HazopData._undo.method_1(Clipboard.UndoCutLabel)
+                        HazopData._undo.AddStep(Clipboard.UndoCutLabel)
 
                     End If
 
@@ -677,7 +677,7 @@ Public Class ControlBase
 
                     Clipboard.CopyFromClipboard(AddressOf ExtractDataFromClipboard)
 
-                    HazopData._undo.method_1(Clipboard.UndoPasteLabel)
+                    HazopData._undo.AddStep(Clipboard.UndoPasteLabel)
 
                 End If
 

@@ -292,7 +292,7 @@ Public Class ControlCollections
                     Next
 
                     'Undo
-                    HazopData._undo.method_1(Translation.TranslateText("Add library DeviationDetails"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add library DeviationDetails"))
 
                 Case ControlCollections.CollectionMode.Cause
                     For Each Cause As Data.Cause In e.Objects
@@ -308,7 +308,7 @@ Public Class ControlCollections
                     Next
 
                     'Undo
-                    HazopData._undo.method_1(Translation.TranslateText("Add library causes"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add library causes"))
 
                 Case ControlCollections.CollectionMode.Consequence
                     For Each Consequence As Data.Consequence In e.Objects
@@ -324,7 +324,7 @@ Public Class ControlCollections
                     Next
 
                     'Undo
-                    HazopData._undo.method_1(Translation.TranslateText("Add library consequences"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add library consequences"))
 
                 Case ControlCollections.CollectionMode.Safeguard
                     For Each Safeguard As Data.Safeguard In e.Objects
@@ -340,7 +340,7 @@ Public Class ControlCollections
                     Next
 
                     'Undo
-                    HazopData._undo.method_1(Translation.TranslateText("Add library safeguards"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add library safeguards"))
             End Select
 
             ' The status text changes only when at least one library item was skipped as a
@@ -530,21 +530,21 @@ Public Class ControlCollections
                 Case ControlCollections.CollectionMode.Cause
                     Dim NewCause As Cause = HazopData.Causes.Unique
                     HazopData.Causes.Add(NewCause)
-                    HazopData._undo.method_1(Translation.TranslateText("Add cause"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add cause"))
                     NewObject = NewCause
                     NewNodeType = NodeItem.NodeType.Cause
 
                 Case ControlCollections.CollectionMode.Consequence
                     Dim NewConsequence As Consequence = HazopData.Consequences.Unique
                     HazopData.Consequences.Add(NewConsequence)
-                    HazopData._undo.method_1(Translation.TranslateText("Add consequence"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add consequence"))
                     NewObject = NewConsequence
                     NewNodeType = NodeItem.NodeType.Consequence
 
                 Case ControlCollections.CollectionMode.Safeguard
                     Dim NewSafeguard As Data.Safeguard = HazopData.Safeguards.Unique
                     HazopData.Safeguards.Add(NewSafeguard)
-                    HazopData._undo.method_1(Translation.TranslateText("Add safeguard"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add safeguard"))
                     NewObject = NewSafeguard
                     NewNodeType = NodeItem.NodeType.Safeguard
 
@@ -552,7 +552,7 @@ Public Class ControlCollections
                 Case ControlCollections.CollectionMode.DeviationDetail
                     Dim DeviationDetail As DeviationDetail = HazopData.DeviationDetails.Unique
                     HazopData.DeviationDetails.Add(DeviationDetail)
-                    HazopData._undo.method_1(Translation.TranslateText("Add deviation detail"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add deviation detail"))
                     NewObject = DeviationDetail
                     NewNodeType = NodeItem.NodeType.DeviationDetail
             End Select
@@ -590,28 +590,28 @@ Public Class ControlCollections
                 Dim DeviationDetail As DeviationDetail = CType(Item.ObjectData, DeviationDetail)
                 HazopData.DeviationDetails.Remove(DeviationDetail)
 
-                HazopData._undo.method_1(Translation.TranslateText("Delete deviation detail"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete deviation detail"))
                 tvwTree.SelectedNode.Remove()
 
             ElseIf Item.NodeKind = NodeItem.NodeType.Cause Then
                 Dim Cause As Cause = CType(Item.ObjectData, Cause)
                 HazopData.Causes.Remove(Cause)
 
-                HazopData._undo.method_1(Translation.TranslateText("Delete cause"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete cause"))
                 tvwTree.SelectedNode.Remove()
 
             ElseIf Item.NodeKind = NodeItem.NodeType.Consequence Then
                 Dim Consequence As Consequence = CType(Item.ObjectData, Consequence)
                 HazopData.Consequences.Remove(Consequence)
 
-                HazopData._undo.method_1(Translation.TranslateText("Delete consequence"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete consequence"))
                 tvwTree.SelectedNode.Remove()
 
             ElseIf Item.NodeKind = NodeItem.NodeType.Safeguard Then
                 Dim Safeguard As Safeguard = CType(Item.ObjectData, Safeguard)
                 HazopData.Safeguards.Remove(Safeguard)
 
-                HazopData._undo.method_1(Translation.TranslateText("Delete safeguard"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete safeguard"))
                 tvwTree.SelectedNode.Remove()
             End If
 

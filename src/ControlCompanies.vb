@@ -393,7 +393,7 @@ Public Class ControlCompanies
                         HazopData.Persons.Delete(objCompany.ID)
                         ' Removing the personnel and removing the company are recorded as two
                         ' separate undo steps.
-                        HazopData._undo.method_1(Translation.TranslateText("Delete personnel"))
+                        HazopData._undo.AddStep(Translation.TranslateText("Delete personnel"))
 
                         ' Keeps the tree in step with the personnel just deleted from the data.
                         tvwTree.SelectedNode.Nodes.Clear()
@@ -403,7 +403,7 @@ Public Class ControlCompanies
                 End If
 
                 HazopData.Companies.Remove(objCompany)
-                HazopData._undo.method_1(Translation.TranslateText("Delete company"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete company"))
                 tvwTree.SelectedNode.Remove()
 
                 ' After the removal the tree may select another node. If none remains, the detail
@@ -413,7 +413,7 @@ Public Class ControlCompanies
             ElseIf objNodeItem.NodeKind = NodeItem.NodeType.Person Then
                 Dim objPerson As Person = CType(objNodeItem.ObjectData, Person)
                 HazopData.Persons.Remove(objPerson)
-                HazopData._undo.method_1(Translation.TranslateText("Delete person"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete person"))
                 tvwTree.SelectedNode.Remove()
                 If tvwTree.SelectedNode Is Nothing Then DisplayPanel(Nothing)
             End If
@@ -449,7 +449,7 @@ Public Class ControlCompanies
                 If Mode = NodeItem.NodeType.Company Then
                     Dim objCompany As Company = HazopData.Companies.Unique()
                     HazopData.Companies.Add(objCompany)
-                    HazopData._undo.method_1(Translation.TranslateText("Add company"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add company"))
 
                     ' The selection is cleared before the new node is selected. AfterSelect then
                     ' loads the new node's panel while AddMode is still True.
@@ -471,7 +471,7 @@ Public Class ControlCompanies
 
                     Dim objPerson As Person = HazopData.Persons.Unique(objCompany.ID)
                     HazopData.Persons.Add(objPerson)
-                    HazopData._undo.method_1(Translation.TranslateText("Add person"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add person"))
 
                     tvwTree.SelectedNode = Nothing
 

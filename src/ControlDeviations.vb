@@ -356,7 +356,7 @@ Public Partial Class ControlDeviations
 
                 ' One undo entry covers the whole batch and is recorded even when every selected
                 ' deviation was skipped.
-                Me.HazopData._undo.method_1(Translation.TranslateText("Add library deviations"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Add library deviations"))
 
                 If copiedDeviationsMessage <> "" Then
                     Me.HazopData._formMain.UpdateStatusText = copiedDeviationsMessage
@@ -407,7 +407,7 @@ Public Partial Class ControlDeviations
 
                 Me.HazopData.Deviations.Add(newDeviation)
 
-                Me.HazopData._undo.method_1(Translation.TranslateText("Add deviation"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Add deviation"))
 
                 'Deselect current selection and then select tree
                 Me.tvwTree.SelectedNode = Nothing
@@ -449,7 +449,7 @@ Public Partial Class ControlDeviations
                 ' The deviation is removed from the data and the undo is recorded before the tree
                 ' node goes, so the undo reflects the data after the delete.
                 Me.HazopData.Deviations.Remove(deviation)
-                Me.HazopData._undo.method_1(Translation.TranslateText("Delete deviation"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Delete deviation"))
                 Me.tvwTree.SelectedNode.Remove()
 
                 ' When no node is left selected, such as after removing the last one, no selection

@@ -273,7 +273,7 @@ Public Class ControlDrawings
 
             ' One undo entry covers the whole batch, and it is recorded even when every drawing
             ' was skipped.
-            HazopData._undo.method_1(Translation.TranslateText("Add library drawings"))
+            HazopData._undo.AddStep(Translation.TranslateText("Add library drawings"))
 
             If StatusText <> "" Then
                 Me.HazopData._formMain.UpdateStatusText = StatusText
@@ -309,7 +309,7 @@ Public Class ControlDrawings
 
             Dim Drawing As Data.Drawing = Me.HazopData.Drawings.Unique()
             Me.HazopData.Drawings.Add(Drawing)
-            HazopData._undo.method_1(Translation.TranslateText("Add drawing"))
+            HazopData._undo.AddStep(Translation.TranslateText("Add drawing"))
             Me.tvwTree.SelectedNode = Nothing
             Me.tvwTree.SelectedNode = CreateNode(Me.tvwTree, Nothing, Drawing, Drawing.Name, Hazop.NodeItem.NodeType.Drawing, -1, True)
 
@@ -367,7 +367,7 @@ Public Class ControlDrawings
             ' The data is changed and its undo entry recorded before the tree node is removed.
             Me.HazopData.Drawings.Remove(Node)
 
-            HazopData._undo.method_1(Translation.TranslateText("Delete drawing"))
+            HazopData._undo.AddStep(Translation.TranslateText("Delete drawing"))
 
             Me.tvwTree.SelectedNode.Remove()
             ' After the removal the tree may select a neighbouring node on its own. Only when

@@ -311,7 +311,7 @@ Public Class ControlNodes
                     End If
                 Next
 
-                HazopData._undo.method_1(Translation.TranslateText("Add library nodes"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add library nodes"))
 
                 If errorMessage <> "" Then
                     HazopData._formMain.UpdateStatusText = errorMessage
@@ -384,7 +384,7 @@ Public Class ControlNodes
 
                 HazopData.Nodes.Add(newNode)
 
-                HazopData._undo.method_1(Translation.TranslateText("Add node"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add node"))
 
                 tvwTree.SelectedNode = Nothing
 
@@ -501,7 +501,7 @@ Public Class ControlNodes
 
                 HazopData.Nodes.Remove(node)
 
-                HazopData._undo.method_1(Translation.TranslateText("Delete node"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete node"))
 
                 tvwTree.SelectedNode.Remove()
                 If tvwTree.SelectedNode Is Nothing Then AppUtilities.ClearSplitPanel2(splSplit) : SetMenu()

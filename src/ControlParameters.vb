@@ -364,7 +364,7 @@ Partial Public Class ControlParameters
                     End If
                 Next
                 'Record the parameter additions.
-                HazopData._undo.method_1(Translation.TranslateText("Add library parameters"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add library parameters"))
 
                 'Prep the parameter nodes.
                 Me.treeNodeParameters.Expand()
@@ -383,7 +383,7 @@ Partial Public Class ControlParameters
                     End If
                 Next
                 'Record the guide word additions.
-                HazopData._undo.method_1(Translation.TranslateText("Add library guide words"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add library guide words"))
                 ' The new parameter nodes from the library have no guide word children yet;
                 ' UpdateParameterObjects below adds them.
                 Me.treeNodeGuideWords.Expand()
@@ -443,7 +443,7 @@ Partial Public Class ControlParameters
                 HazopData.Parameters.Add(parameter)
 
                 'Record the parameter addition.
-                HazopData._undo.method_1(Translation.TranslateText("Add parameter"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add parameter"))
 
                 ' Second create a new tree node for it.
                 Me.tvwTree.SelectedNode = Nothing
@@ -464,7 +464,7 @@ Partial Public Class ControlParameters
                 HazopData.GuideWords.Add(guideWord)
 
                 'Record the guidewords addition.
-                HazopData._undo.method_1(Translation.TranslateText("Add guide word"))
+                HazopData._undo.AddStep(Translation.TranslateText("Add guide word"))
 
                 Me.tvwTree.SelectedNode = Nothing
                 Me.tvwTree.SelectedNode = MyBase.CreateNode(Me.tvwTree, treeNodeGuideWords, guideWord, guideWord.Name, NodeItem.NodeType.GuideWord, -1, True)
@@ -498,7 +498,7 @@ Partial Public Class ControlParameters
                 HazopData.Parameters.Remove(parameter)
 
                 'Record the parameter deletion.
-                HazopData._undo.method_1(Translation.TranslateText("Delete parameter"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete parameter"))
 
                 'Delete from the tree.
                 Me.tvwTree.SelectedNode.Remove()
@@ -509,7 +509,7 @@ Partial Public Class ControlParameters
                 HazopData.GuideWords.Remove(guideWord)
 
                 'Record the guidewords deletion.
-                HazopData._undo.method_1(Translation.TranslateText("Delete guide word"))
+                HazopData._undo.AddStep(Translation.TranslateText("Delete guide word"))
 
                 'Update the tree.
                 Me.tvwTree.SelectedNode.Remove()

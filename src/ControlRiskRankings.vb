@@ -315,7 +315,7 @@ Public Class ControlRiskRankings
                     RiskRanking = HazopData.RiskRankings.Unique()
                     HazopData.RiskRankings.Add(RiskRanking)
                     ' The undo entry is recorded after the ranking has been added.
-                    HazopData._undo.method_1(Translation.TranslateText("Add risk ranking"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add risk ranking"))
                 ElseIf Mode = NodeItem.NodeType.RiskRankingPredefined Then
                     Using FormSelectPredefinedRiskRanking As New FormSelectPredefinedRiskRanking
 
@@ -325,7 +325,7 @@ Public Class ControlRiskRankings
 
                     RiskRanking = RiskRanking.CreatePredefinedType(FormSelectPredefinedRiskRanking.PredefinedType, HazopData)
                     End Using
-                    HazopData._undo.method_1(Translation.TranslateText("Add pre-defined risk ranking"))
+                    HazopData._undo.AddStep(Translation.TranslateText("Add pre-defined risk ranking"))
                 End If
 
                 ' Clearing the selection first means the later assignment always raises the select
@@ -369,7 +369,7 @@ Public Class ControlRiskRankings
             HazopData.RiskRankings.Remove(RiskRanking)
             ' The undo entry is recorded after the ranking has been removed from the data and
             ' before the node is removed.
-            HazopData._undo.method_1(Translation.TranslateText("Delete risk ranking"))
+            HazopData._undo.AddStep(Translation.TranslateText("Delete risk ranking"))
             tvwTree.SelectedNode.Remove()
 
             ' If no node is left, the handler is called directly with no selection, which clears

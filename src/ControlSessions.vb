@@ -210,7 +210,7 @@ Public Class ControlSessions
                 Next
                 ' A single undo entry covers all removals and additions, and it is recorded even
                 ' when nothing changed.
-                Me.HazopData._undo.method_1(Translation.TranslateText("Select session participants"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Select session participants"))
 
                 Me.AddSessionParticipants(Me.tvwTree.SelectedNode, session.ID)
 
@@ -317,7 +317,7 @@ Public Class ControlSessions
                     ' Add the session.
                     Me.HazopData.Sessions.Add(session)
                     ' Add this to the undo/redo store.
-                    Me.HazopData._undo.method_1(Translation.TranslateText("Add session"))
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Add session"))
                     ' Cause the treeview to select the new node.
                     Me.tvwTree.SelectedNode = Nothing
                     ' Add the new session to the treeview.
@@ -379,7 +379,7 @@ Public Class ControlSessions
                 ' Delete the selected object.
                 Me.HazopData.Sessions.Remove(session)
                 ' Add this to the undo/redo store.
-                Me.HazopData._undo.method_1(Translation.TranslateText("Delete session"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Delete session"))
                 ' Delete the current node.
                 Me.tvwTree.SelectedNode.Remove()
                 ' When removal leaves nothing selected, no select event refreshes the detail
@@ -398,7 +398,7 @@ Public Class ControlSessions
                 ' Delete the person.
                 Me.HazopData.SessionParticipants.Delete(sessionParticipant.SessionID, sessionParticipant.PersonID)
                 ' Add this to the undo/redo store.
-                Me.HazopData._undo.method_1(Translation.TranslateText("Delete session participant"))
+                Me.HazopData._undo.AddStep(Translation.TranslateText("Delete session participant"))
                 ' Delete the current node.
                 Me.tvwTree.SelectedNode.Remove()
                 If Me.tvwTree.SelectedNode Is Nothing Then Me.tvwTree_Select(Nothing)

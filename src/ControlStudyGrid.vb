@@ -357,7 +357,7 @@ Partial Public Class ControlStudyGrid
                 AutoResizeColumns()
                 UpdateMenu()
                 If Not mblnSuppressUndo Then
-                    _hazopData._undo.method_1(Translation.TranslateText("Autofit columns"))
+                    _hazopData._undo.AddStep(Translation.TranslateText("Autofit columns"))
                     _hazopData.Modified = True
                 End If
             Catch ex As Exception
@@ -374,7 +374,7 @@ Partial Public Class ControlStudyGrid
                 mblnIgnoreColumnWidthChanged = True
                 AutoResizeRows()
                 UpdateMenu()
-                If Not mblnSuppressUndo Then _hazopData._undo.method_1(Translation.TranslateText("Autofit rows"))
+                If Not mblnSuppressUndo Then _hazopData._undo.AddStep(Translation.TranslateText("Autofit rows"))
             Catch ex As Exception
                 Throw ex
             Finally
@@ -392,7 +392,7 @@ Partial Public Class ControlStudyGrid
                 If SaveData() Then
                     _hazopData.Setup.SetupStudyGrid.ResetDisplayIndices()
                     LoadData(_hazopData, SessionID, NodeID, ParameterID, GuideWordID, DeviationID, ReadOnlyMode, Me.mblnUseParameterGuideWords, Me.mSubsetMode, mSubsetID)
-                    If Not mblnSuppressUndo Then _hazopData._undo.method_1(Translation.TranslateText("Reset column layout"))
+                    If Not mblnSuppressUndo Then _hazopData._undo.AddStep(Translation.TranslateText("Reset column layout"))
                 End If
             Finally
                 System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -432,7 +432,7 @@ Partial Public Class ControlStudyGrid
 
             UpdateMenu()
 
-            _hazopData._undo.method_1(Translation.TranslateText("Study record up"))
+            _hazopData._undo.AddStep(Translation.TranslateText("Study record up"))
             Me.Refresh()
 
             OnUpdateEditMenus(New EventArgs)
@@ -454,7 +454,7 @@ Partial Public Class ControlStudyGrid
 
             UpdateMenu()
 
-            _hazopData._undo.method_1(Translation.TranslateText("Study record down"))
+            _hazopData._undo.AddStep(Translation.TranslateText("Study record down"))
             Me.Refresh()
 
             OnUpdateEditMenus(New EventArgs)
@@ -498,7 +498,7 @@ Partial Public Class ControlStudyGrid
 
         If mblnColumnMoved Then
             UpdateMenu()
-            _hazopData._undo.method_1(Translation.TranslateText("Column position"))
+            _hazopData._undo.AddStep(Translation.TranslateText("Column position"))
         End If
 
         mblnColumnMoved = False
@@ -554,7 +554,7 @@ Partial Public Class ControlStudyGrid
             ' adds an undo entry. Mono also pushes heights while LoadData adds the rows.
             If Not mblnIgnoreColumnWidthChanged AndAlso Not mblnInitialising Then
                 UpdateMenu()
-                _hazopData._undo.method_1(Translation.TranslateText("Resize row height"))
+                _hazopData._undo.AddStep(Translation.TranslateText("Resize row height"))
             End If
         End If
 
@@ -639,12 +639,12 @@ Partial Public Class ControlStudyGrid
                     If mimStudyRecordBeforeEdit <> New StudyRecordEx(mStudyRecords.Item(e.RowIndex), _hazopData) Then
                         ' changes to the existing record
                         UpdateMenu()
-                        _hazopData._undo.method_1(Translation.TranslateText("Edit study record"))
+                        _hazopData._undo.AddStep(Translation.TranslateText("Edit study record"))
                     End If
                 ElseIf mblnAddingRow Then
                     RaiseEvent StudyUpdated(Me, New StudyUpdatedEventArgs(False))
                     UpdateMenu()
-                    _hazopData._undo.method_1(Translation.TranslateText("Add study record"))
+                    _hazopData._undo.AddStep(Translation.TranslateText("Add study record"))
                 End If
             End If
             If e.Cancel Then mblnIsValidData = False
@@ -682,7 +682,7 @@ Partial Public Class ControlStudyGrid
             mStudyRecords.RemoveAt(rowIndex)
             _hazopData.StudyRecords.Remove(studyRecord)
             UpdateMenu()
-            _hazopData._undo.method_1(Translation.TranslateText("Delete study record"))
+            _hazopData._undo.AddStep(Translation.TranslateText("Delete study record"))
 
             RaiseEvent StudyUpdated(Me, New StudyUpdatedEventArgs(False))
             ' The base handler and the modified flag are reached only when the record was removed
@@ -720,7 +720,7 @@ Partial Public Class ControlStudyGrid
             End Try
 
             If Not mblnSuppressUndo Then
-                _hazopData._undo.method_1(Translation.TranslateText("Resize column width"))
+                _hazopData._undo.AddStep(Translation.TranslateText("Resize column width"))
                 _hazopData.Modified = True
             End If
         End If
@@ -2154,7 +2154,7 @@ Partial Public Class ControlStudyGrid
             spellChecker.Close()
         End Try
 
-        If modified = True Then _hazopData._undo.method_1(Translation.TranslateText("Spell check study records"))
+        If modified = True Then _hazopData._undo.AddStep(Translation.TranslateText("Spell check study records"))
     End Sub
 
     ' the number of fixed fields that are not shown as columns
@@ -2238,7 +2238,7 @@ Partial Public Class ControlStudyGrid
         mblnColumnLayoutModified = IgnoreColumnPositionChanged
 
         If mblnColumnLayoutModified Then
-            _hazopData._undo.method_1(Translation.TranslateText("Column position"))
+            _hazopData._undo.AddStep(Translation.TranslateText("Column position"))
             _hazopData.Modified = True
         End If
 

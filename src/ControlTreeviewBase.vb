@@ -928,9 +928,9 @@ Public Class ControlTreeviewBase
         ' The undo step is recorded after the collection has moved, with a label for the
         ' direction.
         If Up Then
-            Me.HazopData._undo.method_1(Translation.TranslateText("Move record up"))
+            Me.HazopData._undo.AddStep(Translation.TranslateText("Move record up"))
         Else
-            Me.HazopData._undo.method_1(Translation.TranslateText("Move record down"))
+            Me.HazopData._undo.AddStep(Translation.TranslateText("Move record down"))
         End If
 
         ' For example, a record third among its siblings moved up gets index 1 and is reinserted

@@ -38,7 +38,7 @@ Namespace Undo
         ''' <summary>
         ''' Records the study's present state as a new step, dropping any steps that could be redone.
         ''' </summary>
-        Public Sub method_1(ByVal label As String)
+        Public Sub AddStep(ByVal label As String)
             If _position < _items.Count - 1 Then _items.RemoveRange(_position + 1, _items.Count - _position - 1)
             _items.Add(New HazopSnapshot(_owner, label))
             Do While BufferSize >= 0 AndAlso _items.Count > BufferSize + 1

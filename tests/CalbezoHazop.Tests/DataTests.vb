@@ -98,7 +98,7 @@ Public Class DataTests
         Dim h = NewStudy()
         For Each name In {"A", "B", "C"}
             h.Nodes.Add(New Node(name, h.Setup.SetupCustomNode))
-            h._undo.method_1("Add " & name)
+            h._undo.AddStep("Add " & name)
         Next
         h._undo.Undo() : h._undo.Undo()
         Assert.Equal(1, h.Nodes.Count)
@@ -109,7 +109,7 @@ Public Class DataTests
         Assert.Equal("Add C", h._undo.Item(3).ToString)
         h._undo.RestorePosition(1)
         h.Nodes.Add(New Node("D", h.Setup.SetupCustomNode))
-        h._undo.method_1("Add D")
+        h._undo.AddStep("Add D")
         Assert.Equal(3, h._undo.Count)
         Assert.Equal(2, h._undo.Position)
     End Sub
@@ -120,7 +120,7 @@ Public Class DataTests
         h._undo.BufferSize = 2
         For Each name In {"A", "B", "C", "D"}
             h.Nodes.Add(New Node(name, h.Setup.SetupCustomNode))
-            h._undo.method_1("Add " & name)
+            h._undo.AddStep("Add " & name)
         Next
         Assert.Equal(3, h._undo.Count)
         h._undo.Undo() : h._undo.Undo() : h._undo.Undo()
