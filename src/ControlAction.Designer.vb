@@ -21,7 +21,7 @@ Partial Class ControlAction
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent_1()
+    Private Sub InitializeComponent()
         Dim NameLabel As System.Windows.Forms.Label
         Dim CommentsLabel As System.Windows.Forms.Label
         Dim PriorityLabel As System.Windows.Forms.Label

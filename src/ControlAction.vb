@@ -10,7 +10,7 @@ Partial Public Class ControlAction
 
     Public Sub New()
         ' This call is required by the Windows Form Designer.
-        InitializeComponent_1()
+        InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
         actionBindings = New DataBindings

@@ -6,8 +6,8 @@ Partial Class ControlCompanies
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         Try
-            If disposing AndAlso icontainer_2 IsNot Nothing Then
-                icontainer_2.Dispose()
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)
@@ -15,13 +15,13 @@ Partial Class ControlCompanies
     End Sub
 
     'Required by the Windows Form Designer
-    Private icontainer_2 As System.ComponentModel.IContainer
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent_2()
+    Private Sub InitializeComponent()
         Me.splSplit = New Calbezo.Reporting.SplitContainerEx()
         Me.tvwTree = New System.Windows.Forms.TreeView()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()

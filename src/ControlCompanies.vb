@@ -10,7 +10,7 @@ Public Class ControlCompanies
     ''' lnkRecordDown share one handler, which tells them apart by sender.
     ''' </summary>
     Public Sub New()
-        InitializeComponent_2()
+        InitializeComponent()
 
         Service.SetControlsLanguage(Controls, True)
         AddHandler lnkAddCompany.Click, AddressOf lnkAddCompany_click
@@ -29,7 +29,7 @@ Public Class ControlCompanies
         ' control is hosted there.
         BindAutocompleteMode(ctlAutocompleteMode, splSplit.Panel2)
 
-        ' Replaces the SplitterWidth of 9 set in InitializeComponent_2.
+        ' Replaces the SplitterWidth of 9 set in InitializeComponent.
         splSplit.SplitterWidth = CInt(AppUtilities.DefaultIndex)
     End Sub
 

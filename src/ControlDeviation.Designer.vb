@@ -22,7 +22,7 @@ Partial Class ControlDeviation
     'Do not modify it using the code editor.
     Friend WithEvents NameTextBox As Calbezo.Hazop.TextBoxEx
     Friend WithEvents NameLabel As System.Windows.Forms.Label
-    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent_1()
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.NameLabel = New System.Windows.Forms.Label
         Me.NameTextBox = New Calbezo.Hazop.TextBoxEx
         Me.SuspendLayout()

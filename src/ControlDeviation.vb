@@ -12,7 +12,7 @@ Partial Public Class ControlDeviation
         MyBase.New()
 
         'This call is required by the Windows Form Designer.
-        InitializeComponent_1()
+        InitializeComponent()
 
         'set data bindings
         mDataBindings = New DataBindings

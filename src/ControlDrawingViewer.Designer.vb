@@ -21,7 +21,7 @@ Partial Class ControlDrawingViewer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent_1()
+    Private Sub InitializeComponent()
         Me.lblNoPreview = New System.Windows.Forms.Label
         Me.pctPreviewStretch = New System.Windows.Forms.PictureBox
         Me.pctPreviewAuto = New System.Windows.Forms.PictureBox

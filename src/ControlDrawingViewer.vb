@@ -10,7 +10,7 @@ Public Class ControlDrawingViewer
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
-        InitializeComponent_1()
+        InitializeComponent()
         'Translate the control to the selected language
         Calbezo.Reporting.Service.SetControlsLanguage(Me.Controls, True)
         ' Add any initialization after the InitializeComponent() call.

@@ -42,7 +42,7 @@ Partial Class ControlLibraryParameters
     ' It can be modified using the Component Designer.
     ' Do not modify it using the code editor.
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponent_1()
+    Private Sub InitializeComponent()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.ctlLibraryTree = New Calbezo.Hazop.ControlLibraryTree()
         Me.TableLayoutPanel1 = New System.Windows.Forms.TableLayoutPanel()

@@ -13,7 +13,7 @@ Partial Public Class ControlLibraryParameters
     Public Sub New()
 
         ' This call is required by the Windows Form Designer.
-        InitializeComponent_1()
+        InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
         Service.SetControlsLanguage(Me.Controls, True)
