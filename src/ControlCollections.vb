@@ -857,7 +857,7 @@ Public Class ControlCollections
     ''' <summary>
     ''' Overload add click
     ''' </summary>
-    Protected Overrides Sub OnAddClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overrides Sub OnAddClick(ByVal e As EventArgs)
         ' Same dispatch as AddClick. The node type chosen here only reaches MyBase.Add, because
         ' Add creates items by CurrentMode.
         If CurrentMode = ControlCollections.CollectionMode.DeviationDetail Then
@@ -874,7 +874,7 @@ Public Class ControlCollections
     ''' <summary>
     ''' Overload the delete click event
     ''' </summary>
-    Protected Overrides Sub OnDeleteClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overrides Sub OnDeleteClick(ByVal e As EventArgs)
         ' The menu delete goes through the same path as the Delete link.
         Me.DeleteClick()
     End Sub

@@ -28,7 +28,7 @@ Public Class ControlMinimiser
 
     End Sub
 
-    Protected Overrides Sub OnControlAdded(ByVal controlEventArgs_0 As System.Windows.Forms.ControlEventArgs)
+    Protected Overrides Sub OnControlAdded(ByVal e As System.Windows.Forms.ControlEventArgs)
         ' Only one child is allowed besides the bar, so adding another throws.
         If (Me.Controls.Count = 3) Then
             Me.Controls.RemoveAt(2)
@@ -48,7 +48,7 @@ Public Class ControlMinimiser
             userControl.Dock = System.Windows.Forms.DockStyle.None
             AddHandler userControl.SizeChanged, AddressOf Me.userControl_SizeChanged
         End If
-        MyBase.OnControlAdded(controlEventArgs_0)
+        MyBase.OnControlAdded(e)
     End Sub
 
     ''' <summary>
@@ -181,7 +181,7 @@ Public Class ControlMinimiser
         End Set
     End Property
 
-    Protected Overrides Sub OnSizeChanged(ByVal eventArgs_0 As System.EventArgs)
+    Protected Overrides Sub OnSizeChanged(ByVal e As System.EventArgs)
 
         ' The child fills everything except the bar strip. For example, at 395x225 with an 8 pixel
         ' bar, the child is 395x217 and the bar sits at y=217.
@@ -216,7 +216,7 @@ Public Class ControlMinimiser
             End If
         End If
 
-        MyBase.OnSizeChanged(eventArgs_0)
+        MyBase.OnSizeChanged(e)
     End Sub
 
 

@@ -706,15 +706,15 @@ Partial Public Class ControlParameters
 
 #End Region
 
-    Protected Overrides Sub OnAddClick(ByVal eventArgs_0 As System.EventArgs)
+    Protected Overrides Sub OnAddClick(ByVal e As System.EventArgs)
         Me.Add(NodeItem.NodeType.Parameter)
     End Sub
 
-    Protected Overrides Sub OnAdd2Click(ByVal eventArgs_0 As System.EventArgs)
+    Protected Overrides Sub OnAdd2Click(ByVal e As System.EventArgs)
         Me.Add(NodeItem.NodeType.GuideWord)
     End Sub
 
-    Protected Overrides Sub OnDeleteClick(ByVal eventArgs_0 As System.EventArgs)
+    Protected Overrides Sub OnDeleteClick(ByVal e As System.EventArgs)
         Me.DeleteClick()
     End Sub
 

@@ -125,8 +125,8 @@ Friend Class ControlStudyCollectionEditor
     ''' <summary>
     ''' The base load runs first, then the child captions are set to the current language.
     ''' </summary>
-    Protected Overrides Sub OnLoad(ByVal eventArgs_0 As System.EventArgs)
-        MyBase.OnLoad(eventArgs_0)
+    Protected Overrides Sub OnLoad(ByVal e As System.EventArgs)
+        MyBase.OnLoad(e)
         Calbezo.Reporting.Service.SetControlsLanguage(Me.Controls, False)
     End Sub
 

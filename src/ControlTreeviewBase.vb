@@ -833,24 +833,24 @@ Public Class ControlTreeviewBase
         Return MyBase.ProcessCmdKey(message, keyData)
     End Function
 
-    Protected Overridable Sub OnAddClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnAddClick(ByVal e As EventArgs)
     End Sub
 
-    Protected Overridable Sub OnAdd2Click(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnAdd2Click(ByVal e As EventArgs)
     End Sub
 
-    Protected Overridable Sub OnCopyClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnCopyClick(ByVal e As EventArgs)
         CopyClick(Clipboard.CopyMode.Copy)
     End Sub
 
-    Protected Overridable Sub OnDeleteClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnDeleteClick(ByVal e As EventArgs)
     End Sub
 
-    Protected Overridable Sub OnPasteClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnPasteClick(ByVal e As EventArgs)
         PasteClick()
     End Sub
 
-    Protected Overridable Sub OnCutClick(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnCutClick(ByVal e As EventArgs)
         CopyClick(Clipboard.CopyMode.Cut)
     End Sub
 #End Region
@@ -860,7 +860,7 @@ Public Class ControlTreeviewBase
     ''' The separator is hidden only when both add items are hidden. The texts are set even for an
     ''' item that stays hidden.
     ''' </summary>
-    Protected Overridable Sub OnUpdateAddMenus(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnUpdateAddMenus(ByVal e As EventArgs)
         RaiseEvent UpdateAddMenus(Me, New EventArgs)
 
         'update add menu items
@@ -883,7 +883,7 @@ Public Class ControlTreeviewBase
     ''' Paste is not set here. Add and Add2 enablement comes from the edit state, while their
     ''' visibility is set in OnUpdateAddMenus.
     ''' </summary>
-    Protected Overridable Sub OnUpdateEditMenus(ByVal eventArgs_0 As EventArgs)
+    Protected Overridable Sub OnUpdateEditMenus(ByVal e As EventArgs)
         RaiseEvent UpdateEditMenus(Me, New EventArgs)
 
         'update menu items

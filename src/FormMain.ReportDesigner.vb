@@ -132,13 +132,13 @@ Partial Public Class FormMain
                 ' Set before the form is shown, so the designer opens maximized.
                 .WindowState = FormWindowState.Maximized
 
-                AddHandler _reportDesigner.UpdateWindowList, AddressOf formReportDesigner_0_UpdateWindowList
-                AddHandler _reportDesigner.SelectApplication, AddressOf formReportDesigner_0_SelectApplication
+                AddHandler _reportDesigner.UpdateWindowList, AddressOf _reportDesigner_UpdateWindowList
+                AddHandler _reportDesigner.SelectApplication, AddressOf _reportDesigner_SelectApplication
                 AddHandler _reportDesigner.FormClosed, AddressOf _reportDesigner_FormClosed
                 ' The designer, the print control and the export control all route WriteDatabase
                 ' and DynamicReport to the same handlers on this form.
-                AddHandler _reportDesigner.WriteDatabase, AddressOf Me.controlExport_0_WriteDatabase
-                AddHandler _reportDesigner.DynamicReport, AddressOf Me.controlExport_0_DynamicReport
+                AddHandler _reportDesigner.WriteDatabase, AddressOf Me.controlExport_WriteDatabase
+                AddHandler _reportDesigner.DynamicReport, AddressOf Me.controlExport_DynamicReport
             End With
         End If
         Return _reportDesigner
@@ -152,10 +152,10 @@ Partial Public Class FormMain
             Dim d As ReportDesignerDefinition = BuildReportDesignerDefinition()
 
             _printControl = New ControlPrint(d)
-            AddHandler _printControl.PrintUpdate, AddressOf Me.controlPrint_0_PrintUpdate
+            AddHandler _printControl.PrintUpdate, AddressOf Me._printControl_PrintUpdate
 
-            AddHandler _printControl.DynamicReport, AddressOf Me.controlExport_0_DynamicReport
-            AddHandler _printControl.WriteDatabase, AddressOf Me.controlExport_0_WriteDatabase
+            AddHandler _printControl.DynamicReport, AddressOf Me.controlExport_DynamicReport
+            AddHandler _printControl.WriteDatabase, AddressOf Me.controlExport_WriteDatabase
         End If
         Return _printControl
     End Function
@@ -170,8 +170,8 @@ Partial Public Class FormMain
 
             ExportControl = New ControlExport(d)
 
-            AddHandler ExportControl.DynamicReport, AddressOf Me.controlExport_0_DynamicReport
-            AddHandler ExportControl.WriteDatabase, AddressOf Me.controlExport_0_WriteDatabase
+            AddHandler ExportControl.DynamicReport, AddressOf Me.controlExport_DynamicReport
+            AddHandler ExportControl.WriteDatabase, AddressOf Me.controlExport_WriteDatabase
         End If
         Return ExportControl
     End Function

@@ -45,7 +45,7 @@ Partial Public Class FormMain
                     .ReadWrite = False
                     .NewReport = False
                     ' The report list type stored in Tag is read back in
-                    ' controlExport_0_DynamicReport to choose the column provider for the report.
+                    ' controlExport_DynamicReport to choose the column provider for the report.
                     definition.Tag = info.Parent.Type
                 End With
 
@@ -110,7 +110,7 @@ Partial Public Class FormMain
     End Sub
 
 
-    Private Sub controlPrint_0_PrintUpdate(ByVal sender As Object, ByVal e As Reporting.PrinterControllerStatus.PrintStatusEventArgs)
+    Private Sub _printControl_PrintUpdate(ByVal sender As Object, ByVal e As Reporting.PrinterControllerStatus.PrintStatusEventArgs)
 
     End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class FormMain
 
 #Region " Window Control "
 
-    Private Sub formReportDesigner_0_UpdateWindowList(ByVal sender As Object, ByVal e As Reporting.UpdateWindowListEventArgs)
+    Private Sub _reportDesigner_UpdateWindowList(ByVal sender As Object, ByVal e As Reporting.UpdateWindowListEventArgs)
 
         Try
             ' "Hazop+" is the label given to the main program entry in the window list.
@@ -261,7 +261,7 @@ Partial Public Class FormMain
         End Try
 
     End Sub
-    Private Sub formReportDesigner_0_SelectApplication(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub _reportDesigner_SelectApplication(ByVal sender As Object, ByVal e As System.EventArgs)
 
         Try
             ctlWinControl.SelectApplication()
@@ -282,7 +282,7 @@ Partial Public Class FormMain
 
 #Region " Database "
 
-    Private Sub controlExport_0_WriteDatabase(ByVal sender As Object, ByVal e As WriteDatabaseEventArgs)
+    Private Sub controlExport_WriteDatabase(ByVal sender As Object, ByVal e As WriteDatabaseEventArgs)
 
         Try
             If ActiveHazop Is Nothing Then
@@ -313,7 +313,7 @@ Partial Public Class FormMain
 
 #Region " Dynamic Report "
 
-    Private Sub controlExport_0_DynamicReport(ByVal sender As Object, ByVal e As Calbezo.Reporting.DynamicReportEventArgs)
+    Private Sub controlExport_DynamicReport(ByVal sender As Object, ByVal e As Calbezo.Reporting.DynamicReportEventArgs)
 
         Try
             Dim dynamicReportEventArgs As New DynamicReportEventArgs(e.ReportDesigner, e.ReportDefinition.OriginalName, e.Path)

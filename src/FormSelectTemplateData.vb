@@ -1,8 +1,8 @@
 Partial Public Class FormSelectTemplateData
-    Private hazop_0 As Data.Hazop
+    Private _data As Data.Hazop
     Public ReadOnly Property Data() As Data.Hazop
         Get
-            Return hazop_0
+            Return _data
         End Get
     End Property
 
@@ -12,7 +12,7 @@ Partial Public Class FormSelectTemplateData
     ''' </summary>
     Public Sub New(mainForm As FormMain, Filename As String)
         ' Load data from template
-        hazop_0 = Project.ReadData(mainForm, Filename)
+        _data = Project.ReadData(mainForm, Filename)
 
         ' This call is required by the Windows Form Designer.
         InitializeComponent()
@@ -34,7 +34,7 @@ Partial Public Class FormSelectTemplateData
             End If
         Next
 
-        If hazop_0.Setup.SetupDeviations.UseParameterGuideWords = True Then
+        If _data.Setup.SetupDeviations.UseParameterGuideWords = True Then
             chkDeviations.Text = Translation.TranslateText("Parameters & guide words")
         Else
             chkDeviations.Text = Translation.TranslateText("Deviations")
@@ -132,12 +132,12 @@ Partial Public Class FormSelectTemplateData
         End If
     End Sub
     ''' <summary>
-    ''' Prunes hazop_0 in place, and this cannot be undone. Unticked kinds are deleted and ticked
+    ''' Prunes _data in place, and this cannot be undone. Unticked kinds are deleted and ticked
     ''' ones are left as loaded. Data returns the pruned study afterwards.
     ''' </summary>
     Private Sub SetDataSelection()
         ' Delete the data to remove
-        Dim summary As Data.Summary = hazop_0.Summary
+        Dim summary As Data.Summary = _data.Summary
         Dim customFields As List(Of Data.CustomField)
         Dim i As Integer
         If chkSummary.Checked = False Then
@@ -145,7 +145,7 @@ Partial Public Class FormSelectTemplateData
             summary.CompanyID = Guid.Empty
             summary.Description = ""
             summary.HazopManagerID = Guid.Empty
-            customFields = hazop_0.Setup.SetupCustomSummary.GetCustomFields()
+            customFields = _data.Setup.SetupCustomSummary.GetCustomFields()
             ' Summary slots are numbered from 1 while custom fields are a 0-based list, so slot 1
             ' pairs with customFields(0). The list needs at least DefaultCount entries.
             For i = 1 To AppUtilities.DefaultCount
@@ -165,82 +165,82 @@ Partial Public Class FormSelectTemplateData
         summary = Nothing
 
         If chkRiskRanking.Checked = False Then
-            hazop_0.RiskRankingInputFieldValues.DeleteAll(True)
-            hazop_0.RiskRankingMatrixValues.DeleteAll(True)
-            hazop_0.RiskRankingOutputFieldValues.DeleteAll(True)
-            hazop_0.RiskRankings.DeleteAll(True)
+            _data.RiskRankingInputFieldValues.DeleteAll(True)
+            _data.RiskRankingMatrixValues.DeleteAll(True)
+            _data.RiskRankingOutputFieldValues.DeleteAll(True)
+            _data.RiskRankings.DeleteAll(True)
         End If
 
 
         If chkStudyRecords.Checked = False Then
             ' Child rows go before StudyRecords itself. Risk ranking values and session
             ' participants are likewise removed before the tables they belong to.
-            hazop_0.StudyRecordActions.DeleteAll(True)
-            hazop_0.StudyRecordCauses.DeleteAll(True)
-            hazop_0.StudyRecordConsequences.DeleteAll(True)
-            hazop_0.StudyRecordSafeguards.DeleteAll(True)
-            hazop_0.StudyRecords.DeleteAll(True)
+            _data.StudyRecordActions.DeleteAll(True)
+            _data.StudyRecordCauses.DeleteAll(True)
+            _data.StudyRecordConsequences.DeleteAll(True)
+            _data.StudyRecordSafeguards.DeleteAll(True)
+            _data.StudyRecords.DeleteAll(True)
         End If
 
         If chkSessionPersonnel.Checked = False Then
-            hazop_0.SessionParticipants.DeleteAll(True)
+            _data.SessionParticipants.DeleteAll(True)
         End If
 
         If chkSessions.Checked = False Then
-            hazop_0.Sessions.DeleteAll(True)
+            _data.Sessions.DeleteAll(True)
         End If
 
         ' Tasks and actions can be kept while persons are removed, so their responsible person is
         ' cleared first to leave no reference to a deleted person.
         If chkPersonnel.Checked = False Then
-            For Each task As Data.Task In hazop_0.Tasks
+            For Each task As Data.Task In _data.Tasks
                 task.ResponsiblePersonID = Guid.Empty
             Next
-            For Each action As Data.Action In hazop_0.Actions
+            For Each action As Data.Action In _data.Actions
                 action.ResponsiblePersonID = Guid.Empty
             Next
-            hazop_0.Persons.DeleteAll(True)
+            _data.Persons.DeleteAll(True)
         End If
 
         If chkCompanies.Checked = False Then
-            hazop_0.Companies.DeleteAll(True)
+            _data.Companies.DeleteAll(True)
         End If
 
         If chkNodes.Checked = False Then
-            hazop_0.Nodes.DeleteAll(True)
+            _data.Nodes.DeleteAll(True)
         End If
 
         If chkDrawings.Checked = False Then
-            hazop_0.Drawings.DeleteAll(True)
-            hazop_0.NodeDrawings.DeleteAll(True)
+            _data.Drawings.DeleteAll(True)
+            _data.NodeDrawings.DeleteAll(True)
         End If
 
         If chkDeviations.Checked = False Then
-            hazop_0.Deviations.DeleteAll(True)
-            hazop_0.GuideWords.DeleteAll(True)
-            hazop_0.Parameters.DeleteAll(True)
-            hazop_0.ParameterGuideWords.DeleteAll(True)
-            hazop_0.NodeParameters.DeleteAll(True)
+            _data.Deviations.DeleteAll(True)
+            _data.GuideWords.DeleteAll(True)
+            _data.Parameters.DeleteAll(True)
+            _data.ParameterGuideWords.DeleteAll(True)
+            _data.NodeParameters.DeleteAll(True)
         End If
 
         If chkTasks.Checked = False Then
-            hazop_0.Tasks.DeleteAll(True)
+            _data.Tasks.DeleteAll(True)
         End If
 
         If chkActions.Checked = False Then
-            hazop_0.Actions.DeleteAll(True)
+            _data.Actions.DeleteAll(True)
         End If
 
         If chkCauses.Checked = False Then
-            hazop_0.Causes.DeleteAll(True)
+            _data.Causes.DeleteAll(True)
         End If
 
         If chkConsequences.Checked = False Then
-            hazop_0.Consequences.DeleteAll(True)
+            _data.Consequences.DeleteAll(True)
         End If
 
         If chkSafeguards.Checked = False Then
-            hazop_0.Safeguards.DeleteAll(True)
+            _data.Safeguards.DeleteAll(True)
         End If
     End Sub
 
