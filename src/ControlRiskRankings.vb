@@ -258,13 +258,13 @@ Public Class ControlRiskRankings
                 Case NodeItem.NodeType.RiskRanking
                     ' AddMode is passed on so the ranking page knows it is showing a newly added
                     ' ranking.
-                    Dim ControlRiskRanking As ControlRiskRanking = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlRiskRanking", CType(0, Project.OperationModeOptions), False, False), ControlRiskRanking)
+                    Dim ControlRiskRanking As ControlRiskRanking = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlRiskRanking", Project.OperationModeOptions.Project, False, False), ControlRiskRanking)
                     ControlRiskRanking.AddMode = Me.AddMode
                     ControlRiskRanking.NodeName = Me.tvwTree.SelectedNode.Text
                     ControlRiskRanking.LoadData(Me.HazopData, NewNodeItem.ObjectData)
 
                 Case NodeItem.NodeType.RiskRankingMatrix
-                    Dim ControlRiskRankingMatrix As ControlRiskRankingMatrix = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlRiskRankingMatrix", CType(0, Project.OperationModeOptions), False, False), ControlRiskRankingMatrix)
+                    Dim ControlRiskRankingMatrix As ControlRiskRankingMatrix = CType(AppUtilities.ShowHostedControl(splSplit.Panel2.Controls, "Hazop.ControlRiskRankingMatrix", Project.OperationModeOptions.Project, False, False), ControlRiskRankingMatrix)
                     ControlRiskRankingMatrix.NodeName = Me.tvwTree.SelectedNode.Text
                     ControlRiskRankingMatrix.LoadData(Me.HazopData, NewNodeItem.ObjectData)
 

@@ -190,7 +190,7 @@ Public Class FormImport
     End Sub
 
     Private Sub DisplayControl()
-        Dim CurrentControl As ControlBase = DirectCast(AppUtilities.ShowHostedControl(Me.pnlMain.Controls, _ControlTypes(_ControlIndex), CType(0, Project.OperationModeOptions), False, False), ControlBase)
+        Dim CurrentControl As ControlBase = DirectCast(AppUtilities.ShowHostedControl(Me.pnlMain.Controls, _ControlTypes(_ControlIndex), Project.OperationModeOptions.Project, False, False), ControlBase)
         ' Handlers are attached before LoadPageData, so messages raised while the step loads still
         ' reach the status strip.
         AddHandler CurrentControl.Message, AddressOf Me.StatusUpdate

@@ -44,7 +44,7 @@ Public Class ImportOldVersions
     ''' </summary>
     Public Shared Function ImportVersion2(ByVal data As Data.Hazop, ByVal Filename As String, ByVal Errors As List(Of String)) As Data.Hazop
         Dim source As New Reporting.DataSource.Source()
-        source.Mode = CType(1, Reporting.DataSource.Source.ConnectionMode)
+        source.Mode = Reporting.DataSource.Source.ConnectionMode.AccessMDB
         source.Database = Filename
         ' Fresh flags, so headings of an earlier import in this session do not carry over.
         _actionHeadingFlags = New ActionHeadingFlags
