@@ -193,7 +193,6 @@ Partial Public Class ControlStudyCollection
         .Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
         .Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         .Columns(1).MinimumWidth = 100
-        ' Additions and changes for fix WI#4619
         .Columns(1).Width = 120
         .Columns(1).FillWeight = 100
 
@@ -205,7 +204,6 @@ Partial Public Class ControlStudyCollection
           .Columns(2).AutoSizeMode = DataGridViewAutoSizeColumnMode.AllCells
           .Columns(2).DefaultCellStyle.Format = AppUserSettings.InstanceSettings.DateFormatAsFormatString
 
-          ' Additions and changes for fix WI#4619
           .Columns(3).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
           .Columns(3).MinimumWidth = 80
           .Columns(3).Width = 120
@@ -219,7 +217,6 @@ Partial Public Class ControlStudyCollection
         ' Resize the first and second columns to make the interior grid look nicer
         '
         .AutoResizeColumn(0)
-        'Additions and changes for fix WI#4619
         If Me.Type = CollectionColumn.CollectionType.Actions Then
           .AutoResizeColumn(2)
           .AutoResizeColumn(4)
