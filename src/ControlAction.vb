@@ -90,12 +90,12 @@ Partial Public Class ControlAction
     Private Sub btnSelectPersonClick(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Using form As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
-            If form.ShowDialog() = DialogResult.OK Then
-                ' The person's ID is kept in Tag. The read-only text box only shows the name built
-                ' from that ID.
-                ResponsiblePersonIDTextBox.Tag = form.ID
-                AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
-            End If
+                If form.ShowDialog() = DialogResult.OK Then
+                    ' The person's ID is kept in Tag. The read-only text box only shows the name built
+                    ' from that ID.
+                    ResponsiblePersonIDTextBox.Tag = form.ID
+                    AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, Me.HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
+                End If
             End Using
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

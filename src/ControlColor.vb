@@ -21,11 +21,11 @@ Public Class ControlColor
     Private Sub btnColor_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             Using frm As New Calbezo.Reporting.FormSelectColor(Me.btnColor, Me.Color, True)
-            ' Cancelling the dialog keeps the old colour and reports no change.
-            If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Me.Color = frm.SelectedColor
-                Me.OnValueChanged(Me, New System.EventArgs)
-            End If
+                ' Cancelling the dialog keeps the old colour and reports no change.
+                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Me.Color = frm.SelectedColor
+                    Me.OnValueChanged(Me, New System.EventArgs)
+                End If
             End Using
 
         Catch ex As Exception

@@ -157,23 +157,23 @@ Public Class ControlDrawing
         Try
             If sender Is btnSelect Then
                 Using openFileDialog As New OpenFileDialog
-                With openFileDialog
-                    .Title = Translation.TranslateText("Select Image File")
-                    .Filter = "Adobe PDF Files (*.pdf)|*.pdf|Microsoft Word Files (*.doc)|*.doc|Vision Files (*.vsd)|*.vsd|AutoCAD Files (*.dwg)|*.dwg|Image Files (*.jpg,*.jpeg,*.bmp,*.gif,*.tiff,*.png)|*.jpg;*.jpeg;*.bmp;*.gif;*.tiff;*.png|Windows Metafiles (*.wmf,*.emf)|*.wmf;*.emf|All Files (*.*)|*.*"
-                    .FilterIndex = DefaultFilterIndex
-                    .CheckFileExists = True
-                    ' A cancelled dialog leaves the path, preview and buttons unchanged.
-                    If .ShowDialog = DialogResult.OK Then
-                        DrawingFileTextBox.Text = .FileName
-                        'remember selected filter
-                        DefaultFilterIndex = .FilterIndex
-                        'Load new preview
-                        LoadPictureBox()
-                        'Change button to view, not select
-                        GetDrawingButtonsStatus()
-                        Exit Sub
-                    End If
-                End With
+                    With openFileDialog
+                        .Title = Translation.TranslateText("Select Image File")
+                        .Filter = "Adobe PDF Files (*.pdf)|*.pdf|Microsoft Word Files (*.doc)|*.doc|Vision Files (*.vsd)|*.vsd|AutoCAD Files (*.dwg)|*.dwg|Image Files (*.jpg,*.jpeg,*.bmp,*.gif,*.tiff,*.png)|*.jpg;*.jpeg;*.bmp;*.gif;*.tiff;*.png|Windows Metafiles (*.wmf,*.emf)|*.wmf;*.emf|All Files (*.*)|*.*"
+                        .FilterIndex = DefaultFilterIndex
+                        .CheckFileExists = True
+                        ' A cancelled dialog leaves the path, preview and buttons unchanged.
+                        If .ShowDialog = DialogResult.OK Then
+                            DrawingFileTextBox.Text = .FileName
+                            'remember selected filter
+                            DefaultFilterIndex = .FilterIndex
+                            'Load new preview
+                            LoadPictureBox()
+                            'Change button to view, not select
+                            GetDrawingButtonsStatus()
+                            Exit Sub
+                        End If
+                    End With
                 End Using
             Else
                 ' Opens the file with its associated program. A missing file or missing
@@ -270,18 +270,18 @@ Public Class ControlDrawing
                 If AppUtilities.ConfirmYesNoOwned(Me, Translation.TranslateText("The specified drawing file does not exist. Do you wish to search for it?")) = MsgBoxResult.Yes Then
 
                     Using openFileDialog As New OpenFileDialog
-                    With openFileDialog
-                        .Title = Translation.TranslateText("Select Image File")
-                        ' Pre-filled with the stale path so the dialog starts from the old name.
-                        .FileName = DrawingFileTextBox.Text
-                        .Filter = "All Files (*.*)|*.*"
-                        .CheckFileExists = True
+                        With openFileDialog
+                            .Title = Translation.TranslateText("Select Image File")
+                            ' Pre-filled with the stale path so the dialog starts from the old name.
+                            .FileName = DrawingFileTextBox.Text
+                            .Filter = "All Files (*.*)|*.*"
+                            .CheckFileExists = True
 
-                        If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                            DrawingFileTextBox.Text = .FileName
-                            LoadPictureBox()
-                        End If
-                    End With
+                            If .ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                                DrawingFileTextBox.Text = .FileName
+                                LoadPictureBox()
+                            End If
+                        End With
                     End Using
                 End If
             End If

@@ -329,16 +329,16 @@ Public Class ControlGridCellFormat
             ElseIf (sender Is Me.btnForegroundColor) Then
                 ' Foreground Colour
                 Using d As New Reporting.FormSelectColor(Me.btnForegroundColor, Me.pctForegroundColor.Tag, True)
-                If (d.ShowDialog() = DialogResult.OK) Then
-                    Reporting.Service.SetPictureBoxColor(Me.pctForegroundColor, d.SelectedColor)
-                End If
+                    If (d.ShowDialog() = DialogResult.OK) Then
+                        Reporting.Service.SetPictureBoxColor(Me.pctForegroundColor, d.SelectedColor)
+                    End If
                 End Using
             ElseIf (sender Is Me.btnBackgroundColor) Then
                 ' Background Colour
                 Using d As New Reporting.FormSelectColor(Me.btnBackgroundColor, Me.pctBackgroundColor.Tag, True)
-                If (d.ShowDialog() = DialogResult.OK) Then
-                    Reporting.Service.SetPictureBoxColor(Me.pctBackgroundColor, d.SelectedColor)
-                End If
+                    If (d.ShowDialog() = DialogResult.OK) Then
+                        Reporting.Service.SetPictureBoxColor(Me.pctBackgroundColor, d.SelectedColor)
+                    End If
                 End Using
             End If
 

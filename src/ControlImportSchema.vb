@@ -37,15 +37,15 @@ Public Class ControlImportSchema
             AddHandler .Message, AddressOf SourceDataMessage
 
             Try
-            If .GetSchema() Then
-                Call LoadTables(.Tables)
-            End If
+                If .GetSchema() Then
+                    Call LoadTables(.Tables)
+                End If
 
-            ' A Clear message is sent whether or not GetSchema succeeded.
-            RaiseEvent Message(Me, New MessageEventArgs(MessageEventArgs.MessageMode.Clear, "", 0))
+                ' A Clear message is sent whether or not GetSchema succeeded.
+                RaiseEvent Message(Me, New MessageEventArgs(MessageEventArgs.MessageMode.Clear, "", 0))
 
             Finally
-            RemoveHandler .Message, AddressOf SourceDataMessage
+                RemoveHandler .Message, AddressOf SourceDataMessage
             End Try
         End With
 

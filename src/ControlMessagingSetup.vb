@@ -14,11 +14,11 @@ Public Class ControlMessagingSetup
         If settings.RunSetupWizard Then
             If AppUtilities.ConfirmYesNoOwned(Me, Translation.TranslateText("You are entering messaging setup for the first time, do you wish to run the Setup Wizard now?")) = MsgBoxResult.Yes Then
                 Using setupWizard As New FormMessagingSetupWizard(_settings)
-                ' On cancel the text box keeps the earlier text, because only an OK result
-                ' re-reads _settings.
-                If setupWizard.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Me.txtSettings.Text = vbNewLine & _settings.ToString
-                End If
+                    ' On cancel the text box keeps the earlier text, because only an OK result
+                    ' re-reads _settings.
+                    If setupWizard.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Me.txtSettings.Text = vbNewLine & _settings.ToString
+                    End If
                 End Using
             Else
                 AppUtilities.ShowOwnedMessage(Me, Translation.TranslateText("You can setup messaging at a later date by selecting the Setup Wizard link."))
@@ -51,9 +51,9 @@ Public Class ControlMessagingSetup
     Private Sub lnkSetupWizard_Click(ByVal sender As Object, e As System.EventArgs)
         Try
             Using setupWizard As New FormMessagingSetupWizard(_settings)
-            If setupWizard.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Me.txtSettings.Text = vbNewLine & _settings.ToString
-            End If
+                If setupWizard.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Me.txtSettings.Text = vbNewLine & _settings.ToString
+                End If
             End Using
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

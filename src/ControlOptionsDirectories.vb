@@ -136,14 +136,14 @@ Public Class ControlOptionsDirectories
             End If
 
             Using dlg As New FolderBrowserDialog
-            ' Lets the user create a folder here, since folders must already exist when saving.
-            dlg.ShowNewFolderButton = True
-            If folder <> "" Then dlg.SelectedPath = folder
-            If dlg.ShowDialog = DialogResult.OK Then
-                ' On Cancel, both the box and the remembered folder stay unchanged.
-                folder = dlg.SelectedPath
-                txtBox.Text = dlg.SelectedPath
-            End If
+                ' Lets the user create a folder here, since folders must already exist when saving.
+                dlg.ShowNewFolderButton = True
+                If folder <> "" Then dlg.SelectedPath = folder
+                If dlg.ShowDialog = DialogResult.OK Then
+                    ' On Cancel, both the box and the remembered folder stay unchanged.
+                    folder = dlg.SelectedPath
+                    txtBox.Text = dlg.SelectedPath
+                End If
             End Using
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

@@ -34,10 +34,10 @@ Public Class ControlPersonSelect
     Private Sub btnSelectPerson_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Using dlg As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
-            ' Cancel keeps the previous ID.
-            If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Me.PersonID = dlg.ID
-            End If
+                ' Cancel keeps the previous ID.
+                If dlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+                    Me.PersonID = dlg.ID
+                End If
             End Using
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

@@ -58,14 +58,14 @@ Public Class ControlPersonValue
     Private Sub OnSelect(ByVal sender As Object, ByVal e As EventArgs)
         Try
             Using f As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, mrData, Nothing)
-            ' Only OK commits. Cancelling leaves the ID and the text unchanged and raises no
-            ' change.
-            If f.ShowDialog(Me) = DialogResult.OK Then
-                ' The ID is stored before OnValueChanged, so overrides see the new PersonID.
-                mrPersonID = f.ID
-                txtText.Text = mrData.Persons.FindByID(f.ID).Label(mrData)
-                Me.OnValueChanged(Me, New EventArgs)
-            End If
+                ' Only OK commits. Cancelling leaves the ID and the text unchanged and raises no
+                ' change.
+                If f.ShowDialog(Me) = DialogResult.OK Then
+                    ' The ID is stored before OnValueChanged, so overrides see the new PersonID.
+                    mrPersonID = f.ID
+                    txtText.Text = mrData.Persons.FindByID(f.ID).Label(mrData)
+                    Me.OnValueChanged(Me, New EventArgs)
+                End If
             End Using
 
         Catch ex As Exception

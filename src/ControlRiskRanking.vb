@@ -271,22 +271,22 @@ Public Class ControlRiskRanking
                 ' The picture box Tag is read as the current Reporting.Color. A chosen colour is
                 ' written straight onto the selected input field object.
                 Using form = New FormSelectColor(btnInputColor1, CType(pctInput1Color.Tag, Reporting.Color), True)
-                If form.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Reporting.Service.SetPictureBoxColor(pctInput1Color, form.SelectedColor)
-                    Dim inputfield = CType(HazopData.RiskRankingInputFields.FindByID(CType(CType(cmbInput1.SelectedItem, ListItem).Value, Guid)), Data.RiskRankingInputField)
-                    inputfield.Color = form.SelectedColor
-                    IsModified = True
-                End If
+                    If form.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Reporting.Service.SetPictureBoxColor(pctInput1Color, form.SelectedColor)
+                        Dim inputfield = CType(HazopData.RiskRankingInputFields.FindByID(CType(CType(cmbInput1.SelectedItem, ListItem).Value, Guid)), Data.RiskRankingInputField)
+                        inputfield.Color = form.SelectedColor
+                        IsModified = True
+                    End If
                 End Using
 
             ElseIf sender Is btnInputColor2 Then
                 Using form = New FormSelectColor(btnInputColor2, CType(pctInput2color.Tag, Reporting.Color), True)
-                If form.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Reporting.Service.SetPictureBoxColor(pctInput2color, form.SelectedColor)
-                    Dim inputfield = CType(HazopData.RiskRankingInputFields.FindByID(CType(CType(cmbInput2.SelectedItem, ListItem).Value, Guid)), Data.RiskRankingInputField)
-                    inputfield.Color = form.SelectedColor
-                    IsModified = True
-                End If
+                    If form.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        Reporting.Service.SetPictureBoxColor(pctInput2color, form.SelectedColor)
+                        Dim inputfield = CType(HazopData.RiskRankingInputFields.FindByID(CType(CType(cmbInput2.SelectedItem, ListItem).Value, Guid)), Data.RiskRankingInputField)
+                        inputfield.Color = form.SelectedColor
+                        IsModified = True
+                    End If
                 End Using
 
             ElseIf sender Is btnInputValues1 Then

@@ -319,11 +319,11 @@ Public Class ControlRiskRankings
                 ElseIf Mode = NodeItem.NodeType.RiskRankingPredefined Then
                     Using FormSelectPredefinedRiskRanking As New FormSelectPredefinedRiskRanking
 
-                    If FormSelectPredefinedRiskRanking.ShowDialog = DialogResult.Cancel Then
-                        Exit Sub
-                    End If
+                        If FormSelectPredefinedRiskRanking.ShowDialog = DialogResult.Cancel Then
+                            Exit Sub
+                        End If
 
-                    RiskRanking = RiskRanking.CreatePredefinedType(FormSelectPredefinedRiskRanking.PredefinedType, HazopData)
+                        RiskRanking = RiskRanking.CreatePredefinedType(FormSelectPredefinedRiskRanking.PredefinedType, HazopData)
                     End Using
                     HazopData._undo.AddStep(Translation.TranslateText("Add pre-defined risk ranking"))
                 End If

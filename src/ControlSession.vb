@@ -118,43 +118,43 @@ Public Class ControlSession
                 ' The same selection form serves companies and people; only the display mode
                 ' differs.
                 Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectCompany, HazopData, Nothing)
-                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' A location is a company, so choosing one adds no participant.
-                    LocationIDTextBox.Tag = frm.ID
-                    AppUtilities.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
-                End If
+                    If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' A location is a company, so choosing one adds no participant.
+                        LocationIDTextBox.Tag = frm.ID
+                        AppUtilities.SetCompanyText(Me.LocationIDTextBox, Me.HazopData, CType(Me.LocationIDTextBox.Tag, Guid))
+                    End If
                 End Using
 
             ElseIf sender Is Me.btnSelectChairman Then
 
                 Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
-                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ChairmanIDTextBox.Tag = frm.ID
-                    AppUtilities.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
-                    ' The person is added only if not already a participant of this session, so
-                    ' picking the same person twice leaves one entry.
-                    If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
-                        HazopData.SessionParticipants.Add(New Data.SessionParticipant(ObjectData.ID, frm.ID))
+                    If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ChairmanIDTextBox.Tag = frm.ID
+                        AppUtilities.SetPersonText(Me.ChairmanIDTextBox, Me.HazopData, CType(Me.ChairmanIDTextBox.Tag, Guid))
+                        ' The person is added only if not already a participant of this session, so
+                        ' picking the same person twice leaves one entry.
+                        If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
+                            HazopData.SessionParticipants.Add(New Data.SessionParticipant(ObjectData.ID, frm.ID))
+                        End If
+                        ' The session is saved at once so the new participant and role are stored,
+                        ' then listeners are told to refresh their participant lists.
+                        SaveData()
+                        RaiseEvent UpdateParticipants(Me, New EventArgs)
                     End If
-                    ' The session is saved at once so the new participant and role are stored,
-                    ' then listeners are told to refresh their participant lists.
-                    SaveData()
-                    RaiseEvent UpdateParticipants(Me, New EventArgs)
-                End If
                 End Using
 
             Else
 
                 Using frm As New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
-                If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    SecretaryIDTextBox.Tag = frm.ID
-                    AppUtilities.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
-                    If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
-                        HazopData.SessionParticipants.Add(New Data.SessionParticipant(ObjectData.ID, frm.ID))
+                    If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        SecretaryIDTextBox.Tag = frm.ID
+                        AppUtilities.SetPersonText(Me.SecretaryIDTextBox, Me.HazopData, CType(Me.SecretaryIDTextBox.Tag, Guid))
+                        If HazopData.SessionParticipants.FindByID(ObjectData.ID, frm.ID) Is Nothing Then
+                            HazopData.SessionParticipants.Add(New Data.SessionParticipant(ObjectData.ID, frm.ID))
+                        End If
+                        SaveData()
+                        RaiseEvent UpdateParticipants(Me, New EventArgs)
                     End If
-                    SaveData()
-                    RaiseEvent UpdateParticipants(Me, New EventArgs)
-                End If
                 End Using
 
             End If

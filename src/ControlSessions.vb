@@ -166,55 +166,55 @@ Public Class ControlSessions
             Dim session As Session = CType(CType(Me.tvwTree.SelectedNode.Tag, NodeItem).ObjectData, Session)
 
             Using formSelectCompany As New FormSelectCompany(ControlCompanies.DisplayMode.SelectParticipant, Me.HazopData, session.ID)
-            If formSelectCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
+                If formSelectCompany.ShowDialog = Windows.Forms.DialogResult.OK Then
 
-                ' Get the participants in the session at the moment.
-                Dim existingParticipants As List(Of SessionParticipant) = (From s As SessionParticipant In Me.HazopData.SessionParticipants
-                                                                          Where s.SessionID = session.ID).ToList
+                    ' Get the participants in the session at the moment.
+                    Dim existingParticipants As List(Of SessionParticipant) = (From s As SessionParticipant In Me.HazopData.SessionParticipants
+                                                                              Where s.SessionID = session.ID).ToList
 
-                ' Remove any participants from the database that do not exist in the Select control.
-                ' Do this going backwards because we are deleting as we go.
-                For i As Integer = existingParticipants.Count - 1 To 0 Step -1
-                    ' Participants are matched by PersonID and SessionID. SingleOrDefault throws
-                    ' if the dialog list holds the same person twice for this session.
-                    Dim sessionParticipant As SessionParticipant = existingParticipants.Item(i)
-                    ' See if the participant is still in the list of proposed participants.
-                    Dim proposedParticipant As SessionParticipant = (From Participant As SessionParticipant In formSelectCompany.SessionParticipants
-                                                                             Where Participant.PersonID = sessionParticipant.PersonID _
-                                                                             And Participant.SessionID = sessionParticipant.SessionID).SingleOrDefault
-                    ' Roles are deleted before the participant because they are keyed by the
-                    ' participant ID.
-                    If proposedParticipant Is Nothing Then
-                        ' We need to delete this one.
-                        ' Delete all associated roles.
-                        Me.HazopData.SessionParticipantRoles.Delete(sessionParticipant.ID)
-                        ' Delete the person.
-                        Me.HazopData.SessionParticipants.Delete(sessionParticipant.SessionID, sessionParticipant.PersonID)
-                    End If
-                Next
+                    ' Remove any participants from the database that do not exist in the Select control.
+                    ' Do this going backwards because we are deleting as we go.
+                    For i As Integer = existingParticipants.Count - 1 To 0 Step -1
+                        ' Participants are matched by PersonID and SessionID. SingleOrDefault throws
+                        ' if the dialog list holds the same person twice for this session.
+                        Dim sessionParticipant As SessionParticipant = existingParticipants.Item(i)
+                        ' See if the participant is still in the list of proposed participants.
+                        Dim proposedParticipant As SessionParticipant = (From Participant As SessionParticipant In formSelectCompany.SessionParticipants
+                                                                                 Where Participant.PersonID = sessionParticipant.PersonID _
+                                                                                 And Participant.SessionID = sessionParticipant.SessionID).SingleOrDefault
+                        ' Roles are deleted before the participant because they are keyed by the
+                        ' participant ID.
+                        If proposedParticipant Is Nothing Then
+                            ' We need to delete this one.
+                            ' Delete all associated roles.
+                            Me.HazopData.SessionParticipantRoles.Delete(sessionParticipant.ID)
+                            ' Delete the person.
+                            Me.HazopData.SessionParticipants.Delete(sessionParticipant.SessionID, sessionParticipant.PersonID)
+                        End If
+                    Next
 
-                ' Add any new participants if they do not already exist.
-                For i As Integer = 0 To formSelectCompany.SessionParticipants.Count - 1
-                    ' See if the participant already exists.
-                    Dim sessionParticipant As SessionParticipant = (From Participant As SessionParticipant In existingParticipants
-                                                                             Where Participant.SessionID = formSelectCompany.SessionParticipants.Item(i).SessionID _
-                                                                             And Participant.PersonID = formSelectCompany.SessionParticipants.Item(i).PersonID).SingleOrDefault
-                    ' Participants already present keep their ID and roles; only new people get a
-                    ' new SessionParticipant. existingParticipants was taken before the deletions,
-                    ' but deleted entries never match the dialog list.
-                    If sessionParticipant Is Nothing Then
-                        ' We need to add this one.
-                        ' Add the person.
-                        Me.HazopData.SessionParticipants.Add(New SessionParticipant(formSelectCompany.SessionParticipants.Item(i).SessionID, formSelectCompany.SessionParticipants.Item(i).PersonID))
-                    End If
-                Next
-                ' A single undo entry covers all removals and additions, and it is recorded even
-                ' when nothing changed.
-                Me.HazopData._undo.AddStep(Translation.TranslateText("Select session participants"))
+                    ' Add any new participants if they do not already exist.
+                    For i As Integer = 0 To formSelectCompany.SessionParticipants.Count - 1
+                        ' See if the participant already exists.
+                        Dim sessionParticipant As SessionParticipant = (From Participant As SessionParticipant In existingParticipants
+                                                                                 Where Participant.SessionID = formSelectCompany.SessionParticipants.Item(i).SessionID _
+                                                                                 And Participant.PersonID = formSelectCompany.SessionParticipants.Item(i).PersonID).SingleOrDefault
+                        ' Participants already present keep their ID and roles; only new people get a
+                        ' new SessionParticipant. existingParticipants was taken before the deletions,
+                        ' but deleted entries never match the dialog list.
+                        If sessionParticipant Is Nothing Then
+                            ' We need to add this one.
+                            ' Add the person.
+                            Me.HazopData.SessionParticipants.Add(New SessionParticipant(formSelectCompany.SessionParticipants.Item(i).SessionID, formSelectCompany.SessionParticipants.Item(i).PersonID))
+                        End If
+                    Next
+                    ' A single undo entry covers all removals and additions, and it is recorded even
+                    ' when nothing changed.
+                    Me.HazopData._undo.AddStep(Translation.TranslateText("Select session participants"))
 
-                Me.AddSessionParticipants(Me.tvwTree.SelectedNode, session.ID)
+                    Me.AddSessionParticipants(Me.tvwTree.SelectedNode, session.ID)
 
-            End If
+                End If
             End Using
 
         Catch ex As Exception

@@ -204,11 +204,11 @@ Partial Public Class ControlStudyRecords
                 If ValidateChildren() Then
                     Using Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.ColumnHeading, HazopData)
 
-                    ' The grid is reloaded only when the dialog returns OK, so a cancelled dialog
-                    ' leaves the rows as they are.
-                    If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
-                        Me.ctlGrid.Reload()
-                    End If
+                        ' The grid is reloaded only when the dialog returns OK, so a cancelled dialog
+                        ' leaves the rows as they are.
+                        If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            Me.ctlGrid.Reload()
+                        End If
                     End Using
                 End If
 
@@ -218,9 +218,9 @@ Partial Public Class ControlStudyRecords
                 If ValidateChildren() Then
                     Using Format As New FormGridCellFormat(FormGridCellFormat.FormatMode.Cell, HazopData)
 
-                    If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
-                        Me.ctlGrid.Reload()
-                    End If
+                        If Format.ShowDialog = Windows.Forms.DialogResult.OK Then
+                            Me.ctlGrid.Reload()
+                        End If
                     End Using
                 End If
 

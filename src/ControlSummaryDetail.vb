@@ -97,14 +97,14 @@ Public Class ControlSummaryDetail
                                             Me.HazopData, Nothing)
 
         Using selectDialog
-        If selectDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
-          'Shows the select dialogue box
+            If selectDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+              'Shows the select dialogue box
 
-          Me.CompanyIDTextbox.Tag = selectDialog.ID
-          AppUtilities.SetCompanyText(Me.CompanyIDTextbox, Me.HazopData, _
-                      CType(Me.CompanyIDTextbox.Tag, Guid))
+              Me.CompanyIDTextbox.Tag = selectDialog.ID
+              AppUtilities.SetCompanyText(Me.CompanyIDTextbox, Me.HazopData, _
+                          CType(Me.CompanyIDTextbox.Tag, Guid))
 
-        End If
+            End If
         End Using
 
       Else

@@ -88,11 +88,11 @@ Partial Public Class ControlTask
         Try
             frm = New FormSelectCompany(ControlCompanies.DisplayMode.SelectPerson, HazopData, Nothing)
             Using frm
-            If frm.ShowDialog() = DialogResult.OK Then
-                ' The Tag is replaced only on OK; cancelling keeps the previous person.
-                ResponsiblePersonIDTextBox.Tag = frm.ID
-                AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
-            End If
+                If frm.ShowDialog() = DialogResult.OK Then
+                    ' The Tag is replaced only on OK; cancelling keeps the previous person.
+                    ResponsiblePersonIDTextBox.Tag = frm.ID
+                    AppUtilities.SetPersonText(ResponsiblePersonIDTextBox, HazopData, CType(ResponsiblePersonIDTextBox.Tag, Guid))
+                End If
             End Using
         Catch ex As Exception
             ' Errors from the dialog are shown here instead of leaving the click handler.

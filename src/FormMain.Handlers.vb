@@ -199,15 +199,15 @@ Partial Public Class FormMain
         Try
             If sender Is mnuHazopToolsOptions Then
                 Using optionsForm As FormOptions = New FormOptions(False, Completer)
-                ' Any result other than Cancel re-applies every option group, because the dialog
-                ' does not report which ones changed.
-                If (optionsForm.ShowDialog <> DialogResult.Cancel) Then
-                    Me.ApplyUndoBufferSize()
-                    Me.ApplyBackupSettings()
-                    Me.ConfigureEnterpriseProjects()
-                    Me.ApplyAutoCompleteSettings()
-                    Me.Refresh()
-                End If
+                    ' Any result other than Cancel re-applies every option group, because the dialog
+                    ' does not report which ones changed.
+                    If (optionsForm.ShowDialog <> DialogResult.Cancel) Then
+                        Me.ApplyUndoBufferSize()
+                        Me.ApplyBackupSettings()
+                        Me.ConfigureEnterpriseProjects()
+                        Me.ApplyAutoCompleteSettings()
+                        Me.Refresh()
+                    End If
                 End Using
 
             ElseIf sender Is mnuHazopToolsResetOptions Then

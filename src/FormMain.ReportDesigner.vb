@@ -190,16 +190,16 @@ Partial Public Class FormMain
 
             Using formOptions As FormOptions = New FormOptions(True, Completer)
 
-            ' After the dialog is accepted, the undo buffer, backup, enterprise project and
-            ' autocomplete settings are re-applied from the saved options.
-            If formOptions.ShowDialog() <> DialogResult.Cancel Then
-                ApplyUndoBufferSize()
-                ApplyBackupSettings()
-                ConfigureEnterpriseProjects()
-                ApplyAutoCompleteSettings()
-            Else
-                result = False
-            End If
+                ' After the dialog is accepted, the undo buffer, backup, enterprise project and
+                ' autocomplete settings are re-applied from the saved options.
+                If formOptions.ShowDialog() <> DialogResult.Cancel Then
+                    ApplyUndoBufferSize()
+                    ApplyBackupSettings()
+                    ConfigureEnterpriseProjects()
+                    ApplyAutoCompleteSettings()
+                Else
+                    result = False
+                End If
             End Using
         End If
 

@@ -387,20 +387,20 @@ Partial Public Class FormMain
                         ' Display the create form...
                         Using templateForm As FormSelectTemplateData = New FormSelectTemplateData(Me, templateFile)
 
-                        ' If the user cancels here, the current project has already been saved but
-                        ' is left open unchanged.
-                        If templateForm.ShowDialog() <> DialogResult.OK Then Return
+                            ' If the user cancels here, the current project has already been saved but
+                            ' is left open unchanged.
+                            If templateForm.ShowDialog() <> DialogResult.OK Then Return
 
-                        ' The hazop from the dialog is linked back to this form and marked
-                        ' modified, so it counts as unsaved until the user saves it.
-                        Me.ActiveHazop = Nothing
-                        Me.ActiveHazop = templateForm.Data
-                        Me.ActiveHazop._formMain = Me
-                        Me.ActiveHazop.Modified = True
-                        ' CreateFromTemplate runs only after the template data is in ActiveHazop.
-                        Me._currentProject.CreateFromTemplate()
-                        Me.SetOperationMode(Project.OperationModeOptions.Project)
-                        Exit Sub
+                            ' The hazop from the dialog is linked back to this form and marked
+                            ' modified, so it counts as unsaved until the user saves it.
+                            Me.ActiveHazop = Nothing
+                            Me.ActiveHazop = templateForm.Data
+                            Me.ActiveHazop._formMain = Me
+                            Me.ActiveHazop.Modified = True
+                            ' CreateFromTemplate runs only after the template data is in ActiveHazop.
+                            Me._currentProject.CreateFromTemplate()
+                            Me.SetOperationMode(Project.OperationModeOptions.Project)
+                            Exit Sub
                         End Using
                     End If
                 End If

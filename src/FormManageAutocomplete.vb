@@ -136,17 +136,17 @@ Public Class FormManageAutocomplete
             ElseIf sender Is btnAdd Then
                 Using formAddStation As New FormAddAutocompleteValue(_AC_values.MultiLine)
 
-                formAddStation.Owner = Me
-                If formAddStation.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    ' The uniqueness check ignores case, so "Pump" is rejected when "pump" already
-                    ' exists.
-                    If (From c In _AC_values Where c.ToLower = LCase(formAddStation.Value)).Count > 0 Then
-                        AppUtilities.ShowOwnedMessage(Me, Reporting.Service.ST("Autocomplete values must be unique in a single category."))
-                    Else
-                        _AC_values.Add(formAddStation.Value)
-                        DisplayValues()
+                    formAddStation.Owner = Me
+                    If formAddStation.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                        ' The uniqueness check ignores case, so "Pump" is rejected when "pump" already
+                        ' exists.
+                        If (From c In _AC_values Where c.ToLower = LCase(formAddStation.Value)).Count > 0 Then
+                            AppUtilities.ShowOwnedMessage(Me, Reporting.Service.ST("Autocomplete values must be unique in a single category."))
+                        Else
+                            _AC_values.Add(formAddStation.Value)
+                            DisplayValues()
+                        End If
                     End If
-                End If
                 End Using
             ElseIf sender Is btnClearAll Then
                 If AppUtilities.ConfirmYesNo(Reporting.Service.ST("Are you sure you wish to clear the autocomplete library?")) = MsgBoxResult.Yes Then

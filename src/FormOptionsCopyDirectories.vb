@@ -65,16 +65,16 @@ Public Class FormOptionsCopyDirectories
             Else
                 ' Get the directory
                 Using browser As New System.Windows.Forms.FolderBrowserDialog()
-                browser.ShowNewFolderButton = True
-                ' With an empty box the browser opens at its own default folder.
-                If txtSource.Text <> "" Then
-                    browser.SelectedPath = txtSource.Text
-                End If
+                    browser.ShowNewFolderButton = True
+                    ' With an empty box the browser opens at its own default folder.
+                    If txtSource.Text <> "" Then
+                        browser.SelectedPath = txtSource.Text
+                    End If
 
-                If browser.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    ' Set the source text
-                    txtSource.Text = browser.SelectedPath
-                End If
+                    If browser.ShowDialog = Windows.Forms.DialogResult.OK Then
+                        ' Set the source text
+                        txtSource.Text = browser.SelectedPath
+                    End If
                 End Using
             End If
         Catch ex As Exception

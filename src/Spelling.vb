@@ -74,59 +74,59 @@ Public Class Spelling
 
         Try
 
-        Dim path As String
-        Dim ret As Short
+            Dim path As String
+            Dim ret As Short
 
-        With My.Computer.FileSystem
-            'Build our list of user lexicons.
-            For Each lex As String In UserLexFileDlg
-                ' The result is not checked here, unlike the main dictionaries below, so an
-                ' unopened user list does not stop construction.
-                SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(UserLexPath, lex), 0)
-                UserLexFiles &= lex
-                ' Comma goes between names only, giving "correct.tlx,accent.tlx,userdic.tlx".
-                If lex <> UserLexFileDlg(UserLexFileDlg.Count - 1) Then
-                    UserLexFiles &= ","
+            With My.Computer.FileSystem
+                'Build our list of user lexicons.
+                For Each lex As String In UserLexFileDlg
+                    ' The result is not checked here, unlike the main dictionaries below, so an
+                    ' unopened user list does not stop construction.
+                    SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(UserLexPath, lex), 0)
+                    UserLexFiles &= lex
+                    ' Comma goes between names only, giving "correct.tlx,accent.tlx,userdic.tlx".
+                    If lex <> UserLexFileDlg(UserLexFileDlg.Count - 1) Then
+                        UserLexFiles &= ","
+                    End If
+                Next lex
+
+                'Load main dictionaries, 
+                ret = SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(MainLexPath, "ssce" & lang & ".tlx"), 0)
+                If ret < 0 Then
+                    Throw New InvalidOperationException("SSCE_OpenLex: " & ret.ToString)
                 End If
-            Next lex
 
-            'Load main dictionaries, 
-            ret = SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(MainLexPath, "ssce" & lang & ".tlx"), 0)
+                ret = SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(MainLexPath, "ssce" & lang & "2.clx"), 0)
+                If ret < 0 Then
+                    Throw New InvalidOperationException("SSCE_OpenLex: " & ret.ToString)
+                End If
+
+                ' For British this is "sscebr.tlx,sscebr2.clx", and it must name the same two files
+                ' opened above.
+                MainLexFiles = "ssce" & lang & ".tlx,ssce" & lang & "2.clx"
+            End With
+
+            ret = SpellInterop.SSCE_SetMainLexPath(MainLexPath)
             If ret < 0 Then
-                Throw New InvalidOperationException("SSCE_OpenLex: " & ret.ToString)
+                Throw New InvalidOperationException("SSCE_SetMainLexPath: " & ret.ToString)
+            End If
+            path = New String(" ", 512)
+            SpellInterop.SSCE_GetMainLexPath(path, path.Length - 1)
+
+            ret = SpellInterop.SSCE_SetMainLexFiles(MainLexFiles)
+            If ret < 0 Then
+                Throw New InvalidOperationException("SSCE_SetMainLexFiles: " & ret.ToString)
             End If
 
-            ret = SpellInterop.SSCE_OpenLex(m_SessionHandle, .CombinePath(MainLexPath, "ssce" & lang & "2.clx"), 0)
+            ret = SpellInterop.SSCE_SetUserLexPath(UserLexPath)
             If ret < 0 Then
-                Throw New InvalidOperationException("SSCE_OpenLex: " & ret.ToString)
+                Throw New InvalidOperationException("SSCE_SetUserLexPath: " & ret.ToString)
             End If
 
-            ' For British this is "sscebr.tlx,sscebr2.clx", and it must name the same two files
-            ' opened above.
-            MainLexFiles = "ssce" & lang & ".tlx,ssce" & lang & "2.clx"
-        End With
-
-        ret = SpellInterop.SSCE_SetMainLexPath(MainLexPath)
-        If ret < 0 Then
-            Throw New InvalidOperationException("SSCE_SetMainLexPath: " & ret.ToString)
-        End If
-        path = New String(" ", 512)
-        SpellInterop.SSCE_GetMainLexPath(path, path.Length - 1)
-
-        ret = SpellInterop.SSCE_SetMainLexFiles(MainLexFiles)
-        If ret < 0 Then
-            Throw New InvalidOperationException("SSCE_SetMainLexFiles: " & ret.ToString)
-        End If
-
-        ret = SpellInterop.SSCE_SetUserLexPath(UserLexPath)
-        If ret < 0 Then
-            Throw New InvalidOperationException("SSCE_SetUserLexPath: " & ret.ToString)
-        End If
-
-        ret = SpellInterop.SSCE_SetUserLexFiles(UserLexFiles)
-        If ret < 0 Then
-            Throw New InvalidOperationException("SSCE_SetUserLexFiles: " & ret.ToString)
-        End If
+            ret = SpellInterop.SSCE_SetUserLexFiles(UserLexFiles)
+            If ret < 0 Then
+                Throw New InvalidOperationException("SSCE_SetUserLexFiles: " & ret.ToString)
+            End If
         Catch
             SpellInterop.SSCE_CloseSession(m_SessionHandle)
             Throw
