@@ -231,7 +231,8 @@ Public Class ControlActions
                     ' Get parent action node
                     objNodeItem = CType(Me.tvwTree.SelectedNode.Tag, NodeItem)
                     ' From a Tasks folder the action is its parent. From a Task it is the
-                    ' grandparent: Action, then Tasks folder, then Task.
+                    ' grandparent: Action, then Tasks folder, then Task. From an Action it is the node
+                    ' itself, and the task goes into its Tasks folder.
                     If objNodeItem.NodeKind = NodeItem.NodeType.Tasks Then
                         objActionParent = CType(CType(Me.tvwTree.SelectedNode.Parent.Tag, NodeItem).ObjectData, Data.Action)
                         objNodeParent = Me.tvwTree.SelectedNode
