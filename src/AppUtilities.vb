@@ -1230,11 +1230,29 @@ Friend Class AppUtilities
     End Function
 
     Friend Shared Sub ClearSplitPanel2(ByVal splitContainerValue As SplitContainer)
-        For i As Integer = splitContainerValue.Panel2.Controls.Count - 1 To 0 Step -1
-            splitContainerValue.Panel2.Controls(i).Dispose()
-        Next
-        splitContainerValue.Panel2.Controls.Clear()
+        ClearControls(splitContainerValue.Panel2.Controls)
     End Sub 'ClearSplitPanel2
+
+    Friend Shared Sub ClearControls(ByVal controls As Control.ControlCollection)
+        For i As Integer = controls.Count - 1 To 0 Step -1
+            controls(i).Dispose()
+        Next
+        controls.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Rows without a Tag carry their own italic font, released once the rows are gone.
+    ''' </summary>
+    Friend Shared Sub ClearListItems(ByVal lvw As ListView)
+        Dim fonts As New List(Of Font)
+        For Each lvwItem As ListViewItem In lvw.Items
+            If lvwItem.Tag Is Nothing Then fonts.Add(lvwItem.Font)
+        Next
+        lvw.Items.Clear()
+        For Each fnt As Font In fonts
+            fnt.Dispose()
+        Next
+    End Sub
 
     ''' <summary>
     ''' Only disables the control and its descendants. Disposal is left to the caller.

@@ -165,8 +165,8 @@ Partial Public Class ControlLibraryParameters
         ' and UpdateLibraryItems reset it.
         Me.Cursor = Cursors.WaitCursor
         '
-        ClearListItems(Me.lvwParameters)
-        ClearListItems(Me.lvwGuideWords)
+        AppUtilities.ClearListItems(Me.lvwParameters)
+        AppUtilities.ClearListItems(Me.lvwGuideWords)
         '
         Dim localHazopData As Hazop.Data.Hazop
         For Each Library As Library In libraries
@@ -212,18 +212,6 @@ Partial Public Class ControlLibraryParameters
         Call LoadSelection()
         '
         Me.Cursor = Cursors.Default
-    End Sub
-
-    Private Sub ClearListItems(ByVal lvw As ListView)
-        ' Rows without a Tag carry their own italic font, released once the rows are gone.
-        Dim fonts As New System.Collections.Generic.List(Of System.Drawing.Font)
-        For Each lvwItem As ListViewItem In lvw.Items
-            If lvwItem.Tag Is Nothing Then fonts.Add(lvwItem.Font)
-        Next
-        lvw.Items.Clear()
-        For Each fnt As System.Drawing.Font In fonts
-            fnt.Dispose()
-        Next
     End Sub
 
     Public Sub UpdateLibraryItems()

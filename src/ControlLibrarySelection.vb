@@ -161,17 +161,9 @@ Public Class ControlLibrarySelection
     Private Sub AddLibrariesToList(ByVal libraries As Data.Libraries)
         Cursor = Cursors.WaitCursor
 
-        ' Rows already in the study carry their own italic font, released once the rows are gone.
-        Dim fonts As New List(Of System.Drawing.Font)
-        For Each lst As ListViewItem In lvwSelection.Items
-            If lst.Tag Is Nothing Then fonts.Add(lst.Font)
-        Next
         ' Clearing drops all checks, so changing the tree selection discards whatever was checked
-        ' before.
-        lvwSelection.Items.Clear()
-        For Each fnt As System.Drawing.Font In fonts
-            fnt.Dispose()
-        Next
+        ' before. Rows already in the study carry their own italic font, released with them.
+        AppUtilities.ClearListItems(lvwSelection)
         For Each [lib] As Data.Library In libraries
             Dim HazopLib As Data.Hazop = Project.OpenLibrary([lib])
             Dim Objects As Data.ObjectBaseCollection = Nothing

@@ -140,12 +140,7 @@ Public Class ControlMessagingActions
         ' The step control is rebuilt only when the step changes; otherwise the existing control
         ' and its unsaved state stay in the panel.
         If Me.GetCurrentUIType <> Me.currentStep Then
-            Dim oldControls(Me.pnlPanel.Controls.Count - 1) As Control
-            Me.pnlPanel.Controls.CopyTo(oldControls, 0)
-            Me.pnlPanel.Controls.Clear()
-            For Each oldControl As Control In oldControls
-                oldControl.Dispose()
-            Next
+            AppUtilities.ClearControls(Me.pnlPanel.Controls)
             If (Me.currentStep = WizardStep.[Select]) Then
                 Dim controlMessagingActionsSelect As New ControlMessagingActionsSelect
                 controlMessagingActionsSelect.Dock = DockStyle.Fill

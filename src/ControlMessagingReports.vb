@@ -139,12 +139,7 @@ Public Class ControlMessagingReports
         ' The page is rebuilt only when the shown type differs from m_wizard. Next on Delivery or
         ' Previous on Select leaves the current page in place.
         If CurrentWizard() <> m_wizard Then
-            Dim oldPages(pnlPanel.Controls.Count - 1) As Control
-            pnlPanel.Controls.CopyTo(oldPages, 0)
-            pnlPanel.Controls.Clear()
-            For Each oldPage As Control In oldPages
-                oldPage.Dispose()
-            Next
+            AppUtilities.ClearControls(pnlPanel.Controls)
 
             If m_wizard = WizardStep.[Select] Then
                 ' Display Wizard 1
