@@ -361,6 +361,9 @@ Public Class ControlGridCellFormat
             End If
 
             LoadData(Me.HazopData, oGridCellFormat)
+            ' LoadData clears the flag; the reset is an edit, so the next save records its undo
+            ' entry.
+            Me.IsModified = True
         Catch ex As System.Exception
             AppUtilities.ShowExceptionDialog(ex)
         End Try

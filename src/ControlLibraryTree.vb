@@ -247,6 +247,10 @@ Public Class ControlLibraryTree
             ' removing from the list
             tvwTree.SelectedNode.Remove()
             If tvwTree.SelectedNode Is Nothing Then AdjustRemoveButtonEnabledState()
+            ' The list is rebuilt from the ticked nodes left, so a removed library is no longer used.
+            m_libraries.DeleteAll(True)
+            TraverseNode(TraverseDirection.Down, tvwTree.Nodes(0), AddressOf CheckLibraries, Nothing)
+            RaiseEvent SelectionChanged(Me, New LibraryTreeEventArgs(m_libraries))
             HazopData.Modified = True
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

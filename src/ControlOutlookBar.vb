@@ -108,9 +108,10 @@ Public Class ControlOutlookBar
             For index As Integer = 0 To Items.Count - 1
                 Items(index).Checked = False
             Next
+            ' The panel paints the selection frame, so it is redrawn for a cleared selection too.
+            pnlImages.Invalidate()
             If value > -1 Then
                 Items(value).Checked = True
-                Invalidate()
                 ' Read back through SelectedIndex, which returns the first checked item; this is
                 ' value because every other item was just cleared.
                 RaiseEvent AfterSelect(Me, New OutlookBarEventArgs(False, Items.Item(Me.SelectedIndex)))
@@ -151,8 +152,8 @@ Public Class ControlOutlookBar
 
         Dim textSize As New Size(0, 0)
         For Each Item As OutlookBarItem In Items
-            ' Measured as Paint_Control measures it (wrapped, bounded by the previous caption).
-            textSize = TextRenderer.MeasureText(Item.Text, LabelFont, textSize, TextFormatFlags.WordBreak Or TextFormatFlags.ExternalLeading Or TextFormatFlags.HorizontalCenter)
+            ' Measured as Paint_Control measures it (wrapped to the panel width).
+            textSize = TextRenderer.MeasureText(Item.Text, LabelFont, New Size(pnlImages.Width, 0), TextFormatFlags.WordBreak Or TextFormatFlags.ExternalLeading Or TextFormatFlags.HorizontalCenter)
             top += ImageMargin.Bottom + imgSize.Height +
                     ImagePadding.Bottom + TextMargin.Top +
             textSize.Height +
@@ -180,7 +181,7 @@ Public Class ControlOutlookBar
             For Each Item As OutlookBarItem In Items
                 ' Display Text
                 Dim size As Size = TextRenderer.MeasureText(Item.Text, Me.LabelFont,
-                                      New Size(rect.Width, rect.Height),
+                                      New Size(pnlImages.Width, 0),
                                       TextFormatFlags.WordBreak _
                                                        Or TextFormatFlags.ExternalLeading _
                                                        Or TextFormatFlags.HorizontalCenter)
@@ -246,7 +247,6 @@ Public Class ControlOutlookBar
         Dim top As Integer = ImageMargin.Top
         Dim imgSize As Size = imgImages.ImageSize
         Dim left As Integer = CInt((pnlImages.Width - imgSize.Width) / 2)
-        Dim textSize As New Size(0, 0)
         For Each Item As OutlookBarItem In Items
             ' selecting left for image to center.
             left = CInt((pnlImages.Width - (imgSize.Width + ImagePadding.Horizontal)) / 2)
@@ -256,14 +256,13 @@ Public Class ControlOutlookBar
 
             top += ImageMargin.Bottom + imgSize.Height + ImagePadding.Vertical
 
-            ' Measured as Paint_Control measures it (bounded by the previous caption), so the hit
+            ' Measured as Paint_Control measures it (wrapped to the panel width), so the hit
             ' boxes stay on the painted images.
-            Dim size As Size = TextRenderer.MeasureText(Item.Text, LabelFont, textSize,
+            Dim size As Size = TextRenderer.MeasureText(Item.Text, LabelFont, New Size(pnlImages.Width, 0),
                                       TextFormatFlags.WordBreak _
                                                        Or TextFormatFlags.ExternalLeading _
                                                        Or TextFormatFlags.HorizontalCenter)
 
-            textSize = size
             top += ImageMargin.Top + size.Height + TextMargin.Top + TextMargin.Bottom
         Next
     End Sub
@@ -306,9 +305,9 @@ Public Class ControlOutlookBar
                 oldHoverRct.Inflate(12, 12)
                 Dim r As Object = _hoveredRegion
                 r.Inflate(12, 12)
-                Invalidate(oldHoverRct)
-                Invalidate(r)
-                Update()
+                pnlImages.Invalidate(oldHoverRct)
+                pnlImages.Invalidate(r)
+                pnlImages.Update()
             End If
         Catch ex As Exception
             AppUtilities.ShowExceptionDialog(ex)

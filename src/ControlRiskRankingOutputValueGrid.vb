@@ -31,7 +31,14 @@ Public Class ControlRiskRankingOutputValueGrid
 
         mParentID = ParentID
 
-        Columns.Clear()
+        ' Disabled while clearing, so OnRowsRemoved leaves the collections alone when a grid that
+        ' already has rows is loaded again.
+        Enabled = False
+        Try
+            Columns.Clear()
+        Finally
+            Enabled = True
+        End Try
 
         Dim Column As New GuidColumn
         Column.HeaderText = Translation.TranslateText("Value")

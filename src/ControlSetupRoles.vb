@@ -3,6 +3,8 @@ Public Class ControlSetupRoles
 
     Public Sub New()
         InitializeComponent()
+
+        AddHandler HelpLink.Click, AddressOf OnHelpClick
     End Sub
 
     Public Overrides Sub LoadData(ByVal HazopData As Data.Hazop)

@@ -1927,10 +1927,13 @@ Partial Public Class ControlStudyGrid
 
                 ' Selects the last pasted record, which sits above the new-record row when there
                 ' is one.
-                If Me.AllowUserToAddRows Then
-                    Me.CurrentCell = Me.Rows(Me.Rows.Count - 2).Cells(0)
-                Else
-                    Me.CurrentCell = Me.Rows(Me.Rows.Count - 1).Cells(0)
+                ' Nothing is selected when the grid has no record, as when every record was refused.
+                If mStudyRecords.Count > 0 Then
+                    If Me.AllowUserToAddRows Then
+                        Me.CurrentCell = Me.Rows(Me.Rows.Count - 2).Cells(0)
+                    Else
+                        Me.CurrentCell = Me.Rows(Me.Rows.Count - 1).Cells(0)
+                    End If
                 End If
 
             End With
@@ -2240,6 +2243,8 @@ Partial Public Class ControlStudyGrid
         If mblnColumnLayoutModified Then
             _hazopData._undo.AddStep(Translation.TranslateText("Column position"))
             _hazopData.Modified = True
+            ' One move gives one undo entry; later saves add none until a column moves again.
+            mblnColumnLayoutModified = False
         End If
 
         ' restore the hidden guid columns

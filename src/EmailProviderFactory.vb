@@ -63,53 +63,57 @@ Namespace Messaging
         Public Sub Send(ByVal emailMessage As EMailMessage, ByVal save As Boolean) Implements IEMailProvider.Send
             _certificateErrors = ""
             ServicePointManager.ServerCertificateValidationCallback = New RemoteCertificateValidationCallback(AddressOf CheckValidationResult)
+            Try
+                Dim service As New EWS.ExchangeService(Me._exchangeProviderSettings.ExchangeVersion)
+                service.Timeout = Me._exchangeProviderSettings.Timeout
+                If Me._credentialSettings.UseDefaultCredentials Then
+                    service.UseDefaultCredentials = True
+                ElseIf Me._credentialSettings.UseDefaultDomain Then
+                    service.Credentials = New EWS.WebCredentials(Me._credentialSettings.UserName, Me._credentialSettings.Password)
+                Else
+                    service.Credentials = New EWS.WebCredentials(Me._credentialSettings.UserName, Me._credentialSettings.Password, Me._credentialSettings.Domain)
+                End If
 
-            Dim service As New EWS.ExchangeService(Me._exchangeProviderSettings.ExchangeVersion)
-            service.Timeout = Me._exchangeProviderSettings.Timeout
-            If Me._credentialSettings.UseDefaultCredentials Then
-                service.UseDefaultCredentials = True
-            ElseIf Me._credentialSettings.UseDefaultDomain Then
-                service.Credentials = New EWS.WebCredentials(Me._credentialSettings.UserName, Me._credentialSettings.Password)
-            Else
-                service.Credentials = New EWS.WebCredentials(Me._credentialSettings.UserName, Me._credentialSettings.Password, Me._credentialSettings.Domain)
-            End If
+                If Me._exchangeProviderSettings.AutoDiscover Then
+                    service.AutodiscoverUrl(Me._exchangeProviderSettings.AutoDiscoverEmailAddress)
+                ElseIf Me._exchangeProviderSettings.Server.Contains("://") Then
+                    service.Url = New Uri(Me._exchangeProviderSettings.Server)
+                Else
+                    service.Url = New Uri("https://" & Me._exchangeProviderSettings.Server.Trim & "/EWS/Exchange.asmx")
+                End If
 
-            If Me._exchangeProviderSettings.AutoDiscover Then
-                service.AutodiscoverUrl(Me._exchangeProviderSettings.AutoDiscoverEmailAddress)
-            ElseIf Me._exchangeProviderSettings.Server.Contains("://") Then
-                service.Url = New Uri(Me._exchangeProviderSettings.Server)
-            Else
-                service.Url = New Uri("https://" & Me._exchangeProviderSettings.Server.Trim & "/EWS/Exchange.asmx")
-            End If
+                Dim message As New EWS.EmailMessage(service)
+                message.From = New EWS.EmailAddress(emailMessage.From.Address)
+                For Each address As EMailAddress In emailMessage.ToRecipients
+                    message.ToRecipients.Add(address.Address)
+                Next
+                For Each address As EMailAddress In emailMessage.CcRecipients
+                    message.CcRecipients.Add(address.Address)
+                Next
+                For Each address As EMailAddress In emailMessage.BccRecipients
+                    message.BccRecipients.Add(address.Address)
+                Next
+                message.Subject = emailMessage.Subject
+                If emailMessage.Format = EMailMessage.FormatOptions.HTML Then
+                    message.Body = New EWS.MessageBody(EWS.BodyType.HTML, emailMessage.Body)
+                Else
+                    message.Body = New EWS.MessageBody(EWS.BodyType.Text, emailMessage.Body)
+                End If
+                message.IsReadReceiptRequested = emailMessage.IsReadReceiptRequested
+                message.IsDeliveryReceiptRequested = emailMessage.IsDeliveryReceiptRequested
+                For Each messageAttachment As Attachment In emailMessage.Attachments
+                    message.Attachments.AddFileAttachment(messageAttachment.Name, messageAttachment.Content)
+                Next
 
-            Dim message As New EWS.EmailMessage(service)
-            message.From = New EWS.EmailAddress(emailMessage.From.Address)
-            For Each address As EMailAddress In emailMessage.ToRecipients
-                message.ToRecipients.Add(address.Address)
-            Next
-            For Each address As EMailAddress In emailMessage.CcRecipients
-                message.CcRecipients.Add(address.Address)
-            Next
-            For Each address As EMailAddress In emailMessage.BccRecipients
-                message.BccRecipients.Add(address.Address)
-            Next
-            message.Subject = emailMessage.Subject
-            If emailMessage.Format = EMailMessage.FormatOptions.HTML Then
-                message.Body = New EWS.MessageBody(EWS.BodyType.HTML, emailMessage.Body)
-            Else
-                message.Body = New EWS.MessageBody(EWS.BodyType.Text, emailMessage.Body)
-            End If
-            message.IsReadReceiptRequested = emailMessage.IsReadReceiptRequested
-            message.IsDeliveryReceiptRequested = emailMessage.IsDeliveryReceiptRequested
-            For Each messageAttachment As Attachment In emailMessage.Attachments
-                message.Attachments.AddFileAttachment(messageAttachment.Name, messageAttachment.Content)
-            Next
-
-            If save Then
-                message.SendAndSaveCopy()
-            Else
-                message.Send()
-            End If
+                If save Then
+                    message.SendAndSaveCopy()
+                Else
+                    message.Send()
+                End If
+            Finally
+                ' Certificate errors are ignored only during this send, not for later connections.
+                ServicePointManager.ServerCertificateValidationCallback = Nothing
+            End Try
         End Sub
 
     End Class

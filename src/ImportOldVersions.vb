@@ -910,10 +910,13 @@ Public Class ImportOldVersions
                     Task.Name = AppUtilities.GetInt32ByName(.DataReader, "ID").ToString
 
                     Dim StudyID As Integer = AppUtilities.GetInt32ByName(.DataReader, "StudyID")
-                    ' A task is linked by StudyID, not by PreviousID. ImportVersion2_Actions
-                    ' stores each action's StudyID in its Tag, so the task goes to the action
-                    ' imported for the same study row.
-                    Task.ActionID = Data.Actions.FindByTag(StudyID).ID
+                    ' A task goes to the action it follows: PreviousID is that action's old row
+                    ' ID, which ImportVersion2_Actions made the action's name. A task whose
+                    ' PreviousID names no action goes to the action imported for the same study
+                    ' row, found by the StudyID that ImportVersion2_Actions stores in its Tag.
+                    Dim Action As Data.ObjectBase = Data.Actions.FindByName(AppUtilities.GetInt32ByName(.DataReader, "PreviousID").ToString)
+                    If Action Is Nothing Then Action = Data.Actions.FindByTag(StudyID)
+                    Task.ActionID = Action.ID
                     If (_taskHeadingFlags._hasComments) Then
                         Task.Description = AppUtilities.GetStringByName(.DataReader, "Recommendations")
                     End If

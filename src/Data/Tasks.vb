@@ -233,9 +233,14 @@ Public Class Tasks
 
                 Case "status"
                     If ColumnValue.Value IsNot Nothing Then
-                        ' Status is read as the enum's integer value, not the display name
-                        ' SetDatabaseValue writes. CInt throws on non-numeric text.
-                        Task.Status = CType(CInt(ColumnValue.Value), Action.StatusMode)
+                        ' Status is read as the display name SetDatabaseValue writes or, failing
+                        ' that, as the enum's integer value. CInt throws on other text.
+                        Dim statusItem As Calbezo.Reporting.ListItem = Action.BuildStatusItems(New Translation).FindByName(ColumnValue.Value.ToString)
+                        If statusItem IsNot Nothing Then
+                            Task.Status = CType(statusItem.Value, Action.StatusMode)
+                        Else
+                            Task.Status = CType(CInt(ColumnValue.Value), Action.StatusMode)
+                        End If
                     Else
                         Task.Status = DefaultTask.Status
                     End If

@@ -6,8 +6,8 @@ Imports System.Text.RegularExpressions
 
 Namespace Messaging
     ''' <summary>
-    ''' The certificate callback and its state are Shared and apply to the whole process. The last
-    ''' Send decides whether certificate errors are ignored for every connection.
+    ''' The certificate callback and its state are Shared and apply to the whole process. While a
+    ''' Send runs, its setting decides whether certificate errors are ignored.
     ''' </summary>
     Public Class SMTProvider
         Implements IEMailProvider
@@ -159,6 +159,8 @@ Namespace Messaging
 
                 client.Send(message)
             Finally
+                ' Certificate errors are ignored only during this send, not for later connections.
+                _IgnoreCertificateErrors = False
                 message.Dispose()
                 client.Dispose()
                 For i = 0 To memoryStreams.GetUpperBound(0)

@@ -16,15 +16,15 @@ Public Class ImportTests
 
     ''' <summary>
     ''' Reads the schema, maps every source column of Table onto the like-named column of
-    ''' Companies, as the wizard's tables and columns steps do, and imports through
-    ''' ControlImportValues. Returns the status text.
+    ''' Companies (or another application table), as the wizard's tables and columns steps do,
+    ''' and imports through ControlImportValues. Returns the status text.
     ''' </summary>
-    Private Shared Function RunImport(ByVal Hazop As Data.Hazop, ByVal Source As SourceData, ByVal Table As String, ByVal Mode As ImportControl.ImportMode) As String
+    Private Shared Function RunImport(ByVal Hazop As Data.Hazop, ByVal Source As SourceData, ByVal Table As String, ByVal Mode As ImportControl.ImportMode, Optional ByVal Application As String = "Companies") As String
         Dim Control As New ImportControl(Hazop)
         Control.SourceData = Source
         Control.Mode = Mode
         Assert.True(Source.GetSchema())
-        Dim Map As New TableMap With {.SourceName = Table, .ApplicationName = "Companies"}
+        Dim Map As New TableMap With {.SourceName = Table, .ApplicationName = Application}
         For Each Column In Source.FindTable(Table).Columns
             Map.ColumnMaps.Add(New ColumnMap With {.SourceName = Column.Name, .ApplicationName = Column.Name})
         Next
@@ -55,6 +55,11 @@ Public Class ImportTests
         Assert.Equal("AB1 2CD", CType(Hazop.Companies(0), Data.Company).PostCode)
         Assert.Contains("Row number 2:", Status)
         Assert.Contains("Import completed with errors.", Status)
+        ' A task's status is read by the name that export writes.
+        Hazop.Actions.Add(New Data.Action("Fit alarm"))
+        Source = CsvSource("Action,Name,Status" & vbLf & "Fit alarm,Order parts,Completed" & vbLf)
+        RunImport(Hazop, Source, Path.GetFileName(Source.Filename), ImportControl.ImportMode.ReplaceAndAppend, "Tasks")
+        Assert.Equal(Data.Action.StatusMode.Completed, CType(Hazop.Tasks(0), Data.Task).Status)
     End Sub
 
     <Fact>
@@ -244,7 +249,7 @@ Public Class ImportTests
             "CREATE TABLE Study (ID INTEGER, SessionID INTEGER, ParameterID INTEGER, GuideWordID INTEGER, ItemID INTEGER, Cause TEXT, Consequence TEXT, [Safeguards/Checks] TEXT)",
             "INSERT INTO Study VALUES (11, 5, 8, 9, 7, 'Blocked line', 'Overflow', 'Level alarm')",
             "CREATE TABLE Actions (ID INTEGER, StudyID INTEGER, PreviousID INTEGER, Recommendations TEXT)",
-            "INSERT INTO Actions VALUES (20, 11, 0, 'Fit alarm'), (21, 11, 20, 'Order alarm')"}
+            "INSERT INTO Actions VALUES (20, 11, 0, 'Fit alarm'), (21, 11, 20, 'Order alarm'), (22, 11, 0, 'Train staff'), (23, 11, 22, 'Book course')"}
 
     <Fact>
     Public Sub Version2ProjectBecomesNewProject()
@@ -259,6 +264,7 @@ Public Class ImportTests
         Assert.Equal(Hazop.StudyRecords(0).ID, Hazop.StudyRecordCauses(0).StudyRecordID)
         Assert.Equal("Fit alarm", Hazop.Actions(0).Comments)
         Assert.Equal(Hazop.Actions(0).ID, Hazop.Tasks(0).ActionID)
+        Assert.Equal(Hazop.Actions(1).ID, Hazop.Tasks(1).ActionID)
     End Sub
 
     ' A safety ranking over severity and likelihood; record 11 is not ranked yet (blank inputs),

@@ -244,6 +244,7 @@ Public Class MessagingTests
     Public Sub SetupWizardValidatesByATestMessageAndKeepsTheSettings()
         Using sink As New SmtpSink()
             Dim settings As New Settings()
+            settings.SMTP.IgnoreCertificateErrors = True
             OnUiThread(
                 Sub()
                     Using wizard As New FormMessagingSetupWizard(settings)
@@ -269,6 +270,8 @@ Public Class MessagingTests
             Assert.False(settings.RunSetupWizard)
             Assert.Equal(sink.Port, settings.SMTP.Port)
             Assert.Equal("me@example.org", settings.General.ValidationRecipient)
+            ' Certificate errors were ignored for that send only, not for later connections.
+            Assert.False(ServicePointManager.ServerCertificateValidationCallback(Nothing, Nothing, Nothing, Net.Security.SslPolicyErrors.RemoteCertificateNameMismatch))
         End Using
     End Sub
 
@@ -374,6 +377,7 @@ Public Class MessagingTests
             settings.General.ProviderType = GeneralProviderSettings.ProviderTypeOptions.Exchange
             settings.Exchange.AutoDiscover = False
             settings.Exchange.Server = "127.0.0.1:" & sink.Port
+            settings.Exchange.IgnoreCertificateErrors = True
             Dim mail As New EMailMessage()
             mail.Subject = "Validation"
             mail.From = New EMailAddress("hazop@example.org")
@@ -384,6 +388,8 @@ Public Class MessagingTests
             WaitForMails(sink, 1)
             Assert.Equal({"me@example.org"}, sink.Mails.Single().Recipients.ToArray())
             Assert.Single(Directory.GetFiles(sentItems, "*.eml"))
+            ' Certificate errors were ignored for that send only.
+            Assert.Null(ServicePointManager.ServerCertificateValidationCallback)
         End Using
         Directory.Delete(sentItems, True)
     End Sub

@@ -261,6 +261,11 @@ Public Class ScreensTests
                     Click(screen.ctlLibrary.lnkSelectAllParameters)
                     Click(screen.ctlLibrary.lnkAddParameter)
                     Assert.Equal({"Flow", "Level"}, study.Parameters.Cast(Of Data.Parameter).Select(Function(p) p.Name).OrderBy(Function(n) n))
+                    ' Removing the ticked library empties its list.
+                    Dim tree = screen.ctlLibrary.ctlLibraryTree
+                    tree.tvwTree.SelectedNode = tree.tvwTree.Nodes(0).LastNode.Nodes(0)
+                    Click(tree.lnkRemove)
+                    Assert.Equal(0, screen.ctlLibrary.lvwParameters.Items.Count)
                     Undo(main)
                     Assert.Equal(0, ActiveStudy(main).Parameters.Count)
                 End Sub)
@@ -334,6 +339,11 @@ Public Class ScreensTests
                 detail.DisplayCauseNumbersCheckBox.Checked = False
                 tree.SelectedNode = sheet.PrevNode
                 Assert.False(study.Setup.SetupStudyGrid.DisplayCauseNumbersInReports)
+                ' Resetting a cell format is an edit that can be undone.
+                tree.SelectedNode = tree.Nodes.Cast(Of TreeNode).SelectMany(Function(n) n.Nodes.Cast(Of TreeNode)).First(Function(n) n.Text.StartsWith("Grid Cell Format")).Nodes(0)
+                Click(screen.Controls.Find("btnReset", True).Single)
+                tree.SelectedNode = sheet
+                Assert.Equal("Edit study grid cell format", study._undo.Item(study._undo.Count - 1).Label)
             End Sub)
     End Sub
 

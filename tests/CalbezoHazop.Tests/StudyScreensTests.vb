@@ -118,6 +118,12 @@ Public Class StudyScreensTests
             h._undo.Undo()
             Assert.Equal(2, h.StudyRecords.Count)
             Assert.True(h._undo.Count > undoSteps)
+            ' A column move is one undo step, however often the grid is saved after it.
+            grid.Columns(grid.Columns.Count - 1).DisplayIndex = grid.Columns.Count - 2
+            grid.SaveData()
+            grid.SaveData()
+            Assert.Equal("Column position", h._undo.Item(h._undo.Count - 1).Label)
+            Assert.NotEqual("Column position", h._undo.Item(h._undo.Count - 2).Label)
             Assert.Empty(ScreenErrors(closer))
         End Using
     End Sub
@@ -178,6 +184,9 @@ Public Class StudyScreensTests
         Dim fieldID = h.RiskRankingOutputFields(0).ID
         h.RiskRankingOutputFieldValues.Add(New RiskRankingOutputFieldValue(fieldID, "Low", "", New Calbezo.Reporting.Color(System.Drawing.Color.PaleGreen)))
         Using closer As New DialogCloser, dialog As New FormSelectRiskRankingOutputValues(New Button, h.RiskRankingOutputFieldValues, h.RiskRankingOutputFieldValues.GetSubset(fieldID), fieldID, False)
+            Assert.Equal(1, dialog.ctlGrid.Rows.Count)
+            ' Loading the filled grid again keeps its value.
+            dialog.ctlGrid.Load(h.RiskRankingOutputFieldValues, h.RiskRankingOutputFieldValues.GetSubset(fieldID), fieldID)
             Assert.Equal(1, dialog.ctlGrid.Rows.Count)
             dialog.ctlGrid.Add()
             Using picture As New System.Drawing.Bitmap(dialog.ctlGrid.Width, dialog.ctlGrid.Height)
@@ -243,6 +252,14 @@ Public Class StudyScreensTests
             Assert.Equal(3, grid.Rows.Count)
             Assert.Equal(1, CType(grid.Rows(1).Cells(0).Value, GuidExs).Count)
             Assert.Empty(ScreenErrors(closer))
+            ' On a node without records, where the record's parameter is not selected, nothing is
+            ' pasted and the user is told why.
+            Dim other As New Node("Node B", h.Setup.SetupCustomNode) : h.Nodes.Add(other)
+            h.NodeParameters.Cast(Of NodeParameter).Single(Function(np) np.NodeID = other.ID).Selected = False
+            grid.LoadData(h, h.Sessions(0).ID, other.ID, Guid.Empty, Guid.Empty, Guid.Empty, False, True)
+            study.PasteClick()
+            Assert.Equal(2, h.StudyRecords.Count)
+            Assert.Contains(closer.Messages, Function(m) m.Contains("not selected"))
         End Using
     End Sub
 
